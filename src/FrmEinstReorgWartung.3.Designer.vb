@@ -1,0 +1,6 @@
+Imports PureComponents.EntrySet
+
+Partial Class FrmEinstReorgWartung
+    Inherits System.Windows.Forms.Form
+
+End Class
