@@ -472,7 +472,7 @@ Partial Public Class FrmAbgleich
         BGWProgress.Rekordanzahl = insgesamt
         BGWProgress.Labeltext = "Sonderartikel:"
         Bgw.ReportProgress(0, BGWProgress)
-        For x = 1 To 8
+        For x As Integer = 1 To 8
             ' Unset slots are skipped. Sonderartikelcounter counts the set slots for all orders
             ' together, and the booking check subtracts it from every document.
             Dim Sonderartikelnummer As String = FBHashGetProgrammParameter("SONDERARTNR" & x.ToString, mdlFBDatenbank.FBProgramParameterType.STRING).ToString

@@ -26,7 +26,7 @@ Public Class FrmEinstReorgAllgemein
             Try
                 ' If the text holds no backslash, InStrRev returns 0 and the start directory
                 ' becomes an empty string.
-                objFileDialog.InitialDirectory = Left(txtSCSWHINTERGRUNDBILD.Text, InStrRev(txtSCSWHINTERGRUNDBILD.Text, "\"))
+                objFileDialog.InitialDirectory = Strings.Left(txtSCSWHINTERGRUNDBILD.Text, InStrRev(txtSCSWHINTERGRUNDBILD.Text, "\"))
             Catch ex As Exception
 
                 objFileDialog.InitialDirectory = "C:\"

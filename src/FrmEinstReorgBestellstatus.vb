@@ -231,7 +231,7 @@ Public Class FrmEinstReorgBestellstatus
             Exit Sub
         End If
         Meldung = "Sind Sie sicher, dass die markierten Bestellungen den Status: " & lblBestellstatus.Text & " erhalten sollen"
-        If MessageBox.Show(Meldung, "Status setzen?", vbYesNo, vbQuestion, vbDefaultButton2) = DialogResult.Yes Then
+        If MessageBox.Show(Meldung, "Status setzen?", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2) = DialogResult.Yes Then
             Bestellungen = txtBestellung.Text.Split(",")
             pbarFortschritt.Visible = True
             pbarFortschritt.Minimum = 0
@@ -288,7 +288,7 @@ Public Class FrmEinstReorgBestellstatus
         End If
         Meldung = "Sollen wirklich alle Bestellungen, die älter sind als 30 Tage automatisch den Status '" & lblBestellstatus.Text & "' erhalten?"
         ' With Yes/No buttons, anything but No means Yes.
-        If MessageBox.Show(Meldung, "Alle abarbeiten?", vbYesNo, vbQuestion, vbDefaultButton2) <> DialogResult.No Then
+        If MessageBox.Show(Meldung, "Alle abarbeiten?", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2) <> DialogResult.No Then
             pbarFortschritt.Minimum = 0
             Try
                 pbarFortschritt.Maximum = MySQLDataset.Tables("Korrektur").Rows.Count + 1

@@ -441,7 +441,7 @@ Public Class FrmEinstSyncArtikUploadTranslate
         ' Formular_FX_LetztesZielFeld holds the last target across calls.
         If lblFeldname.Text <> Formular_FX_LetztesZielFeld Then
             Formular_FX_LetztesZielFeld = lblFeldname.Text
-            SCSWFlex.LL_Define_Fields(lblFeldname.Text, True)
+            mdlSCSWFlex.LL_Define_Fields(lblFeldname.Text, True)
         End If
 
         If LL19.LL.Fields.Count > 0 Then

@@ -146,7 +146,7 @@ Partial Public Class FrmAbgleich
             If adresse_upload_bedingung.ToUpper.Contains("ADRESSEN.ADRNR") Then UsedIdentifiers = "ADRESSEN.AdrNr,"
             If adresse_upload_bedingung.ToUpper.Contains("ADRESSEN.WSHOPADRKZ") Then UsedIdentifiers = UsedIdentifiers & "ADRESSEN.WShopAdrKz,"
             If adresse_upload_bedingung.EndsWith(",") Then
-                adresse_upload_bedingung = Left(adresse_upload_bedingung, Len(adresse_upload_bedingung) - 1)
+                adresse_upload_bedingung = Strings.Left(adresse_upload_bedingung, Len(adresse_upload_bedingung) - 1)
                 Protokoll.WriteErrorEntry("Es wurde nicht korrekt erkannt, ob eine Adresse überhaupt in den Shop übernommen werden soll oder nicht. Bitte prüfen Sie die Einstellungen bei Adresse --> Allgemein!")
                 Protokoll.WriteErrorEntry("Dieser Fehler kommt daher, weil in der Einstellung: Adresse --> Allgemein keine gültige Adressdaten rechts oben ausgewählt wurden!")
             End If
@@ -862,7 +862,7 @@ NextUserAdressZuweisung:
                             If query_s_user_addresses.EndsWith("where ") Then
                                 usersuserAddressID = 0
                             Else
-                                query_s_user_addresses = Left(query_s_user_addresses, query_s_user_addresses.Length - 3)
+                                query_s_user_addresses = Strings.Left(query_s_user_addresses, query_s_user_addresses.Length - 3)
                                 query_s_user_addresses = query_s_user_addresses & ";"
                                 Protokoll.WriteEntry(query_s_user_addresses, 10)
 
@@ -1005,7 +1005,7 @@ NextAnschrift:
                         If query_s_user_addresses.EndsWith("where ") Then
                             rechnungsanschriftSuseraddressID = 0
                         Else
-                            query_s_user_addresses = Left(query_s_user_addresses, query_s_user_addresses.Length - 3)
+                            query_s_user_addresses = Strings.Left(query_s_user_addresses, query_s_user_addresses.Length - 3)
                             query_s_user_addresses = query_s_user_addresses & ";"
                             rechnungsanschriftSuseraddressID = CInt(MySQLGetIDVALUE(query_s_user_addresses))
                         End If
@@ -1023,7 +1023,7 @@ NextAnschrift:
                             lieferanschriftSuseraddressID = 0
 
                         Else
-                            query_s_user_addresses = Left(query_s_user_addresses, query_s_user_addresses.Length - 3)
+                            query_s_user_addresses = Strings.Left(query_s_user_addresses, query_s_user_addresses.Length - 3)
                             query_s_user_addresses = query_s_user_addresses & ";"
                             lieferanschriftSuseraddressID = CInt(MySQLGetIDVALUE(query_s_user_addresses))
                         End If

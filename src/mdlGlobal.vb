@@ -389,7 +389,7 @@ Module mdlGlobal
     Public MediaQueueFormular As System.Windows.Forms.Form
 
 #Region "Allgemeine Module für alle Anwendungen"
-    Public AnzeigeFormular As Form    ' Formular für Messagebox-Eintragungen.
+    Public AnzeigeFormular As Object    ' Formular für Messagebox-Eintragungen.
     Public Einstform As Form
     Public frmFeldlupe As FrmFeldlupe
 

@@ -7,7 +7,7 @@ Imports Scsw53DBBackup
 
 Partial Module mdlSCSWFlex
 
-    Public Sub LL_Define_Fields(ByVal ZielFeldname As String, ByVal Leeren As Boolean)
+    Public Sub LL_Define_Fields(ByVal ZielFeldname As String, Optional ByVal Leeren As Boolean = False)
         Dim sql As String
 
         Dim Tax As String
