@@ -25,7 +25,6 @@ Module mdlChilkat
         Dim SSHPassword As String
         Dim SSHListenIP As String
         Dim SSHHostPort As Integer
-        Dim MySQLServer As String
         Dim MySQLPort As Integer
     End Structure
 
@@ -114,28 +113,22 @@ Module mdlChilkat
         Return Liste
     End Function
 
+    ''' <summary>The SSH settings of the MySQL settings page.</summary>
     Public Function GetSSHTunneldaten() As Chilkat_SSHTunnel_Struktur
-        Dim D As New Chilkat_SSHTunnel_Struktur
-        D.SSHHostname = StringNOTDBNull(FBGetProgrammParameter("SSHHOSTNAME", FBProgramParameterType.STRING, "APPPARAMETER"), "")
-        D.SSHPort = CInt(Val(StringNOTDBNull(FBGetProgrammParameter("SSHPORT", FBProgramParameterType.STRING, "APPPARAMETER"), "22")))
-        D.SSHUserID = StringNOTDBNull(FBGetProgrammParameter("SSHUSERID", FBProgramParameterType.STRING, "APPPARAMETER"), "")
-        D.SSHPassword = StringNOTDBNull(FBGetProgrammParameter("SSHPASSWORD", FBProgramParameterType.STRING, "APPPARAMETER"), "")
-        D.SSHListenIP = StringNOTDBNull(FBGetProgrammParameter("SSHLISTENIP", FBProgramParameterType.STRING, "APPPARAMETER"), "127.0.0.1")
-        D.SSHHostPort = CInt(Val(StringNOTDBNull(FBGetProgrammParameter("SSHHOSTPORT", FBProgramParameterType.STRING, "APPPARAMETER"), "3306")))
-        D.MySQLServer = StringNOTDBNull(FBGetProgrammParameter("MYSQLSERVERIP", FBProgramParameterType.STRING, "APPPARAMETER"), "127.0.0.1")
-        D.MySQLPort = CInt(Val(StringNOTDBNull(FBGetProgrammParameter("MYSQLPORT", FBProgramParameterType.STRING, "APPPARAMETER"), "3306")))
-        Return D
+        Dim P = Function(Name As String) CStr(FBGetProgrammParameter(Name, FBProgramParameterType.STRING, "APPPARAMETER")).Trim
+        Return New Chilkat_SSHTunnel_Struktur With {.SSHHostname = P("SSHHOSTNAME"), .SSHPort = CInt(Val(P("SSHPORT"))), .SSHUserID = P("SSHUSERID"),
+            .SSHPassword = P("SSHPASSWORD"), .SSHListenIP = P("SSHLISTENIP"), .SSHHostPort = CInt(Val(P("SSHHOSTPORT"))), .MySQLPort = CInt(Val(P("MYSQLPORT")))}
     End Function
 
     ''' <summary>
-    ''' Opens the tunnel: SSHListenIP:MySQLPort on this computer leads through the SSH server to
-    ''' MySQLServer:SSHHostPort as seen from there. Returns "" on success, else the error text.
+    ''' Opens the tunnel: 127.0.0.1:MySQLPort on this computer leads through the SSH server to
+    ''' SSHListenIP:SSHHostPort as seen from there. Returns "" on success, else the error text.
     ''' </summary>
     Public Function ChilkatSSHTunnel_Verbindung_Aufbauen(ResetVerbindung As Boolean, Daten As Chilkat_SSHTunnel_Struktur) As String
         If ResetVerbindung Then ChilkatSSHTunnel_Verbindung_Trennen()
         If Not IsNothing(ChilkatSSHTunnel) AndAlso ChilkatSSHTunnel.IsAccepting Then Return ""
         ChilkatGLOB_Unlock_and_initialize()
-        ChilkatSSHTunnel = New Chilkat.SshTunnel With {.DestHostname = Daten.MySQLServer, .DestPort = Daten.SSHHostPort, .ListenBindIpAddress = Daten.SSHListenIP}
+        ChilkatSSHTunnel = New Chilkat.SshTunnel With {.DestHostname = Daten.SSHListenIP, .DestPort = Daten.SSHHostPort}
         If ChilkatSSHTunnel.Connect(Daten.SSHHostname, Daten.SSHPort) AndAlso ChilkatSSHTunnel.AuthenticatePw(Daten.SSHUserID, Daten.SSHPassword) AndAlso ChilkatSSHTunnel.BeginAccepting(Daten.MySQLPort) Then Return ""
         Dim Fehler As String = "Fehler beim Aufbau des SSH Tunnels: " & ChilkatSSHTunnel.LastErrorText
         Protokoll.WriteErrorEntry(Fehler)

@@ -12,3 +12,44 @@ fi
 . tools/env.sh
 dotnet build -nologo -v q stubs/BpNT/Setup/BpNTSetup.vbproj
 mono stubs/BpNT/Setup/bin/Debug/net48/BpNTSetup.exe
+
+# Firebird: the program logs in as SYSDBA with the password its code names; the alias ObveZo
+# (ObveZo.INI) points at the database made from src/Datenbank/ObveZo.sql.
+pgrep -x firebird >/dev/null || { /usr/sbin/fbguard -daemon -forever; sleep 3; }
+. /etc/firebird/3.0/SYSDBA.password
+printf "create database 'localhost:/tmp/fbinit.fdb';\nalter user SYSDBA password 'masterkey';\ncommit;\ndrop database;\n" | isql-fb -q -user SYSDBA -password "$ISC_PASSWORD" 2>/dev/null || true
+grep -q '^ObveZo' /etc/firebird/3.0/databases.conf || echo 'ObveZo = /var/lib/firebird/3.0/data/obvezo.fdb' >> /etc/firebird/3.0/databases.conf
+rm -f /var/lib/firebird/3.0/data/obvezo.fdb
+isql-fb -q -user SYSDBA -password masterkey -i src/Datenbank/ObveZo.sql
+
+# MariaDB: the shop's database from the stand-in schema.
+pgrep -x mariadbd >/dev/null || pgrep -x mysqld >/dev/null || { service mariadb start >/dev/null || (mysqld_safe >/dev/null 2>&1 &); sleep 3; }
+mysql -e "DROP DATABASE IF EXISTS shopware; CREATE DATABASE shopware CHARACTER SET utf8mb4; CREATE USER IF NOT EXISTS 'shop'@'localhost' IDENTIFIED BY 'shop'; GRANT ALL ON shopware.* TO 'shop'@'localhost';"
+mysql -ushop -pshop shopware < stubs/shop/shopware.sql
+
+# FTP: vsftpd on localhost with the local user shopftp (password shopftp), home = the shop's
+# web root that the media go to.
+id shopftp >/dev/null 2>&1 || useradd -m -d /srv/shopftp shopftp
+echo 'shopftp:shopftp' | chpasswd
+mkdir -p /srv/shopftp && chown shopftp /srv/shopftp
+cat > /etc/vsftpd-obvezo.conf <<'CONF'
+listen=YES
+listen_address=127.0.0.1
+anonymous_enable=NO
+local_enable=YES
+write_enable=YES
+pasv_enable=YES
+pasv_min_port=40000
+pasv_max_port=40100
+seccomp_sandbox=NO
+secure_chroot_dir=/var/run/vsftpd/empty
+pam_service_name=vsftpd
+CONF
+mkdir -p /var/run/vsftpd/empty
+pgrep -f vsftpd-obvezo.conf >/dev/null || (vsftpd /etc/vsftpd-obvezo.conf >/dev/null 2>&1 &)
+
+# The shop's REST API stand-in on localhost:8089, writing to the shop's database.
+dotnet build -nologo -v q stubs/ShopwareApi/ShopwareApi.vbproj
+pkill -f ShopwareApi.exe || true
+(nohup mono stubs/ShopwareApi/bin/Debug/net48/ShopwareApi.exe 8089 "server=127.0.0.1;port=3306;uid=shop;pwd=shop;database=shopware" standin-api-key >/tmp/shopwareapi.log 2>&1 &)
+sleep 2

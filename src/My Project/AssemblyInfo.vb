@@ -7,3 +7,4 @@ Imports System.Runtime.InteropServices
 <Assembly: ComVisible(False)>
 <Assembly: AssemblyVersion("5.2.7.1")>
 <Assembly: AssemblyFileVersion("5.2.7.1")>
+<Assembly: System.Runtime.CompilerServices.InternalsVisibleTo("ObveZo.Tests")>

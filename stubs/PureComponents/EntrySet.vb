@@ -298,8 +298,7 @@ Namespace PureComponents.EntrySet.Controls
         Protected Overrides Sub OnMouseUp(e As MouseEventArgs)
             If Items.Count > 0 AndAlso e.X >= Width - 16 Then
                 Dim m As New ContextMenuStrip
-                For Each it In Items
-                    Dim i = it
+                For Each i In Items.Where(Function(x) x IsNot Nothing)
                     m.Items.Add(i.Text, i.Image, Sub() Text = i.Text)
                 Next
                 m.Show(Me, New Point(0, Height))

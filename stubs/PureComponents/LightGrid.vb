@@ -337,7 +337,7 @@ Namespace PureComponents.EntrySet.Lists
         Private ReadOnly _head As New System.Windows.Forms.Label With {.Dock = DockStyle.Top, .Height = 20, .TextAlign = ContentAlignment.MiddleLeft, .BackColor = SystemColors.ControlDark, .ForeColor = Color.White}
         Private ReadOnly _status As New System.Windows.Forms.Label With {.Dock = DockStyle.Bottom, .Height = 18, .Visible = False}
         Private WithEvents _dv As DataView
-        Private _src As Object, _autoCols As Boolean, _lastRow As Integer = -1, _binding As Boolean, _selMode As LightGridSelectionMode
+        Private _src As Object, _autoCols As Boolean, _lastRow As Integer = -1, _binding, _loading As Boolean, _selMode As LightGridSelectionMode
         Public ReadOnly Property Columns As LightGridColumnCollection
         Public ReadOnly Property Rows As LightGridRowCollection
         Public Property AutoBinding As Boolean
@@ -546,7 +546,26 @@ Namespace PureComponents.EntrySet.Lists
                 Next
             End If
             If Style.ListStyle.RowHeight > 0 Then View.RowTemplate.Height = Style.ListStyle.RowHeight
-            View.RowCount = Rows.Count
+            SetRowCount()
+        End Sub
+
+        ''' <summary>Refills the shown rows and keeps the current row without raising selection events.</summary>
+        Private Sub SetRowCount()
+            Dim r = If(View.CurrentCell Is Nothing, -1, View.CurrentCell.RowIndex), c = If(View.CurrentCell Is Nothing, -1, View.CurrentCell.ColumnIndex), top = View.FirstDisplayedScrollingRowIndex
+            _loading = True
+            Try
+                View.RowCount = 0
+                View.RowCount = Rows.Count
+                If r >= 0 AndAlso r < Rows.Count AndAlso c >= 0 AndAlso c < View.ColumnCount AndAlso View.Columns(c).Visible Then
+                    View.CurrentCell = View(c, r)
+                    If top >= 0 AndAlso top < Rows.Count Then View.FirstDisplayedScrollingRowIndex = top
+                ElseIf Rows.Count > 0 Then
+                    View.ClearSelection()
+                End If
+            Finally
+                _loading = False
+            End Try
+            _lastRow = If(View.CurrentCell Is Nothing, -1, View.CurrentCell.RowIndex)
             View.Invalidate()
         End Sub
 
@@ -561,6 +580,7 @@ Namespace PureComponents.EntrySet.Lists
         ''' <summary>Creates the shown columns from Columns.</summary>
         Friend Sub Layout_()
             If _binding Then Return
+            _loading = True
             View.RowCount = 0
             View.Columns.Clear()
             DisplayOrder.RemoveAll(Function(c) Not Columns.Contains(c))
@@ -575,7 +595,8 @@ Namespace PureComponents.EntrySet.Lists
                     r.Cells.Add(New LightGridCell With {.Row = r, .ColumnIndex = r.Cells.Count})
                 End While
             Next
-            View.RowCount = Rows.Count
+            _loading = False
+            SetRowCount()
         End Sub
 
         Public ReadOnly Property SelectedRow As LightGridRow
@@ -591,7 +612,7 @@ Namespace PureComponents.EntrySet.Lists
         End Property
 
         Public Sub ScrollToRow(index As Integer)
-            If index >= 0 AndAlso index < View.RowCount Then View.FirstDisplayedScrollingRowIndex = index
+            If index >= 0 AndAlso index < View.RowCount AndAlso Not View.Rows(index).Displayed Then View.FirstDisplayedScrollingRowIndex = index
         End Sub
 
         Private Sub _dv_ListChanged(sender As Object, e As ListChangedEventArgs) Handles _dv.ListChanged
@@ -600,7 +621,7 @@ Namespace PureComponents.EntrySet.Lists
                 Return
             End If
             If e.ListChangedType = ListChangedType.PropertyDescriptorAdded OrElse e.ListChangedType = ListChangedType.PropertyDescriptorDeleted Then Return
-            LoadRows()
+            If e.ListChangedType = ListChangedType.ItemChanged Then View.Invalidate() Else LoadRows()
             Dim i = e.NewIndex
             RaiseEvent RowsChange(Me, New ChangeEventArgs(If(i >= 0 AndAlso i < Rows.Count, Rows(i), Nothing)))
         End Sub
@@ -653,7 +674,7 @@ Namespace PureComponents.EntrySet.Lists
 
         Private Sub View_SelectionChanged(sender As Object, e As EventArgs) Handles View.SelectionChanged
             Dim cc = View.CurrentCell
-            If cc Is Nothing Then Return
+            If cc Is Nothing OrElse _loading Then Return
             RaiseEvent RowSelecting(Me, New RowSelectingEventArgs(If(cc.RowIndex < Rows.Count, Rows(cc.RowIndex), Nothing)))
             If cc.RowIndex <> _lastRow Then
                 _lastRow = cc.RowIndex

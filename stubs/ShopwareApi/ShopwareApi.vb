@@ -173,9 +173,10 @@ Module ShopwareApi
                 a.Remove("ordernumber")
                 Senden(ctx, 200, Erfolg(a))
             Case "articles POST"
+                Dim Detail = If(Body("mainDetail"), New JObject)
+                If Sql("select id from s_articles_details where ordernumber=@p0", CStr(Detail("number"))).Rows.Count > 0 Then Senden(ctx, 400, Fehler("Ordernumber " & CStr(Detail("number")) & " is already taken")) : Return
                 Sql("insert into s_articles (name, active, datum, changetime) values (@p0, @p1, now(), now())", CStr(Body("name")), If(CBool(If(Body("active"), False)), 1, 0))
                 Dim ArtikelId As Long = LetzteId
-                Dim Detail = If(Body("mainDetail"), New JObject)
                 Sql("insert into s_articles_details (articleID, ordernumber, active, kind) values (@p0, @p1, @p2, 1)", ArtikelId, CStr(Detail("number")), If(CBool(If(Detail("active"), False)), 1, 0))
                 Dim DetailId As Long = LetzteId
                 Sql("update s_articles set main_detail_id=@p1 where id=@p0", ArtikelId, DetailId)
