@@ -19,64 +19,46 @@ Partial Class FrmEinstReorgLeeren
 
     <System.Diagnostics.DebuggerStepThrough()>
     Private Sub InitializeComponent()
-        Me.PanelOben = New System.Windows.Forms.Panel()
-        Me.lblHeadline = New System.Windows.Forms.Label()
-        Me.lblHinweis = New System.Windows.Forms.Label()
-        Me.lstIDs = New System.Windows.Forms.CheckedListBox()
+        Me.PanelOben = New Panel()
+        Me.lblHeadline = New Label()
+        Me.lblHinweis = New Label()
+        Me.lstIDs = New CheckedListBox()
         Me.cmdLeeren = New PureComponents.EntrySet.Controls.Button()
-        Me.txtAblauf = New System.Windows.Forms.TextBox()
+        Me.txtAblauf = New TextBox()
         Me.PanelOben.SuspendLayout()
         Me.SuspendLayout()
-        '
-        'PanelOben
-        '
-        Me.PanelOben.BackColor = System.Drawing.Color.FromArgb(192, 255, 255)
-        Me.PanelOben.Dock = System.Windows.Forms.DockStyle.Top
+        Me.PanelOben.BackColor = Color.FromArgb(192, 255, 255)
+        Me.PanelOben.Dock = DockStyle.Top
         Me.PanelOben.Name = "PanelOben"
-        Me.PanelOben.Size = New System.Drawing.Size(739, 41)
+        Me.PanelOben.Size = New Size(739, 41)
         Me.lblHeadline.AutoSize = True
         Me.lblHeadline.Font = New System.Drawing.Font("Microsoft Sans Serif", 14.25!)
-        Me.lblHeadline.Location = New System.Drawing.Point(12, 9)
+        Me.lblHeadline.Location = New Point(12, 9)
         Me.lblHeadline.Name = "lblHeadline"
         Me.lblHeadline.Text = "ID's leeren"
-        '
-        'lblHinweis
-        '
-        Me.lblHinweis.Location = New System.Drawing.Point(16, 50)
+        Me.lblHinweis.Location = New Point(16, 50)
         Me.lblHinweis.Name = "lblHinweis"
-        Me.lblHinweis.Size = New System.Drawing.Size(700, 44)
+        Me.lblHinweis.Size = New Size(700, 44)
         Me.lblHinweis.Text = "Die im büro+ hinterlegten Shopware IDs der gewählten Tabellen werden gelöscht (z.B. nach einem Wechsel des Shops). Beim Artikel wird zusätzlich der Datenbankabgleich zurückgesetzt, damit die Artikel über die Artikelnummer neu zugeordnet werden."
-        '
-        'lstIDs
-        '
-        Me.lstIDs.Location = New System.Drawing.Point(16, 100)
+        Me.lstIDs.Location = New Point(16, 100)
         Me.lstIDs.Name = "lstIDs"
-        Me.lstIDs.Size = New System.Drawing.Size(400, 100)
+        Me.lstIDs.Size = New Size(400, 100)
         Me.lstIDs.CheckOnClick = True
-        '
-        'cmdLeeren
-        '
-        Me.cmdLeeren.Location = New System.Drawing.Point(430, 100)
+        Me.cmdLeeren.Location = New Point(430, 100)
         Me.cmdLeeren.Name = "cmdLeeren"
-        Me.cmdLeeren.Size = New System.Drawing.Size(120, 25)
+        Me.cmdLeeren.Size = New Size(120, 25)
         Me.cmdLeeren.Text = "IDs leeren"
-        '
-        'txtAblauf
-        '
-        Me.txtAblauf.Location = New System.Drawing.Point(16, 210)
+        Me.txtAblauf.Location = New Point(16, 210)
         Me.txtAblauf.Name = "txtAblauf"
-        Me.txtAblauf.Size = New System.Drawing.Size(700, 200)
+        Me.txtAblauf.Size = New Size(700, 200)
         Me.txtAblauf.Multiline = True
         Me.txtAblauf.ReadOnly = True
-        Me.txtAblauf.ScrollBars = System.Windows.Forms.ScrollBars.Vertical
-        Me.txtAblauf.Anchor = System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left Or System.Windows.Forms.AnchorStyles.Right
-        '
-        'FrmEinstReorgLeeren
-        '
-        Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
-        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
-        Me.BackColor = System.Drawing.Color.LightSteelBlue
-        Me.ClientSize = New System.Drawing.Size(739, 427)
+        Me.txtAblauf.ScrollBars = ScrollBars.Vertical
+        Me.txtAblauf.Anchor = AnchorStyles.Top Or AnchorStyles.Bottom Or AnchorStyles.Left Or AnchorStyles.Right
+        Me.AutoScaleDimensions = New SizeF(6.0!, 13.0!)
+        Me.AutoScaleMode = AutoScaleMode.Font
+        Me.BackColor = Color.LightSteelBlue
+        Me.ClientSize = New Size(739, 427)
         Me.Controls.Add(Me.txtAblauf)
         Me.Controls.Add(Me.cmdLeeren)
         Me.Controls.Add(Me.lstIDs)
@@ -92,10 +74,10 @@ Partial Class FrmEinstReorgLeeren
 
     End Sub
 
-    Friend WithEvents PanelOben As System.Windows.Forms.Panel
-    Friend WithEvents lblHeadline As System.Windows.Forms.Label
-    Friend WithEvents lblHinweis As System.Windows.Forms.Label
-    Friend WithEvents lstIDs As System.Windows.Forms.CheckedListBox
+    Friend WithEvents PanelOben As Panel
+    Friend WithEvents lblHeadline As Label
+    Friend WithEvents lblHinweis As Label
+    Friend WithEvents lstIDs As CheckedListBox
     Friend WithEvents cmdLeeren As PureComponents.EntrySet.Controls.Button
-    Friend WithEvents txtAblauf As System.Windows.Forms.TextBox
+    Friend WithEvents txtAblauf As TextBox
 End Class

@@ -19,92 +19,62 @@ Partial Class FrmEinstSyncVorgangBestellungStatus
 
     <System.Diagnostics.DebuggerStepThrough()>
     Private Sub InitializeComponent()
-        Me.PanelOben = New System.Windows.Forms.Panel()
-        Me.lblHeadline = New System.Windows.Forms.Label()
-        Me.lblUhrzeit_Bestellstatus = New System.Windows.Forms.Label()
-        Me.ComboUhrzeit_Bestellstatus_von = New System.Windows.Forms.ComboBox()
-        Me.ComboUhrzeit_Bestellstatus_bis = New System.Windows.Forms.ComboBox()
-        Me.lblBSTSTAT_IN_ATTR = New System.Windows.Forms.Label()
-        Me.ComboBSTSTAT_IN_ATTR = New System.Windows.Forms.ComboBox()
+        Me.PanelOben = New Panel()
+        Me.lblHeadline = New Label()
+        Me.lblUhrzeit_Bestellstatus = New Label()
+        Me.ComboUhrzeit_Bestellstatus_von = New ComboBox()
+        Me.ComboUhrzeit_Bestellstatus_bis = New ComboBox()
+        Me.lblBSTSTAT_IN_ATTR = New Label()
+        Me.ComboBSTSTAT_IN_ATTR = New ComboBox()
         Me.chkBezahlstatusStorniertsetzen = New PureComponents.EntrySet.Controls.CheckBox()
-        Me.lblAblaufbestellstatus = New System.Windows.Forms.Label()
-        Me.DGVAblaufBestellstatus = New System.Windows.Forms.DataGridView()
+        Me.lblAblaufbestellstatus = New Label()
+        Me.DGVAblaufBestellstatus = New DataGridView()
         Me.PanelOben.SuspendLayout()
         Me.SuspendLayout()
-        '
-        'PanelOben
-        '
-        Me.PanelOben.BackColor = System.Drawing.Color.FromArgb(192, 255, 255)
-        Me.PanelOben.Dock = System.Windows.Forms.DockStyle.Top
+        Me.PanelOben.BackColor = Color.FromArgb(192, 255, 255)
+        Me.PanelOben.Dock = DockStyle.Top
         Me.PanelOben.Name = "PanelOben"
-        Me.PanelOben.Size = New System.Drawing.Size(722, 41)
+        Me.PanelOben.Size = New Size(722, 41)
         Me.lblHeadline.AutoSize = True
         Me.lblHeadline.Font = New System.Drawing.Font("Microsoft Sans Serif", 14.25!)
-        Me.lblHeadline.Location = New System.Drawing.Point(12, 9)
+        Me.lblHeadline.Location = New Point(12, 9)
         Me.lblHeadline.Name = "lblHeadline"
         Me.lblHeadline.Text = "Bestellstatus"
-        '
-        'lblUhrzeit_Bestellstatus
-        '
-        Me.lblUhrzeit_Bestellstatus.Location = New System.Drawing.Point(16, 50)
+        Me.lblUhrzeit_Bestellstatus.Location = New Point(16, 50)
         Me.lblUhrzeit_Bestellstatus.Name = "lblUhrzeit_Bestellstatus"
-        Me.lblUhrzeit_Bestellstatus.Size = New System.Drawing.Size(260, 18)
+        Me.lblUhrzeit_Bestellstatus.Size = New Size(260, 18)
         Me.lblUhrzeit_Bestellstatus.Text = "prüfen von / bis (Stunde, jeweils einschließlich)"
-        '
-        'ComboUhrzeit_Bestellstatus_von
-        '
-        Me.ComboUhrzeit_Bestellstatus_von.Location = New System.Drawing.Point(282, 47)
+        Me.ComboUhrzeit_Bestellstatus_von.Location = New Point(282, 47)
         Me.ComboUhrzeit_Bestellstatus_von.Name = "ComboUhrzeit_Bestellstatus_von"
-        Me.ComboUhrzeit_Bestellstatus_von.Size = New System.Drawing.Size(50, 21)
-        '
-        'ComboUhrzeit_Bestellstatus_bis
-        '
-        Me.ComboUhrzeit_Bestellstatus_bis.Location = New System.Drawing.Point(342, 47)
+        Me.ComboUhrzeit_Bestellstatus_von.Size = New Size(50, 21)
+        Me.ComboUhrzeit_Bestellstatus_bis.Location = New Point(342, 47)
         Me.ComboUhrzeit_Bestellstatus_bis.Name = "ComboUhrzeit_Bestellstatus_bis"
-        Me.ComboUhrzeit_Bestellstatus_bis.Size = New System.Drawing.Size(50, 21)
-        '
-        'lblBSTSTAT_IN_ATTR
-        '
-        Me.lblBSTSTAT_IN_ATTR.Location = New System.Drawing.Point(16, 78)
+        Me.ComboUhrzeit_Bestellstatus_bis.Size = New Size(50, 21)
+        Me.lblBSTSTAT_IN_ATTR.Location = New Point(16, 78)
         Me.lblBSTSTAT_IN_ATTR.Name = "lblBSTSTAT_IN_ATTR"
-        Me.lblBSTSTAT_IN_ATTR.Size = New System.Drawing.Size(260, 18)
+        Me.lblBSTSTAT_IN_ATTR.Size = New Size(260, 18)
         Me.lblBSTSTAT_IN_ATTR.Text = "Belegnummer des Archivvorgangs in s_order_attributes"
-        '
-        'ComboBSTSTAT_IN_ATTR
-        '
-        Me.ComboBSTSTAT_IN_ATTR.Location = New System.Drawing.Point(282, 75)
+        Me.ComboBSTSTAT_IN_ATTR.Location = New Point(282, 75)
         Me.ComboBSTSTAT_IN_ATTR.Name = "ComboBSTSTAT_IN_ATTR"
-        Me.ComboBSTSTAT_IN_ATTR.Size = New System.Drawing.Size(240, 21)
-        '
-        'chkBezahlstatusStorniertsetzen
-        '
-        Me.chkBezahlstatusStorniertsetzen.Location = New System.Drawing.Point(16, 102)
+        Me.ComboBSTSTAT_IN_ATTR.Size = New Size(240, 21)
+        Me.chkBezahlstatusStorniertsetzen.Location = New Point(16, 102)
         Me.chkBezahlstatusStorniertsetzen.Name = "chkBezahlstatusStorniertsetzen"
-        Me.chkBezahlstatusStorniertsetzen.Size = New System.Drawing.Size(600, 20)
+        Me.chkBezahlstatusStorniertsetzen.Size = New Size(600, 20)
         Me.chkBezahlstatusStorniertsetzen.Text = "bei stornierten Bestellungen auch den Bezahlstatus auf storniert setzen"
-        '
-        'lblAblaufbestellstatus
-        '
-        Me.lblAblaufbestellstatus.Location = New System.Drawing.Point(16, 128)
+        Me.lblAblaufbestellstatus.Location = New Point(16, 128)
         Me.lblAblaufbestellstatus.Name = "lblAblaufbestellstatus"
-        Me.lblAblaufbestellstatus.Size = New System.Drawing.Size(690, 30)
+        Me.lblAblaufbestellstatus.Size = New Size(690, 30)
         Me.lblAblaufbestellstatus.Text = "Regeln je Shop-Bestellstatus (in der Reihenfolge von Pos): Vorgangarten (V = Vorgang, VA = Archiv, OR = alternativ), Kennzeichen egal/ja/nein, Versand prüfen, Statusmail (TRUE, FALSE oder Formel)"
-        '
-        'DGVAblaufBestellstatus
-        '
-        Me.DGVAblaufBestellstatus.Location = New System.Drawing.Point(0, 160)
+        Me.DGVAblaufBestellstatus.Location = New Point(0, 160)
         Me.DGVAblaufBestellstatus.Name = "DGVAblaufBestellstatus"
-        Me.DGVAblaufBestellstatus.Size = New System.Drawing.Size(722, 347)
-        Me.DGVAblaufBestellstatus.Anchor = System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left Or System.Windows.Forms.AnchorStyles.Right
+        Me.DGVAblaufBestellstatus.Size = New Size(722, 347)
+        Me.DGVAblaufBestellstatus.Anchor = AnchorStyles.Top Or AnchorStyles.Bottom Or AnchorStyles.Left Or AnchorStyles.Right
         Me.DGVAblaufBestellstatus.AllowUserToAddRows = False
         Me.DGVAblaufBestellstatus.AllowUserToDeleteRows = False
-        '
-        'FrmEinstSyncVorgangBestellungStatus
-        '
-        Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
-        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
-        Me.BackColor = System.Drawing.Color.LightSteelBlue
-        Me.ClientSize = New System.Drawing.Size(722, 507)
+        Me.AutoScaleDimensions = New SizeF(6.0!, 13.0!)
+        Me.AutoScaleMode = AutoScaleMode.Font
+        Me.BackColor = Color.LightSteelBlue
+        Me.ClientSize = New Size(722, 507)
         Me.Controls.Add(Me.DGVAblaufBestellstatus)
         Me.Controls.Add(Me.lblAblaufbestellstatus)
         Me.Controls.Add(Me.chkBezahlstatusStorniertsetzen)
@@ -124,14 +94,14 @@ Partial Class FrmEinstSyncVorgangBestellungStatus
 
     End Sub
 
-    Friend WithEvents PanelOben As System.Windows.Forms.Panel
-    Friend WithEvents lblHeadline As System.Windows.Forms.Label
-    Friend WithEvents lblUhrzeit_Bestellstatus As System.Windows.Forms.Label
-    Friend WithEvents ComboUhrzeit_Bestellstatus_von As System.Windows.Forms.ComboBox
-    Friend WithEvents ComboUhrzeit_Bestellstatus_bis As System.Windows.Forms.ComboBox
-    Friend WithEvents lblBSTSTAT_IN_ATTR As System.Windows.Forms.Label
-    Friend WithEvents ComboBSTSTAT_IN_ATTR As System.Windows.Forms.ComboBox
+    Friend WithEvents PanelOben As Panel
+    Friend WithEvents lblHeadline As Label
+    Friend WithEvents lblUhrzeit_Bestellstatus As Label
+    Friend WithEvents ComboUhrzeit_Bestellstatus_von As ComboBox
+    Friend WithEvents ComboUhrzeit_Bestellstatus_bis As ComboBox
+    Friend WithEvents lblBSTSTAT_IN_ATTR As Label
+    Friend WithEvents ComboBSTSTAT_IN_ATTR As ComboBox
     Friend WithEvents chkBezahlstatusStorniertsetzen As PureComponents.EntrySet.Controls.CheckBox
-    Friend WithEvents lblAblaufbestellstatus As System.Windows.Forms.Label
-    Friend WithEvents DGVAblaufBestellstatus As System.Windows.Forms.DataGridView
+    Friend WithEvents lblAblaufbestellstatus As Label
+    Friend WithEvents DGVAblaufBestellstatus As DataGridView
 End Class

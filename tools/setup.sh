@@ -5,9 +5,9 @@
 set -euo pipefail
 cd "$(dirname "$0")/.."
 export DEBIAN_FRONTEND=noninteractive
-if ! command -v mono >/dev/null || ! command -v Xvfb >/dev/null || ! command -v isql-fb >/dev/null || ! command -v mysqld >/dev/null || ! command -v vsftpd >/dev/null; then
+if ! command -v mono >/dev/null || ! command -v Xvfb >/dev/null || ! command -v isql-fb >/dev/null || ! command -v mysqld >/dev/null || ! command -v vsftpd >/dev/null || ! /usr/bin/python3 -c 'import aiosmtpd' 2>/dev/null; then
   apt-get update -qq
-  apt-get install -y -qq mono-complete xvfb firebird3.0-server mariadb-server vsftpd >/dev/null
+  apt-get install -y -qq mono-complete xvfb firebird3.0-server mariadb-server vsftpd python3-aiosmtpd >/dev/null
 fi
 . tools/env.sh
 dotnet build -nologo -v q stubs/BpNT/Setup/BpNTSetup.vbproj
@@ -19,13 +19,18 @@ pgrep -x firebird >/dev/null || { /usr/sbin/fbguard -daemon -forever; sleep 3; }
 . /etc/firebird/3.0/SYSDBA.password
 printf "create database 'localhost:/tmp/fbinit.fdb';\nalter user SYSDBA password 'masterkey';\ncommit;\ndrop database;\n" | isql-fb -q -user SYSDBA -password "$ISC_PASSWORD" 2>/dev/null || true
 grep -q '^ObveZo' /etc/firebird/3.0/databases.conf || echo 'ObveZo = /var/lib/firebird/3.0/data/obvezo.fdb' >> /etc/firebird/3.0/databases.conf
-rm -f /var/lib/firebird/3.0/data/obvezo.fdb
-isql-fb -q -user SYSDBA -password masterkey -i src/Datenbank/ObveZo.sql
+# The databases are made anew only when missing, or with NEU=1.
+if [ "${NEU:-0}" = 1 ] || [ ! -f /var/lib/firebird/3.0/data/obvezo.fdb ]; then
+  rm -f /var/lib/firebird/3.0/data/obvezo.fdb
+  isql-fb -q -user SYSDBA -password masterkey -i src/Datenbank/ObveZo.sql
+fi
 
 # MariaDB: the shop's database from the stand-in schema.
 pgrep -x mariadbd >/dev/null || pgrep -x mysqld >/dev/null || { service mariadb start >/dev/null || (mysqld_safe >/dev/null 2>&1 &); sleep 3; }
-mysql -e "DROP DATABASE IF EXISTS shopware; CREATE DATABASE shopware CHARACTER SET utf8mb4; CREATE USER IF NOT EXISTS 'shop'@'localhost' IDENTIFIED BY 'shop'; GRANT ALL ON shopware.* TO 'shop'@'localhost';"
-mysql -ushop -pshop shopware < stubs/shop/shopware.sql
+if [ "${NEU:-0}" = 1 ] || ! mysql -e "use shopware" 2>/dev/null; then
+  mysql -e "DROP DATABASE IF EXISTS shopware; CREATE DATABASE shopware CHARACTER SET utf8mb4; CREATE USER IF NOT EXISTS 'shop'@'localhost' IDENTIFIED BY 'shop'; GRANT ALL ON shopware.* TO 'shop'@'localhost';"
+  mysql -ushop -pshop shopware < stubs/shop/shopware.sql
+fi
 
 # FTP: vsftpd on localhost with the local user shopftp (password shopftp), home = the shop's
 # web root that the media go to.
@@ -53,3 +58,7 @@ dotnet build -nologo -v q stubs/ShopwareApi/ShopwareApi.vbproj
 pkill -f ShopwareApi.exe || true
 (nohup mono stubs/ShopwareApi/bin/Debug/net48/ShopwareApi.exe 8089 "server=127.0.0.1;port=3306;uid=shop;pwd=shop;database=shopware" standin-api-key >/tmp/shopwareapi.log 2>&1 &)
 sleep 2
+
+# Mail: an SMTP sink on localhost:2525 that keeps each mail in the maildir /tmp/ObveZoMails.
+pkill -f "aiosmtpd -n -l 127.0.0.1:2525" || true
+(nohup /usr/bin/python3 -m aiosmtpd -n -l 127.0.0.1:2525 -c aiosmtpd.handlers.Mailbox /tmp/ObveZoMails >/tmp/smtp.log 2>&1 &)
