@@ -192,14 +192,9 @@ Public Class FrmEinstSyncArtikUpload
         Dim cmd As New FbCommand("Update Feldzuweisungen set UsedIdentifiers=@UsedIdentifiers where ID=@ID;")
         cmd.Parameters.AddWithValue("@ID", CInt(lblID.Text))
         Try
-            If Formel = "" Then
-                lblVorschau.Text = ""
-                cmd.Parameters.AddWithValue("@UsedIdentifiers", "")
-            Else
-                cmd.Parameters.AddWithValue("@UsedIdentifiers", LL19.LL_Get_UsedIdentifierslist(Formel))
-                lblVorschau.Text = Replacestr(CStr(LL19.LL.EvaluateExpression(Formel, LL19.LL.Fields.Count > 0)), "¶", vbCrLf)
-            End If
+            cmd.Parameters.AddWithValue("@UsedIdentifiers", If(Formel = "", "", LL19.LL_Get_UsedIdentifierslist(Formel)))
             FBExecuteQueryWithParameter(cmd)
+            lblVorschau.Text = If(Formel = "", "", Replacestr(CStr(LL19.LL.EvaluateExpression(Formel, LL19.LL.Fields.Count > 0)), "¶", vbCrLf))
             ' With possible values ("0,1") the preview must be one of them (case-insensitive, exact).
             lblPlausibilitätsprüfung.Visible = Formel <> "" AndAlso lblPossibleValues.Text.Trim <> "" AndAlso Array.IndexOf(Split(lblPossibleValues.Text.ToUpper, ","), lblVorschau.Text.ToUpper) < 0
             If lblPlausibilitätsprüfung.Visible Then

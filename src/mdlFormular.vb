@@ -1,4 +1,4 @@
-Imports combit.ListLabel19
+﻿Imports combit.ListLabel19
 
 ''' <summary>
 ''' Shared routines of the field assignment pages (grid DGVFelder with the rows of Feldzuweisungen,
@@ -40,7 +40,8 @@ Public Module mdlFormular
     ''' default); ID becomes the primary key so that the pages can find the row with Rows.Find.</summary>
     Public Function Formular_DGVFuellen(ByVal Tabelle As DataTable, ByVal Tabellenname As String) As Hashtable
         Dim Spalten As New Hashtable
-        If Tabelle Is Nothing Then Tabelle = FBDataset.Tables(If(Tabellenname = "", "FELDZUWEISUNGEN", Tabellenname))
+        ' Without a name, the table that the page has just filled (FBFillDataset adds it last).
+        If Tabelle Is Nothing Then Tabelle = If(Tabellenname = "", FBDataset.Tables(FBDataset.Tables.Count - 1), FBDataset.Tables(Tabellenname))
         If Tabelle Is Nothing Then Return Spalten
         For Each c As DataColumn In Tabelle.Columns
             Spalten(c.ColumnName.ToUpper) = c.Ordinal

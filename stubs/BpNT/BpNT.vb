@@ -183,7 +183,7 @@ End Class
 
 ''' <summary>Reads Schema.txt: the tables, fields and indices of the stand-in.</summary>
 Friend Module BpSchema
-    Private ReadOnly Typen As New Dictionary(Of Char, String) From {{"S"c, "UnicodeString"}, {"I"c, "Integer"}, {"F"c, "Double"}, {"B"c, "Boolean"},
+    Private ReadOnly Typen As New Dictionary(Of Char, String) From {{"S"c, "WideString"}, {"I"c, "Integer"}, {"F"c, "Double"}, {"B"c, "Boolean"},
         {"D"c, "DateTime"}, {"M"c, "Blob"}, {"P"c, "Bild"}, {"T"c, "Table"}, {"A"c, "AutoInc"}}
     Public ReadOnly Defs As Dictionary(Of String, AutoDataSetInfo) = Laden()
 
