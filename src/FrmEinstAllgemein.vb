@@ -36,7 +36,7 @@ Public Class FrmEinstAllgemein
         FBHashProgrammParameter.Clear()
         Protokoll.WriteEntry("Einstellungen wurden beendet", 999)
         FrmHauptForm.Visible = True
-        FrmHauptForm.Timer_Uhrzeit.Enabled = False
+        FrmHauptForm.Timer_Uhrzeit.Enabled = True
         FrmHauptForm.MenueDarstellung(True)
         FrmHauptForm.Statusbar_Eintragen()
     End Sub

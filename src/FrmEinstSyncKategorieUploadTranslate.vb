@@ -32,7 +32,7 @@ Public Class FrmEinstSyncKategorieUploadTranslate
                                ComboBPVorschauDemoKatNr.Text, "APPPARAMETER", Nothing)
         ' This writes the row still shown, because rows are otherwise saved only on a row change
         ' or when a checkbox loses focus.
-        FeldzuweisungSpeichern()
+        If lblID.Text <> "" And lblID.Text <> "ID" Then FeldzuweisungSpeichern()
     End Sub
 
     Private Sub FrmEinstSyncKategorieUploadTranslate_Load(sender As Object, e As EventArgs) Handles Me.Load

@@ -24,7 +24,7 @@ Public Class FrmEinstSyncVorgang
         FBSetProgrammParameter("LAYOUT_VORGANG", FBProgramParameterType.STRING, ACHTUNG, "APPPARAMETER", Nothing)
         FBSetProgrammParameter("SWVORSCHAUDEMOORDERNR", FBProgramParameterType.STRING, ComboSWVorschauDemoOrderNr.Text.ToUpper, "APPPARAMETER", Nothing)
         If FrmRelationen.Visible Then FrmRelationen.Close()
-        FeldzuweisungSpeichern()
+        If lblID.Text <> "" And lblID.Text <> "ID" Then FeldzuweisungSpeichern()
 
     End Sub
 

@@ -46,7 +46,7 @@ Public Class FrmEinstSyncVorgangposition
         FBSetProgrammParameter("LAYOUT_VORGANG", FBProgramParameterType.STRING, Layoutname, "APPPARAMETER", Nothing)
         ' The sample line text is stored upper-cased and restored as is in the Shown handler.
         FBSetProgrammParameter("SWVORSCHAUDEMOORDERPOSNR", FBProgramParameterType.STRING, ComboSWVorschauDemoOrderArtNr.Text.ToUpper, "APPPARAMETER", Nothing)
-        FeldzuweisungSpeichern()
+        If lblID.Text <> "" And lblID.Text <> "ID" Then FeldzuweisungSpeichern()
     End Sub
 
     Private Sub FrmEinstSyncVorgangposition_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load

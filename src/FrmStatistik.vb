@@ -22,7 +22,7 @@ Public Class FrmStatistik
             ErgebnisText = "Bestellungen gesamt: " & "FEHLER" & vbNewLine
         End Try
 
-        mySQL = "SELECT COUNT(*) AS ANZ from s_order where s_order.ordertime = current_date"
+        mySQL = "SELECT COUNT(*) AS ANZ from s_order where date(s_order.ordertime) = current_date"
         Try
             SQL_RecCount = MySQLGetRecordcount("s_order", mySQL)
             ErgebnisText = ErgebnisText & "Bestellungen heute: " & SQL_RecCount.ToString & vbNewLine

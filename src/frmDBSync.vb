@@ -450,7 +450,7 @@ zähler1:
 
         ' Only reached on a complete run, so after an abort the button visibility is left
         ' unchanged.
-        AnzeigeFormular.cmdDBSync.Visible = DBSyncAnzeigen()
+        CType(AnzeigeFormular, FrmAbgleich).cmdDBSync.Visible = DBSyncAnzeigen()
         Protokoll.WriteEntry("----------------------------------------------------------", ProtokollTiefe.MenschLesbar)
         Protokoll.WriteEntryProcedure("DBSync erledigt.", ProtokollTiefe.MenschLesbar)
         '####   Start des Vorgangs
@@ -489,16 +489,16 @@ Abbruch:
     Private Sub Cmdschliessen_Click(sender As Object, e As EventArgs) Handles cmdSchliessen.Click
         ' Re-enables the order and upload controls of the display form before this dialog goes
         ' away.
-        AnzeigeFormular.lblSyncStatusBestellungen.Enabled = True
-        AnzeigeFormular.lblSyncStatusUpload.Enabled = True
-        AnzeigeFormular.cmdPlayBestellungen.Enabled = True
-        AnzeigeFormular.cmdPlayUpload.Enabled = True
-        AnzeigeFormular.lblNächsterSyncBestellungen.Visible = True
-        AnzeigeFormular.lblNächsterSyncUpload.Visible = True
-        AnzeigeFormular.lblLtzSyncBestellungen.Enabled = True
-        AnzeigeFormular.lblLtzSyncUpload.Enabled = True
-        AnzeigeFormular.cmdSyncBestellungen.Enabled = True
-        AnzeigeFormular.cmdSyncUpload.Enabled = True
+        CType(AnzeigeFormular, FrmAbgleich).lblSyncStatusBestellungen.Enabled = True
+        CType(AnzeigeFormular, FrmAbgleich).lblSyncStatusUpload.Enabled = True
+        CType(AnzeigeFormular, FrmAbgleich).cmdPlayBestellungen.Enabled = True
+        CType(AnzeigeFormular, FrmAbgleich).cmdPlayUpload.Enabled = True
+        CType(AnzeigeFormular, FrmAbgleich).lblNächsterSyncBestellungen.Visible = True
+        CType(AnzeigeFormular, FrmAbgleich).lblNächsterSyncUpload.Visible = True
+        CType(AnzeigeFormular, FrmAbgleich).lblLtzSyncBestellungen.Enabled = True
+        CType(AnzeigeFormular, FrmAbgleich).lblLtzSyncUpload.Enabled = True
+        CType(AnzeigeFormular, FrmAbgleich).cmdSyncBestellungen.Enabled = True
+        CType(AnzeigeFormular, FrmAbgleich).cmdSyncUpload.Enabled = True
         Try
             TimerAutoSchliessen.Stop()
             TimerAutoSchliessen.Enabled = False

@@ -117,7 +117,7 @@ Module mdlChilkat
     Public Function GetSSHTunneldaten() As Chilkat_SSHTunnel_Struktur
         Dim P = Function(Name As String) CStr(FBGetProgrammParameter(Name, FBProgramParameterType.STRING, "APPPARAMETER")).Trim
         Return New Chilkat_SSHTunnel_Struktur With {.SSHHostname = P("SSHHOSTNAME"), .SSHPort = CInt(Val(P("SSHPORT"))), .SSHUserID = P("SSHUSERID"),
-            .SSHPassword = P("SSHPASSWORD"), .SSHListenIP = P("SSHLISTENIP"), .SSHHostPort = CInt(Val(P("SSHHOSTPORT"))), .MySQLPort = CInt(Val(P("MYSQLPORT")))}
+            .SSHPassword = CStr(FBGetProgrammParameter("SSHPASSWORD", FBProgramParameterType.PASSWORD, "APPPARAMETER")), .SSHListenIP = P("SSHLISTENIP"), .SSHHostPort = CInt(Val(P("SSHHOSTPORT"))), .MySQLPort = CInt(Val(P("MYSQLPORT")))}
     End Function
 
     ''' <summary>

@@ -31,7 +31,22 @@ Public Module mdlFBDatenbank
     Public FBcsb As FbConnectionStringBuilder
     Public FBserver As String = ""
     Public FB_Tabellen As FbConnection
-    Public FB_EXECUTE As Boolean
+    ''' <summary>
+    ''' Set by callers that use FB_Tabellen directly (FTP queue, table compare): True takes the lock of
+    ''' this module's functions for the calling thread, False releases it. Reads False, so their waits pass.
+    ''' </summary>
+    Public Property FB_EXECUTE As Boolean
+        Get
+            Return False
+        End Get
+        Set(value As Boolean)
+            If value Then
+                Threading.Monitor.Enter(FBSperre)
+            ElseIf Threading.Monitor.IsEntered(FBSperre) Then
+                Threading.Monitor.Exit(FBSperre)
+            End If
+        End Set
+    End Property
     Public FBDataset As New DataSet
     ''' <summary>Cache of FBHashGetProgrammParameter; keys ignore case.</summary>
     Public FBHashProgrammParameter As New Hashtable(StringComparer.OrdinalIgnoreCase)

@@ -218,7 +218,7 @@ Module mdlSync
                         SQLStatement &= "'" & DRN("LTZAEND").ToString & "',"
 
                         'LetzterUmsatz in BP
-                        If DateTime.Compare(CDate(DRN("LtzUmsDat")), CDate("01.01.1900")) = 0 Then
+                        If DateTime.Compare(DateNOTDBNull(DRN("LtzUmsDat"), #1/1/1900#), CDate("01.01.1900")) = 0 Then
                             ' The date 01.01.1900 stands for "no sale" and is stored as NULL.
                             SQLStatement &= "NULL,"
                         Else

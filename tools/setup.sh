@@ -5,10 +5,12 @@
 set -euo pipefail
 cd "$(dirname "$0")/.."
 export DEBIAN_FRONTEND=noninteractive
-if ! command -v mono >/dev/null || ! command -v Xvfb >/dev/null || ! command -v isql-fb >/dev/null || ! command -v mysqld >/dev/null || ! command -v vsftpd >/dev/null || ! /usr/bin/python3 -c 'import aiosmtpd' 2>/dev/null; then
+if ! command -v mono >/dev/null || ! command -v Xvfb >/dev/null || ! command -v isql-fb >/dev/null || ! command -v mysqld >/dev/null || ! command -v vsftpd >/dev/null || ! /usr/bin/python3 -c 'import aiosmtpd' 2>/dev/null || ! command -v locale-gen >/dev/null; then
   apt-get update -qq
-  apt-get install -y -qq mono-complete xvfb firebird3.0-server mariadb-server vsftpd python3-aiosmtpd >/dev/null
+  apt-get install -y -qq mono-complete xvfb firebird3.0-server mariadb-server vsftpd python3-aiosmtpd locales >/dev/null
 fi
+# The German locale (tools/env.sh): without it Mono's default encoding is ASCII and umlauts are lost.
+locale -a | grep -qi '^de_DE.utf8' || { sed -i 's/^# *de_DE.UTF-8 UTF-8/de_DE.UTF-8 UTF-8/' /etc/locale.gen; locale-gen >/dev/null; }
 . tools/env.sh
 dotnet build -nologo -v q stubs/BpNT/Setup/BpNTSetup.vbproj
 mono stubs/BpNT/Setup/bin/Debug/net48/BpNTSetup.exe
@@ -28,7 +30,7 @@ fi
 # MariaDB: the shop's database from the stand-in schema.
 pgrep -x mariadbd >/dev/null || pgrep -x mysqld >/dev/null || { service mariadb start >/dev/null || (mysqld_safe >/dev/null 2>&1 &); sleep 3; }
 if [ "${NEU:-0}" = 1 ] || ! mysql -e "use shopware" 2>/dev/null; then
-  mysql -e "DROP DATABASE IF EXISTS shopware; CREATE DATABASE shopware CHARACTER SET utf8mb4; CREATE USER IF NOT EXISTS 'shop'@'localhost' IDENTIFIED BY 'shop'; GRANT ALL ON shopware.* TO 'shop'@'localhost';"
+  mysql -e "DROP DATABASE IF EXISTS shopware; CREATE DATABASE shopware CHARACTER SET utf8 COLLATE utf8_unicode_ci; CREATE USER IF NOT EXISTS 'shop'@'localhost' IDENTIFIED BY 'shop'; GRANT ALL ON shopware.* TO 'shop'@'localhost';"
   mysql -ushop -pshop shopware < stubs/shop/shopware.sql
 fi
 

@@ -108,6 +108,8 @@ Public Class AutoDataSet
     End Sub
 
     Friend Sub Waehlen(ix As AutoIndexInfo)
+        ' Switching to another index drops the range, which belongs to the old index.
+        If ix IsNot Aktiv Then Bereich = False
         Aktiv = ix : Aufbauen()
     End Sub
 

@@ -242,7 +242,7 @@ Namespace PureComponents.EntrySet.Lists
                 Dim drv = TryCast(Row?.Value, DataRowView)
                 If _own OrElse drv Is Nothing OrElse Row.Grid Is Nothing Then Return _value
                 Dim m = Column.Member
-                Return If(drv.Row.Table.Columns.Contains(m), drv(m), Nothing)
+                Return If(m IsNot Nothing AndAlso drv.Row.Table.Columns.Contains(m), drv(m), Nothing)
             End Get
             Set(value As Object)
                 _value = value : _own = True

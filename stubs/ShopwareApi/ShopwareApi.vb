@@ -91,7 +91,10 @@ Module ShopwareApi
         Dim req = ctx.Request
         Dim Pfad As String = Regex.Replace(req.Url.AbsolutePath, "/+", "/").TrimEnd("/"c)
         ' Thumbnail controller that the program uploads to the shop; the stand-in only confirms.
+        Console.WriteLine(req.HttpMethod & " " & Pfad)
         If Pfad.EndsWith("/CSGenerateThumnailsFromMediaID") Then Senden(ctx, 200, "success", "text/plain") : Return
+        ' Version script that the program uploads to the shop's connector folder.
+        If Pfad.EndsWith("/getVersion56.php") Then Senden(ctx, 200, "5.7.18", "text/plain") : Return
         Dim m = Regex.Match(Pfad, "/api/(\w+)(?:/([^/]+))?$")
         If Not m.Success Then Senden(ctx, 404, Fehler("Resource not found")) : Return
         If Not Angemeldet(req) Then
