@@ -13,6 +13,8 @@ fi
 locale -a | grep -qi '^de_DE.utf8' || { sed -i 's/^# *de_DE.UTF-8 UTF-8/de_DE.UTF-8 UTF-8/' /etc/locale.gen; locale-gen >/dev/null; }
 . tools/env.sh
 dotnet build -nologo -v q stubs/BpNT/Setup/BpNTSetup.vbproj
+# NEU=1 also makes the ERP stand-in's data anew from its seed.
+if [ "${NEU:-0}" = 1 ]; then rm -rf "$BPNT_DATA"; fi
 mono stubs/BpNT/Setup/bin/Debug/net48/BpNTSetup.exe
 
 # Firebird: the program logs in as SYSDBA with the password its code names; the alias ObveZo
