@@ -56,7 +56,8 @@ Public Class EinstellungenTests
     ''' <summary>
     ''' Every node of the three trees opens its page without a message or an exception, on an installation
     ''' set up as a user does: a language subshop in the shop, main category 1 assigned to shop 1, one
-    ''' special article number, and a shop order not yet taken over (for the correction pages).
+    ''' special article number, a shop order not yet taken over and a queued media file (for the
+    ''' correction and queue pages).
     ''' </summary>
     <Fact>
     Public Sub Jeder_Knoten_oeffnet_seine_Seite_ohne_Fehler()
@@ -71,6 +72,7 @@ Public Class EinstellungenTests
             Ausfuehren(Sub()
                            ObveZo.FBSetProgrammParameter(Parameter(0), ObveZo.FBProgramParameterType.STRING, "1-1", "APPPARAMETER", Nothing)
                            ObveZo.FBSetProgrammParameter(Parameter(1), ObveZo.FBProgramParameterType.STRING, "1000", "APPPARAMETER", Nothing)
+                           ObveZo.FTPInsertQueue(ObveZo.BPTabellenname_Auswahl.ARTIKEL, "ARTIKEL_BILD1", Kennung & ".jpg", "", Kennung, "", "")
                        End Sub)
             Seite("eMail")
             Dim Fehler As New List(Of String)
@@ -86,6 +88,9 @@ Public Class EinstellungenTests
             Seite("eMail")
             Shop("DELETE FROM s_core_shops WHERE name = @n; DELETE FROM s_order_details WHERE ordernumber = @n; DELETE FROM s_order WHERE ordernumber = @n")
             Ausfuehren(Sub()
+                           Dim Befehl As New FirebirdSql.Data.FirebirdClient.FbCommand("DELETE FROM FTPQUEUE WHERE ARTNR = @a")
+                           Befehl.Parameters.AddWithValue("@a", Kennung)
+                           ObveZo.FBExecuteQueryWithParameter(Befehl)
                            For i = 0 To 1
                                ObveZo.FBSetProgrammParameter(Parameter(i), ObveZo.FBProgramParameterType.STRING, Alt(i), "APPPARAMETER", Nothing)
                            Next
