@@ -181,45 +181,30 @@ Public Module mdlAllgemein
     End Function
 
     Public Function IntegerNotDBNull(Wert As Object, Vorgabe As Integer) As Integer
-        Try
-            If Wert Is Nothing OrElse IsDBNull(Wert) OrElse Wert.ToString.Trim = "" Then Return Vorgabe
-            Return CInt(Wert)
-        Catch ex As Exception
-            Return Vorgabe
-        End Try
+        Return NotDBNull(Wert, Vorgabe, Function(w) CInt(w))
     End Function
 
     Public Function LongNotDBNull(Wert As Object, Vorgabe As Long) As Long
-        Try
-            If Wert Is Nothing OrElse IsDBNull(Wert) OrElse Wert.ToString.Trim = "" Then Return Vorgabe
-            Return CLng(Wert)
-        Catch ex As Exception
-            Return Vorgabe
-        End Try
+        Return NotDBNull(Wert, Vorgabe, Function(w) CLng(w))
     End Function
 
     Public Function DoubleNOTDBNull(Wert As Object, Vorgabe As Double) As Double
-        Try
-            If Wert Is Nothing OrElse IsDBNull(Wert) OrElse Wert.ToString.Trim = "" Then Return Vorgabe
-            Return CDbl(Wert)
-        Catch ex As Exception
-            Return Vorgabe
-        End Try
+        Return NotDBNull(Wert, Vorgabe, Function(w) CDbl(w))
     End Function
 
     Public Function DateNOTDBNull(Wert As Object, Vorgabe As Date) As Date
-        Try
-            If Wert Is Nothing OrElse IsDBNull(Wert) OrElse Wert.ToString.Trim = "" Then Return Vorgabe
-            Return CDate(Wert)
-        Catch ex As Exception
-            Return Vorgabe
-        End Try
+        Return NotDBNull(Wert, Vorgabe, Function(w) CDate(w))
     End Function
 
     Public Function BooleanNotDBnull(Wert As Object, Vorgabe As Boolean) As Boolean
+        Return NotDBNull(Wert, Vorgabe, Function(w) CBool(w))
+    End Function
+
+    ''' <summary>The default for Nothing, DBNull, blank text or a value the conversion refuses.</summary>
+    Private Function NotDBNull(Of T)(Wert As Object, Vorgabe As T, Umwandeln As Func(Of Object, T)) As T
         Try
             If Wert Is Nothing OrElse IsDBNull(Wert) OrElse Wert.ToString.Trim = "" Then Return Vorgabe
-            Return CBool(Wert)
+            Return Umwandeln(Wert)
         Catch ex As Exception
             Return Vorgabe
         End Try

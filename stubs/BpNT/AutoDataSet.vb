@@ -283,18 +283,20 @@ Public Class AutoDataSet
     End Function
 End Class
 
-Public Class AutoFields
+''' <summary>A data set's fields or indices, by name (ignoring case) or by position.</summary>
+Public MustInherit Class BenannteListe(Of T)
     Implements IEnumerable
-    Private ReadOnly Liste As List(Of AutoField)
-    Friend Sub New(ds As AutoDataSet)
-        Liste = ds.Def.Fields.Select(Function(f) New AutoField(ds, f)).ToList()
+    Private ReadOnly Liste As List(Of T)
+    Private ReadOnly NameVon As Func(Of T, String), Art As String
+    Protected Sub New(Eintraege As IEnumerable(Of T), NameVon As Func(Of T, String), Art As String)
+        Liste = Eintraege.ToList() : Me.NameVon = NameVon : Me.Art = Art
     End Sub
-    Default Public ReadOnly Property Item(Key As Object) As AutoField
+    Default Public ReadOnly Property Item(Key As Object) As T
         Get
             If TypeOf Key Is String Then
-                Dim f = Liste.FirstOrDefault(Function(x) String.Equals(x.Name, CStr(Key).Trim, StringComparison.OrdinalIgnoreCase))
-                If f Is Nothing Then Throw New Exception("Feld " & CStr(Key) & " nicht gefunden.")
-                Return f
+                Dim e = Liste.FirstOrDefault(Function(x) String.Equals(NameVon(x), CStr(Key).Trim, StringComparison.OrdinalIgnoreCase))
+                If e Is Nothing Then Throw New Exception(Art & " " & CStr(Key) & " nicht gefunden.")
+                Return e
             End If
             Return Liste(CInt(Key))
         End Get
@@ -307,6 +309,13 @@ Public Class AutoFields
     Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
         Return Liste.GetEnumerator()
     End Function
+End Class
+
+Public Class AutoFields
+    Inherits BenannteListe(Of AutoField)
+    Friend Sub New(ds As AutoDataSet)
+        MyBase.New(ds.Def.Fields.Select(Function(f) New AutoField(ds, f)), Function(f) f.Name, "Feld")
+    End Sub
 End Class
 
 ''' <summary>One field of a cursor: reads the current record, writes the edit, key or range buffer.</summary>
@@ -463,29 +472,10 @@ Public Class AutoField
 End Class
 
 Public Class AutoIndices
-    Implements IEnumerable
-    Private ReadOnly Liste As List(Of AutoIndex)
+    Inherits BenannteListe(Of AutoIndex)
     Friend Sub New(ds As AutoDataSet)
-        Liste = ds.Def.Indices.Select(Function(i) New AutoIndex(ds, i)).ToList()
+        MyBase.New(ds.Def.Indices.Select(Function(i) New AutoIndex(ds, i)), Function(i) i.Name, "Index")
     End Sub
-    Default Public ReadOnly Property Item(Key As Object) As AutoIndex
-        Get
-            If TypeOf Key Is String Then
-                Dim i = Liste.FirstOrDefault(Function(x) String.Equals(x.Name, CStr(Key).Trim, StringComparison.OrdinalIgnoreCase))
-                If i Is Nothing Then Throw New Exception("Index " & CStr(Key) & " nicht gefunden.")
-                Return i
-            End If
-            Return Liste(CInt(Key))
-        End Get
-    End Property
-    Public ReadOnly Property Count As Integer
-        Get
-            Return Liste.Count
-        End Get
-    End Property
-    Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
-        Return Liste.GetEnumerator()
-    End Function
 End Class
 
 Public Class AutoIndex
