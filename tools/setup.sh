@@ -66,3 +66,11 @@ sleep 2
 # Mail: an SMTP sink on localhost:2525 that keeps each mail in the maildir /tmp/ObveZoMails.
 pkill -f "aiosmtpd -n -l 127.0.0.1:2525" || true
 (nohup /usr/bin/python3 -m aiosmtpd -n -l 127.0.0.1:2525 -c aiosmtpd.handlers.Mailbox /tmp/ObveZoMails >/tmp/smtp.log 2>&1 &)
+
+# The vendor's web site (version number, change log, remote support download): the program's
+# addresses name www.vendor.example; the hosts file points it at this machine, where Python's
+# static file server serves /srv/vendor.
+grep -q 'www.vendor.example' /etc/hosts || echo '127.0.0.1 www.vendor.example' >> /etc/hosts
+mkdir -p /srv/vendor
+pkill -f "http.server 80 --bind 127.0.0.1" || true
+(nohup /usr/bin/python3 -m http.server 80 --bind 127.0.0.1 --directory /srv/vendor >/tmp/vendor.log 2>&1 &)

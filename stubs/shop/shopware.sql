@@ -1,6 +1,6 @@
 -- Stand-in for the Shopware 5 shop database (MariaDB): the tables and columns that ObveZo uses,
 -- with the few rows it expects (shop, root categories, customer group, taxes, states, country).
--- Plugin tables (bundles, live shopping, price groups, PayPal) and scswflex are left out: the
+-- Plugin tables (bundles, live shopping, PayPal) and scswflex are left out: the
 -- program checks for them or creates scswflex itself.
 SET NAMES utf8;
 SET foreign_key_checks = 0;
@@ -146,7 +146,11 @@ CREATE TABLE s_user (id int AUTO_INCREMENT PRIMARY KEY, password varchar(255) NO
   failedlogins int NOT NULL DEFAULT 0, lockeduntil datetime NULL, default_billing_address_id int NULL, default_shipping_address_id int NULL,
   title varchar(100) NULL, salutation varchar(30) NULL, firstname varchar(255) NULL, lastname varchar(255) NULL, birthday date NULL,
   customernumber varchar(30) NULL);
-CREATE TABLE s_user_attributes (id int AUTO_INCREMENT PRIMARY KEY, userID int NULL, UNIQUE KEY userID (userID));
+CREATE TABLE s_user_attributes (id int AUTO_INCREMENT PRIMARY KEY, userID int NULL, swag_pricegroup int NULL, UNIQUE KEY userID (userID));
+-- Customer-specific prices (price group plugin); scsw_ltzaend is the program's own column.
+CREATE TABLE s_plugin_pricegroups (id int AUTO_INCREMENT PRIMARY KEY, name varchar(255) NOT NULL, gross int NOT NULL DEFAULT 0, active int NOT NULL DEFAULT 0);
+CREATE TABLE s_plugin_pricegroups_prices (id int AUTO_INCREMENT PRIMARY KEY, pricegroup int NOT NULL, `from` int NOT NULL, `to` varchar(30) NOT NULL,
+  articleID int NOT NULL, articledetailsID int NOT NULL, price double NOT NULL DEFAULT 0, scsw_ltzaend datetime NULL);
 CREATE TABLE s_user_addresses (id int AUTO_INCREMENT PRIMARY KEY, user_id int NOT NULL, company varchar(255) NULL, department varchar(35) NULL,
   salutation varchar(30) NOT NULL DEFAULT '', title varchar(100) NULL, firstname varchar(255) NOT NULL DEFAULT '', lastname varchar(255) NOT NULL DEFAULT '',
   street varchar(255) NULL, zipcode varchar(50) NOT NULL DEFAULT '', city varchar(70) NOT NULL DEFAULT '', phone varchar(40) NULL,

@@ -277,4 +277,65 @@ Public Class HauptmenueTests
         Assert.Contains("info@vendor.example", Mail())
         Assert.Contains("Anmeldung: Demo,admin", Mail())
     End Sub
+
+    ''' <summary>Clicks a menu item whose window is modal: the click is posted, so the test goes on while the dialog runs.</summary>
+    Private Shared Sub KlickenModal(Punkt As Func(Of FrmHauptForm, ToolStripItem))
+        Ausfuehren(Sub() Forms.FrmHauptForm.BeginInvoke(New MethodInvoker(Sub() Punkt(Forms.FrmHauptForm).PerformClick())))
+    End Sub
+
+    ''' <summary>The open window of that type, if any; called on the UI thread (in Ausfuehren or Warten).</summary>
+    Private Shared Function Offen(Of F As Form)() As F
+        Return System.Windows.Forms.Application.OpenForms.OfType(Of F).FirstOrDefault()
+    End Function
+
+    ''' <summary>The vendor's site is served from /srv/vendor (tools/setup.sh); the test puts the files there.</summary>
+    Private Shared Sub Herstellerdatei(Pfad As String, Inhalt As String)
+        Dim Datei = Path.Combine("/srv/vendor/Dateien", Pfad)
+        Directory.CreateDirectory(Path.GetDirectoryName(Datei))
+        File.WriteAllText(Datei, Inhalt)
+    End Sub
+
+    <Fact>
+    Public Sub Neue_Version_und_Neuerungen_kommen_von_der_Herstellerseite()
+        Programm.Starten()
+        Dim Neu = "Neu in 5031: " & Guid.NewGuid.ToString("N")
+        Herstellerdatei("V5/ObveZo/ObveZoChange.txt", Neu)
+        For Each Fall In {"5031|Eine neue Version ist verfügbar: 5031", "5027|Sie verwenden die aktuelle Version (5027)"}
+            Herstellerdatei("V5/ObveZo/ObveZoVersion.php", Fall.Split("|"c)(0))
+            KlickenModal(Function(h) h.ToolStripMenuItemAufNeueVersionPrüfen)
+            Assert.True(Warten(Function() If(Offen(Of FrmCheckforUpdates)()?.lblStatus.Text, "").Contains(Fall.Split("|"c)(1)), 20), Ausfuehren(Function() Offen(Of FrmCheckforUpdates)()?.lblStatus.Text))
+            If Fall.StartsWith("5031") Then
+                Ausfuehren(Sub() Offen(Of FrmCheckforUpdates)().BeginInvoke(New MethodInvoker(Sub() Offen(Of FrmCheckforUpdates)().cmdChangelog.PerformClick())))
+                Assert.True(Warten(Function() If(Offen(Of FrmChangelog)()?.txtChangelog.Text, "") = Neu, 20))
+                Ausfuehren(Sub() Offen(Of FrmChangelog)().Close())
+            End If
+            Ausfuehren(Sub() Offen(Of FrmCheckforUpdates)().Close())
+            Assert.True(Warten(Function() Offen(Of FrmCheckforUpdates)() Is Nothing))
+        Next
+        ' The menu's own change log item reads the same file.
+        KlickenModal(Function(h) h.ToolStripMenuItemChangeLogNeuerungenAnsehen)
+        Assert.True(Warten(Function() If(Offen(Of FrmChangelog)()?.txtChangelog.Text, "") = Neu, 20))
+        Ausfuehren(Sub() Offen(Of FrmChangelog)().Close())
+    End Sub
+
+    <Fact>
+    Public Sub Fernwartung_wird_von_der_Herstellerseite_geladen()
+        Programm.Starten()
+        Dim Inhalt = "Fernwartung " & Guid.NewGuid.ToString("N"), Ziel = Path.Combine(Path.GetTempPath(), "Fernwartung.exe")
+        Herstellerdatei("Fernwartung/Fernwartung.exe", Inhalt)
+        File.Delete(Ziel)
+        Klicken(Function(h) h.ToolStripMenuItemFernwartungStarten)
+        ' The download is started as it is; this file is no program, so starting it fails and the window says so.
+        Assert.True(Warten(Function() Forms.FrmDownload.lblStatus.Text.StartsWith("Die Datei kann nicht gestartet werden"), 20), Ausfuehren(Function() Forms.FrmDownload.lblStatus.Text))
+        Assert.Equal(Inhalt, File.ReadAllText(Ziel))
+        Ausfuehren(Sub() Forms.FrmDownload.cmdAbbruch.PerformClick())
+    End Sub
+
+    <Fact>
+    Public Sub Hilfedatei_fehlt_und_das_wird_gemeldet()
+        Programm.Starten()
+        Dim Vorher = Meldungen.Count
+        Klicken(Function(h) h.ToolStripMenuItemHilfedateiAufrufen)
+        Assert.True(Warten(Function() Meldungen.Count > Vorher, 10))
+    End Sub
 End Class
