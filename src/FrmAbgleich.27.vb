@@ -300,6 +300,9 @@ nextArtikel:
         End If
 
         FBSetProgrammParameter("SYNCZEIT_ARTIK_LTZERFOLG", mdlFBDatenbank.FBProgramParameterType.DATE, ltzabgleichNeu, "APPPARAMETER", Nothing)
+        SyncLock FBHashProgrammParameter.SyncRoot
+            FBHashProgrammParameter.Remove("SYNCZEIT_ARTIK_LTZERFOLG")
+        End SyncLock
         If BW.CancellationPending Then
             e.Cancel = True
             Exit Sub
