@@ -319,16 +319,17 @@ Public Class HauptmenueTests
     End Sub
 
     <Fact>
-    Public Sub Fernwartung_wird_von_der_Herstellerseite_geladen()
+    Public Sub Fernwartung_wird_von_der_Herstellerseite_geladen_und_gestartet()
         Programm.Starten()
-        Dim Inhalt = "Fernwartung " & Guid.NewGuid.ToString("N"), Ziel = Path.Combine(Path.GetTempPath(), "Fernwartung.exe")
-        Herstellerdatei("Fernwartung/Fernwartung.exe", Inhalt)
+        ' Any program stands in for the remote support tool: Mono's assembly linker, which only prints its usage.
+        Dim Werkzeug = "/usr/lib/mono/4.5/al.exe", Ziel = Path.Combine(Path.GetTempPath(), "Fernwartung.exe")
+        Herstellerdatei("Fernwartung/Fernwartung.exe", "")
+        File.Copy(Werkzeug, "/srv/vendor/Dateien/Fernwartung/Fernwartung.exe", True)
         File.Delete(Ziel)
         Klicken(Function(h) h.ToolStripMenuItemFernwartungStarten)
-        ' The download is started as it is; this file is no program, so starting it fails and the window says so.
-        Assert.True(Warten(Function() Forms.FrmDownload.lblStatus.Text.StartsWith("Die Datei kann nicht gestartet werden"), 20), Ausfuehren(Function() Forms.FrmDownload.lblStatus.Text))
-        Assert.Equal(Inhalt, File.ReadAllText(Ziel))
-        Ausfuehren(Sub() Forms.FrmDownload.cmdAbbruch.PerformClick())
+        ' Once the download has started without an error, the window closes itself.
+        Assert.True(Warten(Function() Not Forms.FrmDownload.Visible, 20), Ausfuehren(Function() Forms.FrmDownload.lblStatus.Text))
+        Assert.Equal(File.ReadAllBytes(Werkzeug), File.ReadAllBytes(Ziel))
     End Sub
 
     <Fact>
