@@ -114,7 +114,7 @@ Public Class AutoApplication
         Dim t = Db.Tabelle("Benutzer")
         If Not t.Rows.Cast(Of DataRow).Any(Function(r) String.Equals(r("Nr").ToString, Benutzer, StringComparison.OrdinalIgnoreCase) AndAlso r("Kennwort").ToString = If(Passwort, "")) Then
             Db = Nothing
-            Throw New Exception("Anmeldung fehlgeschlagen: Benutzer oder Kennwort falsch.")
+            Throw New Exception("Benutzer oder Kennwort falsch.")
         End If
         _Mandant = Mandant : _Benutzer = Benutzer
         Return True

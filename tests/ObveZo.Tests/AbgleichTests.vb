@@ -120,7 +120,7 @@ Public Class AbgleichTests
         Assert.Equal("Kat " & ArtNr, Shop("select c.description from s_articles_categories ac join s_categories c on c.id=ac.categoryID where ac.articleID=@p0", Artikel))
         Assert.Equal(ArtNr, Shop("select m.name from s_articles_img i join s_media m on m.id=i.media_id where i.articleID=@p0", Artikel))
         ' The image waits in the FTP queue until the queue's timer uploads it.
-        Assert.True(Warten(Function() IO.Directory.GetFiles("/srv/shopftp/media", ArtNr & ".png", IO.SearchOption.AllDirectories).Length = 1, 30), "Das Bild kommt nicht per FTP an.")
+        Assert.True(Warten(Function() IO.Directory.Exists("/srv/shopftp/media") AndAlso IO.Directory.GetFiles("/srv/shopftp/media", ArtNr & ".png", IO.SearchOption.AllDirectories).Length = 1, 30), "Das Bild kommt nicht per FTP an.")
 
         Ausfuehren(Sub()
                        Dim ds = BPapp.DataSetInfos.Item("Artikel").CreateDataSet()
