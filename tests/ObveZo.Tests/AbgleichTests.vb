@@ -24,7 +24,7 @@ Public Class AbgleichTests
                                              "BestellungBedingungBestellstatus=BSTSTAT0", "BestellungBedingungZahlstatus=ZAHLSTAT17", "BPAdrNR_Neu_ab=70000",
                                              "Uhrzeit_Bestellstatus_von=0", "Uhrzeit_Bestellstatus_bis=24",
                                              "Versandstatus_uebermitteln=True", "VersandVorgangartArchiv=3", "Uhrzeit_Versand_von=0", "Uhrzeit_Versand_bis=24",
-                                             "Uhrzeit_Bezahlstatus_von=0", "Uhrzeit_Bezahlstatus_bis=24", "NOSYNCBEZAHLSTATUS=False"}
+                                             "Uhrzeit_Bezahlstatus_von=0", "Uhrzeit_Bezahlstatus_bis=24", "NOSYNCBEZAHLSTATUS=False", "INTERVALLDBSYNCTAGE=0"}
                                   FBSetProgrammParameter(p.Split("="c)(0), FBProgramParameterType.STRING, p.Split("="c)(1))
                               Next
                               Check_SCSWFlex_Table()
