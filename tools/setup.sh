@@ -40,7 +40,22 @@ fi
 # web root that the media go to.
 id shopftp >/dev/null 2>&1 || useradd -m -d /srv/shopftp shopftp
 echo 'shopftp:shopftp' | chpasswd
-mkdir -p /srv/shopftp && chown shopftp /srv/shopftp
+# The web root holds what a Shopware 5 root holds that the program looks for: config.php, the media
+# folders of the uploads, engine/connectors/ (for its PHP scripts), the frontend controllers' folder and
+# frontend.xml (where it registers its two controllers), and the cache.
+mkdir -p /srv/shopftp/{media/image,media/pdf,engine/connectors,engine/Shopware/Controllers/Frontend,var/cache} /srv/shopftp/engine/Shopware/Components/DependencyInjection/Controllers
+[ -f /srv/shopftp/config.php ] || echo "<?php return ['db' => ['host' => '127.0.0.1', 'port' => '3306', 'username' => 'shop', 'password' => 'shop', 'dbname' => 'shopware']];" > /srv/shopftp/config.php
+[ -f /srv/shopftp/engine/Shopware/Components/DependencyInjection/Controllers/frontend.xml ] || cat > /srv/shopftp/engine/Shopware/Components/DependencyInjection/Controllers/frontend.xml <<'XML'
+<?xml version="1.0" ?>
+<container xmlns="http://symfony.com/schema/dic/services" xmlns:xsi="http://www.w3.org/2001/XMLSchema-instance" xsi:schemaLocation="http://symfony.com/schema/dic/services http://symfony.com/schema/dic/services/services-1.0.xsd">
+    <services>
+        <service id="shopware_controllers_frontend_index" class="Shopware_Controllers_Frontend_Index">
+            <tag name="shopware.controller" module="frontend" controller="index"/>
+        </service>
+    </services>
+</container>
+XML
+chown -R shopftp /srv/shopftp
 cat > /etc/vsftpd-obvezo.conf <<'CONF'
 listen=YES
 listen_address=127.0.0.1
@@ -57,10 +72,10 @@ CONF
 mkdir -p /var/run/vsftpd/empty
 pgrep -f vsftpd-obvezo.conf >/dev/null || (vsftpd /etc/vsftpd-obvezo.conf >/dev/null 2>&1 &)
 
-# The shop's REST API stand-in on localhost:8089, writing to the shop's database.
+# The shop's REST API stand-in on localhost:8089, writing to the shop's database and web root.
 dotnet build -nologo -v q stubs/ShopwareApi/ShopwareApi.vbproj
 pkill -f ShopwareApi.exe || true
-(nohup mono stubs/ShopwareApi/bin/Debug/net48/ShopwareApi.exe 8089 "server=127.0.0.1;port=3306;uid=shop;pwd=shop;database=shopware" standin-api-key >/tmp/shopwareapi.log 2>&1 &)
+(nohup mono stubs/ShopwareApi/bin/Debug/net48/ShopwareApi.exe 8089 "server=127.0.0.1;port=3306;uid=shop;pwd=shop;database=shopware" standin-api-key /srv/shopftp >/tmp/shopwareapi.log 2>&1 &)
 sleep 2
 
 # Mail: an SMTP sink on localhost:2525 that keeps each mail in the maildir /tmp/ObveZoMails.
