@@ -91,6 +91,7 @@ Partial Public Class FrmAbgleich
             Dim FxLinks As String = FBGetOneStringValue("Select Feldzuweisung from Feldzuweisungen where Feldname='artiklinks';", "", Nothing)
             Dim FxEigenschaften As String = FBGetOneStringValue("Select Feldzuweisung from Feldzuweisungen where Feldname='artikeigenschaftuebernehmen';", "", Nothing)
             Dim FxDokument As String = FBGetOneStringValue("Select Feldzuweisung from Feldzuweisungen where Feldname='artikdokumentuebernehmen';", "", Nothing)
+            BGWUP_Artikel_BundlesVorbereiten()
 
             '####################################################################################################################
             ' TEIL 2 - Artikel -> Shopware
@@ -103,6 +104,7 @@ Partial Public Class FrmAbgleich
                     Protokoll.WriteErrorEntry("Der Artikel: " & ArtNr & " kann im büro+ nicht gefunden werden.")
                     GoTo nextArtikel
                 End If
+                If BGWUP_Artikel_IstBundle(ArtNr) Then GoTo nextArtikel
                 Protokoll.WriteEntryProcedure("-----  Artikel: " & ArtNr, 10)
                 LL_GetVariables_From_BP("ARTIKEL", "ARTIKEL", True, LLFELDER, False, SCSWFlexLizenz.ModulGeschwindigkeit)
                 LtzAend = DateNOTDBNull(BPArtikel.Fields("LtzAend").Value, ltzabgleichNeu)
@@ -293,6 +295,7 @@ nextArtikel:
                 BW.ReportProgress(CInt(AktZähler * 100 / Artikelliste.Count), BGWProgress)
                 If Not ShopCacheBleibtLeer AndAlso AktZähler Mod 20 = 0 Then mdlSCSWFlex.Shopcache_leeren(True)
             Next
+            BGWUP_Artikel_Bundles(SWDetails, selFeldinSWID)
 
             'Verweise auf andere Artikel erst auflösen, wenn alle Artikel im Shop sind
             If Not NoSyncCrossSelling Then Sarticles_similar_Artikelzuweisung()

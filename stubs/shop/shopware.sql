@@ -1,6 +1,6 @@
 -- Stand-in for the Shopware 5 shop database (MariaDB): the tables and columns that ObveZo uses,
 -- with the few rows it expects (shop, root categories, customer group, taxes, states, country).
--- Plugin tables (bundles, live shopping, PayPal) and scswflex are left out: the
+-- Plugin tables (live shopping, PayPal) and scswflex are left out: the
 -- program checks for them or creates scswflex itself.
 SET NAMES utf8;
 SET foreign_key_checks = 0;
@@ -151,6 +151,14 @@ CREATE TABLE s_user_attributes (id int AUTO_INCREMENT PRIMARY KEY, userID int NU
 CREATE TABLE s_plugin_pricegroups (id int AUTO_INCREMENT PRIMARY KEY, name varchar(255) NOT NULL, gross int NOT NULL DEFAULT 0, active int NOT NULL DEFAULT 0);
 CREATE TABLE s_plugin_pricegroups_prices (id int AUTO_INCREMENT PRIMARY KEY, pricegroup int NOT NULL, `from` int NOT NULL, `to` varchar(30) NOT NULL,
   articleID int NOT NULL, articledetailsID int NOT NULL, price double NOT NULL DEFAULT 0, scsw_ltzaend datetime NULL);
+-- Bundles (bundle plugin): the bundle at its main article, its further articles, its price per customer group and the
+-- main article's detail it is limited to.
+CREATE TABLE s_articles_bundles (id int AUTO_INCREMENT PRIMARY KEY, articleID int NOT NULL, name varchar(255) NOT NULL, active int NOT NULL DEFAULT 0,
+  rab_type varchar(255) NOT NULL, ordernumber varchar(255) NOT NULL, datum datetime NOT NULL, bundle_type int NOT NULL DEFAULT 1);
+CREATE TABLE s_articles_bundles_articles (id int AUTO_INCREMENT PRIMARY KEY, bundle_id int NOT NULL, article_detail_id int NOT NULL,
+  quantity int NOT NULL DEFAULT 1, position int NULL);
+CREATE TABLE s_articles_bundles_prices (id int AUTO_INCREMENT PRIMARY KEY, bundle_id int NOT NULL, customer_group_id int NOT NULL, price double NOT NULL DEFAULT 0);
+CREATE TABLE s_articles_bundles_stint (id int AUTO_INCREMENT PRIMARY KEY, bundle_id int NOT NULL, article_detail_id int NOT NULL);
 CREATE TABLE s_user_addresses (id int AUTO_INCREMENT PRIMARY KEY, user_id int NOT NULL, company varchar(255) NULL, department varchar(35) NULL,
   salutation varchar(30) NOT NULL DEFAULT '', title varchar(100) NULL, firstname varchar(255) NOT NULL DEFAULT '', lastname varchar(255) NOT NULL DEFAULT '',
   street varchar(255) NULL, zipcode varchar(50) NOT NULL DEFAULT '', city varchar(70) NOT NULL DEFAULT '', phone varchar(40) NULL,
