@@ -119,6 +119,7 @@ Partial Public Class FrmAbgleich
                     Medien(Dr("name").ToString) = New MediaUploadStruct With {.MediaID = LongNotDBNull(Dr("id"), 0), .BildBreite = IntegerNotDBNull(Dr("width"), 0), .BildHöhe = IntegerNotDBNull(Dr("height"), 0), .Extension = Dr("extension").ToString}
                 Next
             End If
+            BGWUP_Artikel_BundlesVorbereiten()
 
             '####################################################################################################################
             ' TEIL 2 - Artikel -> Shopware
@@ -132,6 +133,7 @@ Partial Public Class FrmAbgleich
                     Protokoll.WriteErrorEntry("Der Artikel: " & ArtNr & " kann im büro+ nicht gefunden werden.")
                     GoTo nextArtikel
                 End If
+                If BGWUP_Artikel_IstBundle(ArtNr) Then GoTo nextArtikel
                 Protokoll.WriteEntryProcedure("-----  Artikel: " & ArtNr, 10)
                 LL_GetVariables_From_BP("ARTIKEL", "ARTIKEL", True, LLFELDER, False, SCSWFlexLizenz.ModulGeschwindigkeit)
                 BGWUP_Artikel_Variablen(ArtNr, Not NoLagerFeldzuweisung)
@@ -333,6 +335,7 @@ nextArtikel:
                 BW.ReportProgress(CInt(AktZähler * 100 / Artikelliste.Count), BGWProgress)
                 If Not ShopCacheBleibtLeer AndAlso AktZähler Mod 20 = 0 Then mdlSCSWFlex.Shopcache_leeren(True)
             Next
+            BGWUP_Artikel_Bundles(SWDetails, selFeldinSWID)
 
             'Verweise auf andere Artikel erst auflösen, wenn alle Artikel im Shop sind
             If Not NoSyncCrossSelling Then Sarticles_similar_Artikelzuweisung()
