@@ -105,6 +105,7 @@ Partial Public Class FrmAbgleich
                 End If
                 Protokoll.WriteEntryProcedure("-----  Artikel: " & ArtNr, 10)
                 LL_GetVariables_From_BP("ARTIKEL", "ARTIKEL", True, LLFELDER, False, SCSWFlexLizenz.ModulGeschwindigkeit)
+                BGWUP_Artikel_Auspraegungen()
                 LtzAend = DateNOTDBNull(BPArtikel.Fields("LtzAend").Value, ltzabgleichNeu)
                 SWADID = LongNotDBNull(BPArtikel.Fields(selFeldinSWID).Value, 0)
                 neu = Not SWDetails.ContainsKey(SWADID)
@@ -124,10 +125,11 @@ Partial Public Class FrmAbgleich
                 Next
                 If Not htArtikel.ContainsKey("changetime") Then htArtikel("changetime") = LtzAend
                 htDetails("ordernumber") = ArtNr
+                If BGWUP_Artikel_Variante(htSCSW, htDetails, ArtNr, SWAID) Then GoTo nextArtikel
 
                 If neu Then
                     If Not htArtikel.ContainsKey("datum") Then htArtikel("datum") = Now.Date
-                    SWAID = MySQL_UpdateOrInsert_Hash(MySQLUorI_ENUM.INSERT, "s_articles", htArtikel, "")
+                    If SWAID = 0 Then SWAID = MySQL_UpdateOrInsert_Hash(MySQLUorI_ENUM.INSERT, "s_articles", htArtikel, "")
                     If SWAID <= 0 Then GoTo Fehler
                     htDetails("articleID") = SWAID
                     If Not htDetails.ContainsKey("kind") Then htDetails("kind") = 1
@@ -147,6 +149,7 @@ Partial Public Class FrmAbgleich
                     If MySQL_UpdateOrInsert_Hash(MySQLUorI_ENUM.UPDATE, "s_articles", htArtikel, " where id=" & SWAID.ToString & ";") <> -1 Then GoTo Fehler
                     If MySQL_UpdateOrInsert_Hash(MySQLUorI_ENUM.UPDATE, "s_articles_details", htDetails, " where id=" & SWADID.ToString & ";") <> -1 Then GoTo Fehler
                 End If
+                BGWUP_Artikel_Konfigurator(htSCSW, SWAID, SWADID, subShopIDs)
 
                 BGWUP_Artikel_MySQL("Insert into s_articles_attributes (articleID,articledetailsID) select @P0,@P1 from dual where not exists (select id from s_articles_attributes where articledetailsID=@P1);", SWAID, SWADID)
                 If htAttribute.Count > 0 Then MySQL_UpdateOrInsert_Hash(MySQLUorI_ENUM.UPDATE, "s_articles_attributes", htAttribute, " where articledetailsID=" & SWADID.ToString & ";")
@@ -317,6 +320,7 @@ nextArtikel:
         For Each Dr As DataRow In FBDataset.Tables("Feldzuweisungen_sarticles").Rows
             If Not String.Equals(Dr("Zieltabelle").ToString, Zieltabelle, StringComparison.OrdinalIgnoreCase) Then Continue For
             If Subshop >= 0 AndAlso LongNotDBNull(Dr("SUBSHOP"), -1) <> Subshop Then Continue For
+            If Subshop >= 0 AndAlso Dr("Feldname").ToString.ToUpper.StartsWith("SCSW_VAR") Then Continue For ' the configurator's (BGWUP_Artikel_Konfigurator)
             If Dr("FELDNOUPDATE").ToString.ToUpper = "TRUE" And Not Neu Then Continue For
             FX.Fehler_erhalten = False
             FX.FeldTyp = Dr("FELDTYP").ToString.ToUpper

@@ -19,12 +19,14 @@ Public Class FrmAssistent
 
         Dim Kontext As String
 
-        ' All optional controls are made visible again, and each step hides the ones it does not
-        ' use.
+        ' All optional controls are made visible and usable again, and each step hides or disables
+        ' the ones it does not use.
         lblComboSelFeld.Visible = True
         ComboSelFeld.Visible = True
         nudAnzahl.Visible = True
         lblAnzahl.Visible = True
+        radButton2.Enabled = True
+        radButton3.Enabled = True
 
         ' Step totals shown in the headlines, e.g. "Schritt 3/7".
         Artikel_Maxschritte = 7
@@ -375,7 +377,7 @@ Public Class FrmAssistent
         ComboSelFeld.Visible = False
 
         lblAnzahl.Top = radButton4.Top
-        nudAnzahl.Top = lblComboSelFeld.Top
+        nudAnzahl.Top = lblAnzahl.Top + 20
 
         nudAnzahl.Visible = True
         lblAnzahl.Visible = True

@@ -26,6 +26,7 @@ Partial Class FrmEinstSyncArtikUpload
         Me.lblPossibleValues = New Label()
         Me.cmdLoadDefaultLayout = New PureComponents.EntrySet.Controls.CommandButton()
         Me.cmdFeldListeAktualisieren = New PureComponents.EntrySet.Controls.Button()
+        Me.cmdAssistent = New PureComponents.EntrySet.Controls.Button()
         Me.lblFeldbeschreibung = New Label()
         Me.lblZielTabelle = New Label()
         Me.lblFeldTyp = New Label()
@@ -56,6 +57,7 @@ Partial Class FrmEinstSyncArtikUpload
         Me.PanelOben.Controls.Add(Me.lblPossibleValues)
         Me.PanelOben.Controls.Add(Me.cmdLoadDefaultLayout)
         Me.PanelOben.Controls.Add(Me.cmdFeldListeAktualisieren)
+        Me.PanelOben.Controls.Add(Me.cmdAssistent)
         Me.PanelOben.Controls.Add(Me.lblFeldbeschreibung)
         Me.PanelOben.Controls.Add(Me.lblZielTabelle)
         Me.PanelOben.Controls.Add(Me.lblFeldTyp)
@@ -88,6 +90,11 @@ Partial Class FrmEinstSyncArtikUpload
         Me.cmdFeldListeAktualisieren.Location = New Point(15, 8)
         Me.cmdFeldListeAktualisieren.Name = "cmdFeldListeAktualisieren"
         Me.cmdFeldListeAktualisieren.Size = New Size(23, 23)
+        Me.cmdAssistent.Anchor = AnchorStyles.Top Or AnchorStyles.Right
+        Me.cmdAssistent.Image = My.Resources.Resources.Wizard
+        Me.cmdAssistent.Location = New Point(612, 8)
+        Me.cmdAssistent.Name = "cmdAssistent"
+        Me.cmdAssistent.Size = New Size(38, 23)
         Me.lblFeldbeschreibung.Location = New Point(469, 8)
         Me.lblFeldbeschreibung.Name = "lblFeldbeschreibung"
         Me.lblFeldbeschreibung.Size = New Size(91, 13)
@@ -236,6 +243,7 @@ Partial Class FrmEinstSyncArtikUpload
     Friend WithEvents cmdVorgabeClose As PureComponents.EntrySet.Controls.Button
     Friend WithEvents lblFeldbeschreibung As Label
     Friend WithEvents cmdFeldListeAktualisieren As PureComponents.EntrySet.Controls.Button
+    Friend WithEvents cmdAssistent As PureComponents.EntrySet.Controls.Button
     Friend WithEvents cmdLoadDefaultLayout As PureComponents.EntrySet.Controls.CommandButton
     Friend WithEvents chkGesperrt As PureComponents.EntrySet.Controls.CheckBox
     Friend WithEvents lblPossibleValues As Label

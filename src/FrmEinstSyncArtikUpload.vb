@@ -162,6 +162,22 @@ Public Class FrmEinstSyncArtikUpload
         End If
     End Sub
 
+    ''' <summary>
+    ''' The wizard's article steps ARTIKEL_3 to ARTIKEL_9 ("Schritt 1/7" to "7/7"), one after the
+    ''' other as the order page shows its two; Abbruch ends them. The shown row is saved first and
+    ''' not again afterwards, so the grid then shows what the steps wrote.
+    ''' </summary>
+    Private Sub CmdAssistent_Click(sender As Object, e As EventArgs) Handles cmdAssistent.Click
+        FeldzuweisungSpeichern()
+        lblID.Text = ""
+        For Schritt As Integer = 3 To 9
+            Assistentformular = "ARTIKEL_" & Schritt.ToString
+            If FrmAssistent.ShowDialog() = DialogResult.Abort Then Exit For
+        Next
+        DGVFuellen()
+        If Formular_DGVShowFirstRow(HashSpaltenindex) Then Feldzuweisung_Textchange()
+    End Sub
+
     Private Sub CmdLL_FX_Click(sender As Object, e As EventArgs) Handles cmdLL_FX.Click
         Formular_LL_FX_Click(Me, "")
     End Sub

@@ -3170,10 +3170,10 @@ Module mdlSync
 
         sql = "Select Feldzuweisung from Feldzuweisungen where feldzuweisungen.feldname='SCSW_VARVARIANTE" & VariantNr.ToString & "' and feldzuweisungen.subshop=" & Subshopid.ToString & ";"
 
-        ' Here only an empty assignment returns early. The FEHLER fallback text is not filtered,
-        ' unlike at 2731.
+        ' An empty assignment, and the FEHLER fallback when this subshop has none, return "" as in
+        ' HashGetSWArticleConfiguratorgroupTranslation.
         LLBefehl = FBGetOneStringValue(sql, "FEHLERFEHLERFEHLER", Nothing)
-        If LLBefehl.Trim.Length = 0 Then
+        If LLBefehl.Trim.Length = 0 OrElse LLBefehl.ToUpper.StartsWith("FEHLER") Then
             Return ""
         End If
         Dim Antwort As String

@@ -113,9 +113,9 @@ CREATE TABLE s_articles_downloads (id int AUTO_INCREMENT PRIMARY KEY, articleID 
 CREATE TABLE s_articles_img (id int AUTO_INCREMENT PRIMARY KEY, articleID int NULL, img varchar(100) NULL, main int NOT NULL DEFAULT 2,
   description varchar(255) NOT NULL DEFAULT '', position int NOT NULL DEFAULT 0, width int NOT NULL DEFAULT 0, height int NOT NULL DEFAULT 0,
   relations text NULL, extension varchar(255) NOT NULL DEFAULT '', parent_id int NULL, article_detail_id int NULL, media_id int NULL);
-CREATE TABLE s_article_configurator_groups (id int AUTO_INCREMENT PRIMARY KEY, name varchar(255) NOT NULL, description text NULL, position int NOT NULL DEFAULT 0);
-CREATE TABLE s_article_configurator_options (id int AUTO_INCREMENT PRIMARY KEY, group_id int NULL, name varchar(255) NOT NULL, position int NULL, media_id int NULL);
-CREATE TABLE s_article_configurator_sets (id int AUTO_INCREMENT PRIMARY KEY, name varchar(255) NOT NULL, public tinyint(1) NOT NULL DEFAULT 0, type int NULL);
+CREATE TABLE s_article_configurator_groups (id int AUTO_INCREMENT PRIMARY KEY, name varchar(255) NOT NULL, description text NULL, position int NOT NULL DEFAULT 0, UNIQUE KEY name (name));
+CREATE TABLE s_article_configurator_options (id int AUTO_INCREMENT PRIMARY KEY, group_id int NULL, name varchar(255) NOT NULL, position int NULL, media_id int NULL, UNIQUE KEY group_id (group_id, name));
+CREATE TABLE s_article_configurator_sets (id int AUTO_INCREMENT PRIMARY KEY, name varchar(255) NOT NULL, public tinyint(1) NOT NULL DEFAULT 0, type int NULL, UNIQUE KEY name (name));
 CREATE TABLE s_article_configurator_set_group_relations (set_id int NOT NULL, group_id int NOT NULL, PRIMARY KEY (set_id, group_id));
 CREATE TABLE s_article_configurator_set_option_relations (set_id int NOT NULL, option_id int NOT NULL, PRIMARY KEY (set_id, option_id));
 CREATE TABLE s_article_configurator_option_relations (id int AUTO_INCREMENT PRIMARY KEY, article_id int NOT NULL, option_id int NOT NULL,
