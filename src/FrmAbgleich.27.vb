@@ -157,10 +157,11 @@ Partial Public Class FrmAbgleich
                 Next
                 If Not htArtikel.ContainsKey("changetime") Then htArtikel("changetime") = LtzAend
                 htDetails("ordernumber") = ArtNr
+                If BGWUP_Artikel_Variante(htSCSW, htDetails, ArtNr, SWAID) Then GoTo nextArtikel
 
                 If neu Then
                     If Not htArtikel.ContainsKey("datum") Then htArtikel("datum") = Now.Date
-                    SWAID = MySQL_UpdateOrInsert_Hash(MySQLUorI_ENUM.INSERT, "s_articles", htArtikel, "")
+                    If SWAID = 0 Then SWAID = MySQL_UpdateOrInsert_Hash(MySQLUorI_ENUM.INSERT, "s_articles", htArtikel, "")
                     If SWAID <= 0 Then GoTo Fehler
                     htDetails("articleID") = SWAID
                     If Not htDetails.ContainsKey("kind") Then htDetails("kind") = 1
@@ -168,7 +169,9 @@ Partial Public Class FrmAbgleich
                     If SWADID <= 0 Then GoTo Fehler
                     BGWUP_Artikel_MySQL("Update s_articles set main_detail_id=@P0 where id=@P1;", SWADID, SWAID)
                     SWDetails(SWADID) = SWAID
-                    BGWUP_Artikel_MySQL("Insert into scswflex (swtable,screference,swaid,swadid,scltzaend) values ('s_articles',@P0,@P1,@P2,@P3),('s_articles_details',@P0,@P1,@P2,@P3);", ArtNr, SWAID, SWADID, htArtikel("changetime"))
+                    ' Link rows as the maintenance rebuild writes them: variants get the detail row only.
+                    BGWUP_Artikel_MySQL("Insert into scswflex (swtable,screference,swaid,swadid,scltzaend) values ('s_articles_details',@P0,@P1,@P2,@P3);", ArtNr, SWAID, SWADID, htArtikel("changetime"))
+                    If BGWUP_Artikel_HauptNr = "" Then BGWUP_Artikel_MySQL("Insert into scswflex (swtable,screference,swaid,swadid,scltzaend) values ('s_articles',@P0,@P1,@P2,@P3);", ArtNr, SWAID, SWADID, htArtikel("changetime"))
 
                     BPArtikel_Edit()
                     BPArtikel.AutoSetSatzDatum = False
@@ -182,6 +185,7 @@ Partial Public Class FrmAbgleich
                     If MySQL_UpdateOrInsert_Hash(MySQLUorI_ENUM.UPDATE, "s_articles_details", htDetails, " where id=" & SWADID.ToString & ";") <> -1 Then GoTo Fehler
                 End If
                 BGWUP_Artikel_FB("update or insert into SYNC_S_ARTICLES (SWADID,ORDERNUMBER,LTZAEND,CHANGE) values (@P0,@P1,@P2,'0') matching (SWADID);", SWADID, ArtNr, LtzAend)
+                If Not Ohne.Contains("Variants") Then BGWUP_Artikel_Konfigurator(htSCSW, SWAID, SWADID, subShopIDs)
 
                 BGWUP_Artikel_MySQL("Insert into s_articles_attributes (articleID,articledetailsID) select @P0,@P1 from dual where not exists (select id from s_articles_attributes where articledetailsID=@P1);", SWAID, SWADID)
                 If htAttribute.Count > 0 AndAlso Not Ohne.Contains("Attributes") Then MySQL_UpdateOrInsert_Hash(MySQLUorI_ENUM.UPDATE, "s_articles_attributes", htAttribute, " where articledetailsID=" & SWADID.ToString & ";")
@@ -375,6 +379,7 @@ nextArtikel:
         For Each Dr As DataRow In FBDataset.Tables("Feldzuweisungen_sarticles").Rows
             If Not String.Equals(Dr("Zieltabelle").ToString, Zieltabelle, StringComparison.OrdinalIgnoreCase) Then Continue For
             If Subshop >= 0 AndAlso LongNotDBNull(Dr("SUBSHOP"), -1) <> Subshop Then Continue For
+            If Subshop >= 0 AndAlso Dr("Feldname").ToString.ToUpper.StartsWith("SCSW_VAR") Then Continue For ' the configurator's (BGWUP_Artikel_Konfigurator)
             If Dr("FELDNOUPDATE").ToString.ToUpper = "TRUE" And Not Neu Then Continue For
             FX.Fehler_erhalten = False
             FX.FeldTyp = Dr("FELDTYP").ToString.ToUpper
