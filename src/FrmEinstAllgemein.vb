@@ -56,6 +56,9 @@ Public Class FrmEinstAllgemein
         Me.Navigator.Groups(0).Expanded = True
 
         Me.SQLFreischaltung = False
+        ' Mono lays the window out only after Load: without this the page opened below fills an MDI
+        ' area of no size and scrolls its first field into view, which shifts it to the left.
+        Me.PerformLayout()
 
         Call Open_MDIForm_by_Name("FrmEinstAllgMySQL")
 

@@ -64,6 +64,10 @@ Public Class FrmHauptForm
             If Me.Left < 0 Then Me.Left = 0
             If Me.Top < 0 Then Me.Top = 0
         End If
+        ' Mono, unlike Windows, lets a size set here fall below MinimumSize; the settings window takes
+        ' this size after its first page is laid out, and shrunk below it Mono shifts the page left.
+        If Me.Height < Me.MinimumSize.Height Then Me.Height = Me.MinimumSize.Height
+        If Me.Width < Me.MinimumSize.Width Then Me.Width = Me.MinimumSize.Width
         ' The Diagnose button is shown only when running in the IDE.
         If mdlAllgemein.IsIde = False Then
             Me.cmdDiag.Visible = False

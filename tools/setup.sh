@@ -5,9 +5,9 @@
 set -euo pipefail
 cd "$(dirname "$0")/.."
 export DEBIAN_FRONTEND=noninteractive
-if ! command -v mono >/dev/null || ! command -v Xvfb >/dev/null || ! command -v isql-fb >/dev/null || ! command -v mysqld >/dev/null || ! command -v vsftpd >/dev/null || ! /usr/bin/python3 -c 'import aiosmtpd' 2>/dev/null || ! command -v locale-gen >/dev/null; then
+if ! command -v mono >/dev/null || ! command -v Xvfb >/dev/null || ! command -v isql-fb >/dev/null || ! command -v mysqld >/dev/null || ! command -v vsftpd >/dev/null || ! /usr/bin/python3 -c 'import aiosmtpd' 2>/dev/null || ! command -v locale-gen >/dev/null || ! ldconfig -p | grep libXtst.so.6 >/dev/null; then
   apt-get update -qq
-  apt-get install -y -qq mono-complete xvfb firebird3.0-server mariadb-server vsftpd python3-aiosmtpd locales >/dev/null
+  apt-get install -y -qq mono-complete xvfb firebird3.0-server mariadb-server vsftpd python3-aiosmtpd locales libxtst6 >/dev/null
 fi
 # The German locale (tools/env.sh): without it Mono's default encoding is ASCII and umlauts are lost.
 locale -a | grep -qi '^de_DE.utf8' || { sed -i 's/^# *de_DE.UTF-8 UTF-8/de_DE.UTF-8 UTF-8/' /etc/locale.gen; locale-gen >/dev/null; }

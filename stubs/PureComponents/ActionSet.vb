@@ -68,6 +68,8 @@ Namespace PureComponents.ActionSet.Navigators
         Public Property Maximalized As Boolean
         Public Property NavigatorMinimalizable As Boolean
         Public Property VisibleGroupCount As Integer
+        ''' <summary>Kept, not passed on to the child controls: the settings window sets it False and still takes clicks on the group headers and trees.</summary>
+        Public Shadows Property Enabled As Boolean = True
         Public Event GroupClick(sender As Object, e As GroupEventArgs)
 
         Public Sub New()

@@ -12,7 +12,11 @@ Public Class EinstellungenTests
         Programm.Starten()
         Return Ausfuehren(Function()
                               ObveZo.FBSetProgrammParameter("NoSuperVisorNeeded", ObveZo.FBProgramParameterType.BOOLEAN, True, "APPPARAMETER", Nothing)
-                              If Not ObveZo.FormIsLoaded("frmEinstAllgemein") Then Forms.FrmHauptForm.ToolStripMenuItemKonfigurationEinstellungen.PerformClick()
+                              If Not ObveZo.FormIsLoaded("frmEinstAllgemein") Then
+                                  Forms.FrmHauptForm.ToolStripMenuItemKonfigurationEinstellungen.PerformClick()
+                                  ' The first page, opened while the window loads, shows its top left corner beside the tree.
+                                  Assert.Equal(Point.Empty, ObveZo.Einstform.AutoScrollPosition)
+                              End If
                               Return CType(ObveZo.AnzeigeFormular, ObveZo.FrmEinstAllgemein)
                           End Function)
     End Function
@@ -31,15 +35,49 @@ Public Class EinstellungenTests
         Return l
     End Function
 
-    ''' <summary>Clicks the node with this Tag as the mouse does and returns the page once it is shown.</summary>
+    Private Declare Function XOpenDisplay Lib "libX11.so.6" (Name As IntPtr) As IntPtr
+    Private Declare Function XFlush Lib "libX11.so.6" (Anzeige As IntPtr) As Integer
+    Private Declare Function XTestFakeMotionEvent Lib "libXtst.so.6" (Anzeige As IntPtr, Bildschirm As Integer, X As Integer, Y As Integer, Verzoegerung As ULong) As Integer
+    Private Declare Function XTestFakeButtonEvent Lib "libXtst.so.6" (Anzeige As IntPtr, Taste As Integer, Gedrueckt As Integer, Verzoegerung As ULong) As Integer
+
+    ''' <summary>
+    ''' Clicks the left mouse button in the middle of the area r of control c through the X server (XTest), as a
+    ''' user does, and waits until Angekommen holds: a disabled, hidden or covered control does not get the click.
+    ''' </summary>
+    Private Shared Sub Klicken(c As Control, r As Rectangle, Angekommen As Func(Of Boolean), Was As String)
+        Static Anzeige As IntPtr = XOpenDisplay(IntPtr.Zero)
+        ' Far enough from the click before, so that the two are no double click.
+        Thread.Sleep(SystemInformation.DoubleClickTime + 100)
+        Dim p = Ausfuehren(Function() c.PointToScreen(New Point(r.X + r.Width \ 2, r.Y + r.Height \ 2)))
+        XTestFakeMotionEvent(Anzeige, -1, p.X, p.Y, 0)
+        XTestFakeButtonEvent(Anzeige, 1, 1, 0)
+        XTestFakeButtonEvent(Anzeige, 1, 0, 0)
+        XFlush(Anzeige)
+        Assert.True(Warten(Angekommen, 10), "Der Klick auf " & Was & " kommt nicht an")
+    End Sub
+
+    ''' <summary>
+    ''' Clicks the node with this Tag with the mouse, after a click on the header of its group where its tree is
+    ''' not shown, and returns the page then shown.
+    ''' </summary>
     Private Shared Function Seite(Tag As String) As Form
-        Einstellungen()
-        Ausfuehren(Sub()
-                       Dim n = Knoten().First(Function(k) CStr(k.Tag) = Tag)
-                       GetType(TreeView).GetMethod("OnNodeMouseClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(n.TreeView, {New TreeNodeMouseClickEventArgs(n, MouseButtons.Left, 1, 0, 0)})
-                   End Sub)
-        Thread.Sleep(300)
-        Warten(Function() True)
+        Dim f = Einstellungen()
+        Dim n = Ausfuehren(Function() Knoten().First(Function(k) CStr(k.Tag) = Tag))
+        Dim Gruppe = Ausfuehren(Function() f.Navigator.Groups.First(Function(g) g.Control.Contains(n.TreeView)))
+        If Ausfuehren(Function() f.Navigator.ExpandedGroup IsNot Gruppe) Then
+            Dim Kopf = Ausfuehren(Function() f.Navigator.Controls.OfType(Of Button).First(Function(b) b.Text = Gruppe.Text))
+            Klicken(Kopf, Ausfuehren(Function() Kopf.ClientRectangle), Function() f.Navigator.ExpandedGroup Is Gruppe, Gruppe.Text)
+        End If
+        ' The program's own handler of the click runs first: once this one has seen the click, the page is open.
+        Dim Geklickt As Boolean
+        Dim Gesehen As TreeNodeMouseClickEventHandler = Sub(s, e) Geklickt = e.Node Is n
+        Dim r = Ausfuehren(Function()
+                               n.EnsureVisible()
+                               AddHandler n.TreeView.NodeMouseClick, Gesehen
+                               Return n.Bounds
+                           End Function)
+        Klicken(n.TreeView, r, Function() Geklickt, Tag)
+        Ausfuehren(Sub() RemoveHandler n.TreeView.NodeMouseClick, Gesehen)
         Return Ausfuehren(Function() ObveZo.Einstform)
     End Function
 
@@ -82,6 +120,13 @@ Public Class EinstellungenTests
                 Dim Neu = Seite(Tag)
                 If Neu Is Bisher AndAlso Tag <> "eMail" OrElse Not Ausfuehren(Function() Neu.Visible) Then Fehler.Add(Tag & ": keine Seite")
                 If Meldungen.Count > Vorher Then Fehler.Add(Tag & ": " & NeueMeldungen(Vorher))
+                ' The address page warns when it is left without a delivery address for its preview: the user picks one.
+                If Tag = "ADRESSE_ALLGEMEIN" Then
+                    Dim Anschrift = Ausfuehren(Function() Feld(Of ComboBox)(Neu, "ComboBPVorschauDemoAnsNr"))
+                    Warten(Function() Anschrift.Items.Count > 0, 10)
+                    Ausfuehren(Sub() Anschrift.SelectedIndex = 0)
+                    Warten(Function() Anschrift.BackColor = Color.LightGreen, 10)
+                End If
             Next
             Assert.True(Fehler.Count = 0, String.Join(vbLf, Fehler))
         Finally
