@@ -197,16 +197,8 @@ Partial Public Class FrmAbgleich
                 'Kategorien
                 If Not Ohne.Contains("Categories") Then
                     BGWUP_Artikel_MySQL("Delete from s_articles_categories where articleID=@P0;", SWAID)
+                    BGWUP_Artikel_Bereich(BPArtikelKategorienZO, "ArtNrKatNr", ArtNr)
                     With BPArtikelKategorienZO
-                        If .IsRanged Then .CancelRange()
-                        .Indices("ArtNrKatNr").Select()
-                        .SetRangeStart()
-                        .Fields("ArtNr").AsString = ArtNr
-                        .KeyFieldCount = 1
-                        .SetRangeEnd()
-                        .Fields("ArtNr").AsString = ArtNr
-                        .KeyFieldCount = 1
-                        .ApplyRange()
                         Do While Not .Eof
                             Dim KatSWID As Long = HashGetSWCategoryID(IntegerNotDBNull(.Fields("KatNr").Value, 0))
                             If KatSWID > 0 Then BGWUP_Artikel_MySQL("Insert ignore into s_articles_categories (articleID,categoryID) values (@P0,@P1);", SWAID, KatSWID)
@@ -417,6 +409,19 @@ nextArtikel:
         Next
         Return Ergebnis
     End Function
+
+    ''' <summary>Limits an ERP table, on an index that begins with ArtNr, to the records of one article.</summary>
+    Private Sub BGWUP_Artikel_Bereich(Tabelle As Object, Index As String, ArtNr As String)
+        If Tabelle.IsRanged Then Tabelle.CancelRange()
+        Tabelle.Indices(Index).Select()
+        Tabelle.SetRangeStart()
+        Tabelle.Fields("ArtNr").AsString = ArtNr
+        Tabelle.KeyFieldCount = 1
+        Tabelle.SetRangeEnd()
+        Tabelle.Fields("ArtNr").AsString = ArtNr
+        Tabelle.KeyFieldCount = 1
+        Tabelle.ApplyRange()
+    End Sub
 
     Private Sub BGWUP_Artikel_MySQL(SQL As String, ParamArray Werte() As Object)
         Using cmd As New MySqlCommand(SQL)

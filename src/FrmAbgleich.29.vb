@@ -32,16 +32,8 @@ Partial Public Class FrmAbgleich
     ''' <summary>Parts list of an ERP article in the order of its positions: part number and quantity.</summary>
     Private Function BGWUP_Artikel_Stueckliste(ArtNr As String) As List(Of KeyValuePair(Of String, Double))
         Dim Teile As New List(Of KeyValuePair(Of String, Double))
+        BGWUP_Artikel_Bereich(BPArtikelStueckliste, "ArtNr", ArtNr)
         With BPArtikelStueckliste
-            If .IsRanged Then .CancelRange()
-            .Indices("ArtNr").Select()
-            .SetRangeStart()
-            .Fields("ArtNr").AsString = ArtNr
-            .KeyFieldCount = 1
-            .SetRangeEnd()
-            .Fields("ArtNr").AsString = ArtNr
-            .KeyFieldCount = 1
-            .ApplyRange()
             Do While Not .Eof
                 Teile.Add(New KeyValuePair(Of String, Double)(StringNOTDBNull(.Fields("SlArtNr").Text, "").Trim, DoubleNOTDBNull(.Fields("Mge").Value, 1)))
                 .Next()

@@ -19,7 +19,10 @@ function leeren($ordner)
     }
     return $fehler;
 }
-$cache = __DIR__ . '/../../../../cache';
+// delete.cache41.php sets $cache to its own folder before it includes this script.
+if (!isset($cache)) {
+    $cache = __DIR__ . '/../../../../cache';
+}
 if (!is_dir($cache)) {
     exit('Cache-Ordner nicht gefunden: ' . $cache);
 }

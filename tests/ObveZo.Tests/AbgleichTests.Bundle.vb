@@ -38,12 +38,7 @@ Partial Public Class AbgleichTests
             Assert.True(Equals("abs|1|" & Teile(1) & "|1|30|EK|3|" & Teile(0), Shop(Bundlezeile, Bundle)), Status("ARTIKEL"))
             Assert.Null(Shop("select id from s_articles_details where ordernumber=@p0", Bundle))
 
-            Ausfuehren(Sub()
-                           Dim ds = BPapp.DataSetInfos.Item("Artikel").CreateDataSet()
-                           ds.Indices("Nr").Select() : ds.SetKey() : ds.Fields("ArtNr").Value = Bundle
-                           Assert.True(ds.GotoKey())
-                           ds.Edit() : ds.Fields("Vk").Value = 60 : ds.Post()
-                       End Sub)
+            Preis_aendern(Bundle, 60)
             Ausfuehren(Sub() f.cmdSyncUpload.PerformClick())
             Assert.Equal(1L, CLng(Shop("select count(*) from s_articles_bundles where ordernumber=@p0", Bundle)))
             Assert.Equal("abs|2|" & Teile(1) & "|1|60|EK|3|" & Teile(0), Shop(Bundlezeile, Bundle))

@@ -78,12 +78,7 @@ Partial Public Class AbgleichTests
                          "left join s_article_configurator_options o on t.objecttype='configuratoroption' and o.id=t.objectkey join s_article_configurator_groups g on g.id=if(o.id is null, t.objectkey, o.group_id) " &
                          "where t.objectlanguage=@p1 and t.objecttype like 'configurator%' and g.name like @p0", "% " & ArtNr, Subshop))
 
-            Ausfuehren(Sub()
-                           Dim ds = BPapp.DataSetInfos.Item("Artikel").CreateDataSet()
-                           ds.Indices("Nr").Select() : ds.SetKey() : ds.Fields("ArtNr").Value = ArtNr & "-2"
-                           Assert.True(ds.GotoKey())
-                           ds.Edit() : ds.Fields("Vk").Value = 13.5 : ds.Post()
-                       End Sub)
+            Preis_aendern(ArtNr & "-2", 13.5)
             Ausfuehren(Sub() f.cmdSyncUpload.PerformClick())
             Assert.Equal(ArtNr & "-1:1:10," & ArtNr & "-2:2:13.5", Shop(Details, Artikel))
         Finally

@@ -82,6 +82,16 @@ Public Class AbgleichTests
                    End Sub)
     End Sub
 
+    ''' <summary>Changes an ERP article's sales price, as the user does in the ERP.</summary>
+    Private Shared Sub Preis_aendern(ArtNr As String, Vk As Double)
+        Ausfuehren(Sub()
+                       Dim ds = BPapp.DataSetInfos.Item("Artikel").CreateDataSet()
+                       ds.Indices("Nr").Select() : ds.SetKey() : ds.Fields("ArtNr").Value = ArtNr
+                       Assert.True(ds.GotoKey())
+                       ds.Edit() : ds.Fields("Vk").Value = Vk : ds.Post()
+                   End Sub)
+    End Sub
+
     <Fact>
     Public Sub Artikel_und_Kategorie_hochladen_dann_Preis_aendern()
         Dim f = Oeffnen()
@@ -122,12 +132,7 @@ Public Class AbgleichTests
         ' The image waits in the FTP queue until the queue's timer uploads it.
         Assert.True(Warten(Function() IO.Directory.Exists("/srv/shopftp/media") AndAlso IO.Directory.GetFiles("/srv/shopftp/media", ArtNr & ".png", IO.SearchOption.AllDirectories).Length = 1, 30), "Das Bild kommt nicht per FTP an.")
 
-        Ausfuehren(Sub()
-                       Dim ds = BPapp.DataSetInfos.Item("Artikel").CreateDataSet()
-                       ds.Indices("Nr").Select() : ds.SetKey() : ds.Fields("ArtNr").Value = ArtNr
-                       Assert.True(ds.GotoKey())
-                       ds.Edit() : ds.Fields("Vk").Value = 15 : ds.Post()
-                   End Sub)
+        Preis_aendern(ArtNr, 15)
         ' A stock change in the main warehouse goes to the shop with the next run.
         Zuweisen("s_articles_details", "instock", "INTEGER", "ARTIKEL_LAGER_1.Mge")
         Erp("Lager", New Dictionary(Of String, Object) From {{"ArtNr", ArtNr}, {"LagNr", "1"}, {"Mge", 7}, {"Dat", Now}})

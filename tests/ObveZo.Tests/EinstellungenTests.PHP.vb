@@ -12,17 +12,8 @@ Partial Public Class EinstellungenTests
                        ObveZo.FBHashProgrammParameter.Clear()
                        ObveZo.ShopwareAPIPassword = ""
                    End Sub)
-        Dim f = CType(Seite("FTP Server"), ObveZo.FrmEinstAllgFTP)
-        Ausfuehren(Sub()
-                       f.txtFTPHostname.Text = "127.0.0.1"
-                       f.txtFTPPort.Text = "21"
-                       f.txtFTPUserID.Text = "shopftp"
-                       f.txtFTPPassword.Text = "shopftp"
-                       f.txtFTPRootfolder.Text = ""
-                       f.chkFTPPassiv.Checked = True
-                       f.cmdFTPTest.PerformClick()
-                       f.cmdPHPScriptUpload.PerformClick()
-                   End Sub)
+        Dim f = FTP_testen()
+        Ausfuehren(Sub() f.cmdPHPScriptUpload.PerformClick())
         Return f
     End Function
 

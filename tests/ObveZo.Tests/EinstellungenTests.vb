@@ -270,10 +270,8 @@ Public Class EinstellungenTests
         End Try
     End Sub
 
-    ''' <summary>The FTP test connects to the shop's FTP server (its login folder is the shop root), finds the media folder; the folder browser walks the folders.</summary>
-    <Fact>
-    Public Sub FTP_Test_und_Ordnerbrowser()
-        Directory.CreateDirectory("/srv/shopftp/media/image")
+    ''' <summary>On the FTP page the user enters the shop's FTP access and tests it; returns the page.</summary>
+    Private Shared Function FTP_testen() As ObveZo.FrmEinstAllgFTP
         Dim f = CType(Seite("FTP Server"), ObveZo.FrmEinstAllgFTP)
         Ausfuehren(Sub()
                        f.txtFTPHostname.Text = "127.0.0.1"
@@ -284,6 +282,14 @@ Public Class EinstellungenTests
                        f.chkFTPPassiv.Checked = True
                        f.cmdFTPTest.PerformClick()
                    End Sub)
+        Return f
+    End Function
+
+    ''' <summary>The FTP test connects to the shop's FTP server (its login folder is the shop root), finds the media folder; the folder browser walks the folders.</summary>
+    <Fact>
+    Public Sub FTP_Test_und_Ordnerbrowser()
+        Directory.CreateDirectory("/srv/shopftp/media/image")
+        Dim f = FTP_testen()
         Assert.EndsWith("dass der FTP Zugriff korrekt funktioniert.", Ausfuehren(Function() f.lblFTPVerbindungMeldung.Text))
         Ausfuehren(Sub()
                        f.cmdFTPBrowser.PerformClick()
