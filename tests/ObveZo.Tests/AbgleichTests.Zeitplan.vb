@@ -9,7 +9,6 @@ Partial Public Class AbgleichTests
     Public Sub Abgleiche_nach_Zeitplan_starten()
         Dim f = Oeffnen()
         Dim KatNr = Zufall.Next(10000, 99999)
-        Zuweisen("s_categories", "description", "STRING", "ARTIKELKATEGORIEN.Bez", "ARTIKELKATEGORIEN")
         Erp("Artikelkategorien", New Dictionary(Of String, Object) From {{"Nr", KatNr}, {"ParentNr", 1}, {"Bez", "Plan " & KatNr}, {"BazPath", "Shop\Plan " & KatNr}, {"NRPath", "1\" & KatNr}})
         Dim Letzte As Func(Of Date()) = Function() {"SYNCZEIT_ARTIK_LTZERFOLG", "SYNCZEIT_BESTELLUNGEN_LTZERFOLG"}.Select(Function(p) CDate(FBGetProgrammParameter(p, FBProgramParameterType.DATE))).ToArray
         Dim Vorher = Ausfuehren(Letzte), Intervalle = {"IntervallArtikelabgleich", "IntervallBestellungabgleich"}

@@ -14,6 +14,9 @@ Public Class AbgleichTests
 
     Private Shared Function Oeffnen() As ObveZo.FrmAbgleich
         Programm.Starten()
+        ' Categories in the ERP go to the shop with a name, whichever test makes the first run.
+        Zuweisen("s_categories", "description", "STRING", "ARTIKELKATEGORIEN.Bez", "ARTIKELKATEGORIEN")
+        Zuweisen("s_categories", "active", "INTEGER", "1", "ARTIKELKATEGORIEN")
         Return Ausfuehren(Function()
                               FBSetProgrammParameter("APIPassword", FBProgramParameterType.PASSWORD, "standin-api-key")
                               FBSetProgrammParameter("FTPPASSWORD", FBProgramParameterType.PASSWORD, "shopftp")
@@ -96,8 +99,6 @@ Public Class AbgleichTests
     Public Sub Artikel_und_Kategorie_hochladen_dann_Preis_aendern()
         Dim f = Oeffnen()
         Dim KatNr = Zufall.Next(10000, 99999), ArtNr = "T3-" & KatNr.ToString
-        Zuweisen("s_categories", "description", "STRING", "ARTIKELKATEGORIEN.Bez", "ARTIKELKATEGORIEN")
-        Zuweisen("s_categories", "active", "INTEGER", "1", "ARTIKELKATEGORIEN")
         Zuweisen("s_articles", "name", "STRING", "ARTIKEL.Bez")
         Zuweisen("s_articles", "active", "INTEGER", "1")
         Zuweisen("s_articles", "taxID", "INTEGER", "1")
