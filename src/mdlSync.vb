@@ -1747,7 +1747,6 @@ Module mdlSync
                 FB_EXECUTE = True
                 Try
                     MYSQL_DR_Artikel = myCommand.ExecuteReader()
-                    FB_EXECUTE = False
                 Catch ex As Exception
                     FB_EXECUTE = False
                 End Try
@@ -1782,6 +1781,7 @@ Module mdlSync
 
 
                     MYSQL_DR_Artikel.Close()
+                    FB_EXECUTE = False
                     Try
                         myCommand.Dispose()
                     Catch ex As Exception
@@ -1866,7 +1866,6 @@ Module mdlSync
                 FB_EXECUTE = True
                 Try
                     MYSQL_DR_Artikel = myCommand.ExecuteReader()
-                    FB_EXECUTE = False
                 Catch ex As Exception
                     FB_EXECUTE = False
                 End Try
@@ -1899,6 +1898,7 @@ Module mdlSync
 
 
                     MYSQL_DR_Artikel.Close()
+                    FB_EXECUTE = False
                     Try
                         myCommand.Dispose()
                     Catch ex As Exception
@@ -1969,7 +1969,6 @@ Module mdlSync
             FB_EXECUTE = True
             Try
                 MYSQL_DR_Artikel = myCommand.ExecuteReader()
-                FB_EXECUTE = False
             Catch ex As Exception
                 FB_EXECUTE = False
             End Try
@@ -2002,6 +2001,7 @@ Module mdlSync
 
 
                 MYSQL_DR_Artikel.Close()
+                FB_EXECUTE = False
                 Try
                     myCommand.Dispose()
                 Catch ex As Exception
@@ -2054,7 +2054,6 @@ Module mdlSync
         FB_EXECUTE = True
         Try
             MYSQL_DR_Artikel = myCommand3.ExecuteReader()
-            FB_EXECUTE = False
         Catch ex As Exception
             FB_EXECUTE = False
         End Try
@@ -2089,6 +2088,7 @@ Module mdlSync
         End If
 
         MYSQL_DR_Artikel.Close()
+        FB_EXECUTE = False
         Try
             myCommand3.Dispose()
         Catch ex As Exception
