@@ -1912,6 +1912,7 @@ Partial Public Class FrmVoraussetzungenPrüfen
         ' to the server default.
         Mysqlcsb.ConnectionTimeout = 30
         Mysqlcsb.CharacterSet = "utf8"
+        Mysqlcsb.AllowUserVariables = True
         ' An empty return means connected; any other text is a failure. The SSH setting is passed
         ' through so the same call covers both ways in.
         If MySQLConnectToDatabase(Mysqlcsb, boolSSHUse) = "" Then

@@ -21,6 +21,8 @@ Public NotInheritable Class Setup
                     r(p(0)) = If(p(1) = "", CObj(p(1)), Convert.ChangeType(p(1), tab.Columns(p(0)).DataType, Globalization.CultureInfo.InvariantCulture))
                 Next
                 r("ID") = tab.Rows.Count + 1
+                ' Seed rows carry a last-change date, as every posted record does.
+                If tab.Columns.Contains("LtzAend") Then r("LtzAend") = Now
                 tab.Rows.Add(r)
             Next
             For Each n In BpSchema.Defs.Keys

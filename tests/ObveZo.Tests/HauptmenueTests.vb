@@ -204,10 +204,7 @@ Public Class HauptmenueTests
                        Forms.FrmHauptForm.BeginInvoke(New MethodInvoker(Sub() Forms.FrmDBSync.Visible = True))
                    End Sub)
         Try
-            Assert.True(Warten(Function()
-                                   If Forms.FrmMessageboxTimer.Visible Then Forms.FrmMessageboxTimer.cmdButton.PerformClick()
-                                   Return Forms.FrmDBSync.Visible AndAlso Forms.FrmDBSync.cmdSchliessen.Enabled
-                               End Function, 120), String.Join(" | ", Meldungen))
+            Assert.True(DBSync_fertig(), String.Join(" | ", Meldungen))
             Assert.Equal("Alle Tabellen korrekt eingelesen.", Ausfuehren(Function() Forms.FrmDBSync.lblAbarbeitung.Text))
             Assert.Equal(Soll, CInt(FB("select count(*) from SYNC_N_ARTIKEL where wshopkz=1")))
             Assert.Equal(Today, CDate(Lesen("DBSYNCDATUM", Typ.DATE)).Date)

@@ -20,4 +20,24 @@ Public Module Programm
                    End Sub)
         If Not Warten(Function() Forms.FrmHauptForm.Visible, 120) Then Throw New Exception("Das Hauptfenster erscheint nicht: " & String.Join(" | ", Meldungen))
     End Sub
+
+    ''' <summary>What the program's log holds after the entry Marke.</summary>
+    Public Function Protokolltext(Marke As String) As String
+        Dim Ordner = Ausfuehren(Function() ObveZo.CommonAppDataFolder).Replace("\", "/") & "/Protokoll"
+        For Each Datei In New IO.DirectoryInfo(Ordner).GetFiles("Protokoll*.txt").Where(Function(d) d.LastWriteTime > Now.AddHours(-2))
+            Using r As New IO.StreamReader(New IO.FileStream(Datei.FullName, IO.FileMode.Open, IO.FileAccess.Read, IO.FileShare.ReadWrite))
+                Dim t = r.ReadToEnd
+                If t.Contains(Marke) Then Return t.Substring(t.IndexOf(Marke))
+            End Using
+        Next
+        Return ""
+    End Function
+
+    ''' <summary>Waits until the DB sync window can be closed, closing its timed notes as the user does.</summary>
+    Public Function DBSync_fertig() As Boolean
+        Return Warten(Function()
+                          If Forms.FrmMessageboxTimer.Visible Then Forms.FrmMessageboxTimer.cmdButton.PerformClick()
+                          Return Forms.FrmDBSync.Visible AndAlso Forms.FrmDBSync.cmdSchliessen.Enabled
+                      End Function, 120)
+    End Function
 End Module

@@ -52,18 +52,6 @@ Public Class WerkzeugeTests
                           End Function)
     End Function
 
-    ''' <summary>What the program's log holds after the entry Marke.</summary>
-    Private Shared Function Protokolltext(Marke As String) As String
-        Dim Ordner = Ausfuehren(Function() ObveZo.CommonAppDataFolder).Replace("\", "/") & "/Protokoll"
-        For Each Datei In New DirectoryInfo(Ordner).GetFiles("Protokoll*.txt").Where(Function(d) d.LastWriteTime > Now.AddHours(-2))
-            Using r As New StreamReader(New FileStream(Datei.FullName, FileMode.Open, FileAccess.Read, FileShare.ReadWrite))
-                Dim t = r.ReadToEnd
-                If t.Contains(Marke) Then Return t.Substring(t.IndexOf(Marke))
-            End Using
-        Next
-        Return ""
-    End Function
-
     <Fact>
     Public Sub Assistent_weist_Zahlart_und_TransaktionsID_den_Selektionsfeldern_des_Vorgangs_zu()
         Dim f = CType(Seite("FrmEinstSyncVorgang"), ObveZo.FrmEinstSyncVorgang)
