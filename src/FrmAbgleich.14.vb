@@ -514,14 +514,19 @@ Partial Public Class FrmAbgleich
                         NeueBKtoNr = BPBuchungskonto_Anlegen(AdresseID, NameReChange, AnsRENa2, AnsRENa3, Zahlenwert)
 
                         ' "FEHLER" is the only result that stops BKtoNr from being written. Errors
-                        ' in Edit or Post are swallowed, so the next user is still processed.
+                        ' in Edit or Post are logged, so the next user is still processed.
                         If NeueBKtoNr <> "FEHLER" Then
                             Try
                                 BPAdressen.Edit()
                                 BPAdressen.Fields("BKtoNr").Text = NeueBKtoNr
                                 BPAdressen.Post()
                             Catch ex As Exception
-
+                                Protokoll.WriteErrorEntry("Buchungskonto " & NeueBKtoNr & " konnte nicht bei Adresse " & AdresseID &
+                                                          " eingetragen werden: " & ex.Message)
+                                Try
+                                    BPAdressen.Cancel()
+                                Catch
+                                End Try
                             End Try
                         End If
                     End If
