@@ -782,9 +782,9 @@ nextSonderartikel:
                                 If anzPositionenimbp - Sonderartikelcounter = Adressecount Then
                                     '16.12.2019 - es geht sich aus!
                                     'Ich muss jetzt den Vorgang mit VorgangBuchen ausbuchen, falls das in den Programmparametern eingestellt ist.
-                                    BPSpecialObjectVorgangBuchen = CType(BPapp.GetSpecialObject(SpecialObjects.soVorgangBuchen), BpNT.IAutoVorgang3)
-                                    BPSpecialObjectVorgangBuchen.Edit(BelegnummerVorgang)
                                     Try
+                                        BPSpecialObjectVorgangBuchen = CType(BPapp.GetSpecialObject(SpecialObjects.soVorgangBuchen), BpNT.IAutoVorgang3)
+                                        BPSpecialObjectVorgangBuchen.Edit(BelegnummerVorgang)
                                         ' If booking fails or throws, no 'gebucht' marker is
                                         ' written, so the document is tried again next run.
                                         If BPSpecialObjectVorgangBuchen.Buchen() Then
