@@ -78,7 +78,7 @@ Partial Public Class FrmAbgleich
                 FrmMessageboxTimer.Btn = FrmMessageboxTimer.ButtonEnum.CancelButton
                 FrmMessageboxTimer.Bild = FrmMessageboxTimer.BildEnum.Abbruch
                 'Protokoll
-                Protokoll.WriteErrorEntry(Meldung)
+                Protokoll.WriteErrorEntry(progress.Meldung)
 
 
                 FrmMessageboxTimer.ShowDialog()
