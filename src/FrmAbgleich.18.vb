@@ -60,7 +60,7 @@ Partial Public Class FrmAbgleich
         Protokoll.WriteEntryProcedure(Meldung, 999)
 
         '-- testen der Uhrzeit
-        If Hour(Now) < CInt(Uhrzeit_von) Or Hour(Now) > CInt(Uhrzeit_bis) Then
+        If (Uhrzeit_von <> "" AndAlso Hour(Now) < CInt(Uhrzeit_von)) OrElse (Uhrzeit_bis <> "" AndAlso Hour(Now) > CInt(Uhrzeit_bis)) Then
             Meldung = "Die aktuelle Uhrzeit (Stunde) liegt ausserhalb der definierten Zeiten, wann der Versandstatus zu prüfen ist."
             Protokoll.WriteEntryProcedure(Meldung, 999)
             BGWProgress.Art = BGWProgressArt.DGVSTATUSMELDUNG
@@ -336,7 +336,7 @@ Partial Public Class FrmAbgleich
                     Protokoll.WriteEntry("Versand-Trackingcodes werden über die API gesetzt", 10)
                     Meldung = Shopware5_Order_Update_Trackingcode_HTTP(OrderID, versandstatus)
                     ' "!" is the error signal from the API call. Any non-empty text is shown as an
-                    ' error, but the order is still marked below.
+                    ' error, and the marker is skipped so the order is retried next run.
                     If Meldung = "!" Then
                         Meldung = "Ein Fehler ist aufgetreten beim Versuch einen Versand-Trackingcode in den Shop zu übermitteln --> Protokoll"
                     End If
@@ -344,6 +344,7 @@ Partial Public Class FrmAbgleich
                         BGWProgress.Art = BGWProgressArt.FEHLER
                         BGWProgress.Meldung = Meldung
                         BGW.ReportProgress(0, BGWProgress)
+                        GoTo weiter
                     End If
                 Else
                     sqltext = "Update s_order set trackingcode = '" & MySqlHelper.EscapeString(versandstatus) & "' where id=" & OrderID & ";"
