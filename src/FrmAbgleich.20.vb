@@ -83,7 +83,7 @@ Partial Public Class FrmAbgleich
 
         ' Both bounds are inclusive hours. With 6 and 20 the check runs from 06:00 up to 20:59 and
         ' is skipped from 21:00.
-        If Hour(Now) < CInt(VonUhr) Or Hour(Now) > CInt(BisUhr) Then
+        If VonUhr <> "" AndAlso BisUhr <> "" AndAlso (Hour(Now) < CInt(VonUhr) Or Hour(Now) > CInt(BisUhr)) Then
             Meldung = "Die aktuelle Uhrzeit (Stunde) liegt ausserhalb der definierten Zeiten, wann der Bestellstatus zu prüfen ist."
             Protokoll.WriteEntryProcedure(Meldung, 999)
             n.Art = BGWProgressArt.DGVSTATUSMELDUNG
@@ -607,19 +607,19 @@ nächsterBstatuss:
 
                             Protokoll.WriteEntryProcedure("Die Auswertung der hinterlegten Formel zur Bestimmung, ob der Status vom Shop gemailt werden soll ist: " & SProz_BS, 999)
                         End If
+                    End If
 
-                        ' The status mail is requested only in non-API mode.
-                        If useAPI = False Then
-                            If SProz_BS = "TRUE" Then
-                                Protokoll.WriteEntry("Die Änderung vom Status soll laut Einstellungen im ShopConnect vom Shop verschickt werden.", 999)
-                                If ShopStatusMailen(Auftragsnummer, Bestellstatus_Versandstatus.order) = "FEHLER" Then
-                                    Protokoll.WriteErrorEntry("Bestellnummer: " & Auftragsnummer & " - es gab einen Fehler den Bestellstatus aus dem Shop heraus zu mailen - Siehe Protokoll.")
-                                Else
-                                    Protokoll.WriteEntryProcedure("Bestellnummer: " & Auftragsnummer & " - Der Shop hat erfolgreich den Befehl zum Mailen des Bestellstatus erhalten.", 999)
-                                End If
+                    ' The status mail is requested only in non-API mode.
+                    If useAPI = False Then
+                        If SProz_BS = "TRUE" Then
+                            Protokoll.WriteEntry("Die Änderung vom Status soll laut Einstellungen im ShopConnect vom Shop verschickt werden.", 999)
+                            If ShopStatusMailen(Auftragsnummer, Bestellstatus_Versandstatus.order) = "FEHLER" Then
+                                Protokoll.WriteErrorEntry("Bestellnummer: " & Auftragsnummer & " - es gab einen Fehler den Bestellstatus aus dem Shop heraus zu mailen - Siehe Protokoll.")
                             Else
-                                Protokoll.WriteEntryProcedure("Die Änderung des Bestellstatus soll nicht vom Shop aus an den Endkunden gemailt werden.", 999)
+                                Protokoll.WriteEntryProcedure("Bestellnummer: " & Auftragsnummer & " - Der Shop hat erfolgreich den Befehl zum Mailen des Bestellstatus erhalten.", 999)
                             End If
+                        Else
+                            Protokoll.WriteEntryProcedure("Die Änderung des Bestellstatus soll nicht vom Shop aus an den Endkunden gemailt werden.", 999)
                         End If
                     End If
                 End If
