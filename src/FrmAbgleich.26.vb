@@ -55,7 +55,7 @@ Partial Public Class FrmAbgleich
                 FrmMessageboxTimer.MessageboxTitel = "FEHLER"
                 FrmMessageboxTimer.Btn = FrmMessageboxTimer.ButtonEnum.CancelButton
                 FrmMessageboxTimer.Bild = FrmMessageboxTimer.BildEnum.Abbruch
-                Protokoll.WriteErrorEntry(Meldung & " - automatische Bestätigung: Abbruch")
+                Protokoll.WriteErrorEntry(bgwp.Meldung & " - automatische Bestätigung: Abbruch")
                 FrmMessageboxTimer.ShowDialog()
                 BGWMessagebox_Is_Visible = False
             Case BGWProgressArt.HINWEISFORMULAR
