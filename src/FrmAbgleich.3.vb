@@ -150,6 +150,7 @@ Partial Public Class FrmAbgleich
             If UseAPIMedienViaFTP = True Then
                 FTPRetryConnectWaitTimeInSeconds = IntegerNotDBNull(FBGetProgrammParameter("FTPRetryConnectWaitTimeInSeconds", FBProgramParameterType.DOUBLE, "APPPARAMETER", Nothing), 0)
                 soforthilfeanzahl_versuche = IntegerNotDBNull(FBGetProgrammParameter("FTPRetryConnectAttempt", FBProgramParameterType.DOUBLE, "APPPARAMETER", Nothing), 0)
+                If soforthilfeanzahl_versuche < 1 Then soforthilfeanzahl_versuche = 1
                 ' Wait time is clamped to 1..60 seconds. For example, 0 becomes 1 and 120 becomes
                 ' 60.
                 If FTPRetryConnectWaitTimeInSeconds < 1 Then FTPRetryConnectWaitTimeInSeconds = 1
