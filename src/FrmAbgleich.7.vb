@@ -854,7 +854,7 @@ NextSQLQueries:
                             Else
 
                                 SQLstring2 = SQLstring2 & BannerfeldDr.Item("Feldname").ToString & ","
-                                SQLstring3 = SQLstring3 & "'" & SEAlias.ToString & "',"
+                                SQLstring3 = SQLstring3 & "'" & Replacestr(SEAlias.ToString, "\", "\\") & "',"
                                 Protokoll.WriteEntryProcedure("Kategorienbanner:" & BannerfeldDr.Item("Feldname").ToString & ":" & SEAlias, BannerfeldDr.Item("PROTOKOLLSTUFE"))
                             End If
                     End Select
