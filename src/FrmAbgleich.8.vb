@@ -60,7 +60,7 @@ Partial Public Class FrmAbgleich
                 FrmMessageboxTimer.MessageboxTitel = "FEHLER"
                 FrmMessageboxTimer.Btn = FrmMessageboxTimer.ButtonEnum.CancelButton
                 FrmMessageboxTimer.Bild = FrmMessageboxTimer.BildEnum.Abbruch
-                Protokoll.WriteErrorEntry(Meldung & " - automatische Bestätigung: Abbruch")
+                Protokoll.WriteErrorEntry(Progressreport.Meldung & " - automatische Bestätigung: Abbruch")
                 FrmMessageboxTimer.ShowDialog()
                 BGWMessagebox_Is_Visible = False
 
