@@ -8,6 +8,7 @@ Public Class FrmAdressDubletten
     ''' Holds only the table "BPDublette". It is rebuilt on every click in DGVSHOP.
     ''' </summary>
     Dim BPDubletteDataset As New DataSet
+    Dim MySQLGestoert As Boolean = False
 
     ''' <summary>
     ''' This form is TopMost, so the main form is brought forward when it closes.
@@ -20,13 +21,14 @@ Public Class FrmAdressDubletten
         lblSWUserID.Text = ""
         lblBPAdrNr.Text = ""
 
-        ' A failed check is tried a second time before giving up. Return only ends Load, so the
-        ' Shown handler still runs.
+        ' A failed check is tried a second time before giving up. The Shown handler then closes the
+        ' form without querying the shop.
         If Not Mysql_CheckTableState() Then
             If Not Mysql_CheckTableState() Then
                 Protokoll.WriteErrorEntry("Fataler Fehler - die Mysql Verbindung ist gestört - hier wird abgebrochen.")
                 Me.Cursor = Cursors.Default
                 MessageBox.Show("Kein Zugriff auf die MySQL Tabelle möglich - hier kann nicht fortgesetzt werden.")
+                MySQLGestoert = True
                 Return
             End If
         End If
@@ -115,13 +117,13 @@ Public Class FrmAdressDubletten
             lblSWUserID.Text = ""
             Try
                 ' Zero rows means none of the listed ids exist in the shop any more. The delete
-                ' below has no where clause, so it clears every row of USER_DUBLETTE, including
-                ' rows beyond the first 30 read here.
+                ' below removes only the rows of USER_DUBLETTE whose ids were listed in this
+                ' query.
                 If MySQLDataset.Tables("Dubletten").Rows.Count = 0 Then
 
                     MessageBox.Show("In der Dublettentabelle sind Datensätze enthalten, die es im Shop als Adresse gar nicht mehr gibt. Die Dublettentabelle wurde bereinigt.")
                     ' Kommt rein wenn die Adressen nicht mehr zu den Vor-Urgs im Shop existieren (z.B. im Shop gelöscht vor Reinigungsaktion )
-                    StrSQL = "Delete from USER_DUBLETTE"
+                    StrSQL = "Delete from USER_DUBLETTE where " & StrSQL.Substring(StrSQL.LastIndexOf("where ") + 6).Replace("s_user.id=", "SW_S_USER_ID=")
                     FBExecuteSQLNonQuery(StrSQL, Nothing, "")
                 End If
             Catch Ex As Exception
@@ -290,6 +292,7 @@ Public Class FrmAdressDubletten
 
         Dim Spalte As Integer = 0
         lblSWUserID.Text = ""
+        lblBPAdrNr.Text = ""
 
         For Each Spalte2 As PureComponents.EntrySet.Lists.LightGridColumn In DGVSHOP.Columns
             ' The shop id column is found by its header text, in any case. Its text becomes
@@ -350,6 +353,10 @@ Public Class FrmAdressDubletten
     End Sub
 
     Private Sub FrmAdressDubletten_Shown(sender As Object, e As EventArgs) Handles Me.Shown
+        If MySQLGestoert Then
+            Me.Close()
+            Return
+        End If
 
         If Not IsIde() Then
             ' Both labels keep the current selection. Outside the IDE they are shrunk to zero size
