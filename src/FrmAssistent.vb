@@ -102,10 +102,12 @@ Public Class FrmAssistent
 
         lblComboSelFeld.Text = "In welchem Selektionsfeld steht 'Länge / Breite / Höhe'"
         If ComboFuellen(BPTabellenname_Auswahl.ARTIKEL, LlFieldType.Text) = 0 Then
-            radButton2.Enabled = False
+            radButton2.Enabled = True
+            radButton3.Enabled = False
             ComboSelFeld.Enabled = False
         Else
             radButton2.Enabled = True
+            radButton3.Enabled = True
             ComboSelFeld.Enabled = True
 
         End If
@@ -313,10 +315,12 @@ Public Class FrmAssistent
         ' Only Boolean fields are offered because the save handler inverts the value as a truth
         ' value.
         If ComboFuellen(BPTabellenname_Auswahl.ARTIKEL, LlFieldType.Boolean) = 0 Then
-            radButton2.Enabled = False
+            radButton2.Enabled = True
+            radButton3.Enabled = False
             ComboSelFeld.Enabled = False
         Else
             radButton2.Enabled = True
+            radButton3.Enabled = True
             ComboSelFeld.Enabled = True
 
         End If
@@ -389,7 +393,7 @@ Public Class FrmAssistent
     End Sub
     ''' <summary>
     ''' Option 1 keeps the mapping, option 2 removes it and option 3 maps a field. Without text
-    ''' fields only option 1 stays usable.
+    ''' fields only options 1 and 2 stay usable.
     ''' </summary>
     Public Sub Artikel_7()
 
@@ -412,7 +416,7 @@ Public Class FrmAssistent
 
         lblComboSelFeld.Text = "In welchem Selektionsfeld steht 'META-Keywords'"
         If ComboFuellen(BPTabellenname_Auswahl.ARTIKEL, LlFieldType.Text) = 0 Then
-            radButton2.Enabled = False
+            radButton2.Enabled = True
             radButton3.Enabled = False
             ComboSelFeld.Enabled = False
         Else
@@ -445,7 +449,7 @@ Public Class FrmAssistent
 
         lblComboSelFeld.Text = "In welchem Selektionsfeld steht 'META-Titel'"
         If ComboFuellen(BPTabellenname_Auswahl.ARTIKEL, LlFieldType.Text) = 0 Then
-            radButton2.Enabled = False
+            radButton2.Enabled = True
             radButton3.Enabled = False
             ComboSelFeld.Enabled = False
         Else
@@ -478,10 +482,12 @@ Public Class FrmAssistent
 
         lblComboSelFeld.Text = "In welchem Selektionsfeld steht 'frachtfrei'"
         If ComboFuellen(BPTabellenname_Auswahl.ARTIKEL, LlFieldType.Boolean) = 0 Then
-            radButton2.Enabled = False
+            radButton2.Enabled = True
+            radButton3.Enabled = False
             ComboSelFeld.Enabled = False
         Else
             radButton2.Enabled = True
+            radButton3.Enabled = True
             ComboSelFeld.Enabled = True
 
         End If
