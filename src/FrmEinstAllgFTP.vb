@@ -26,9 +26,8 @@ Public Class FrmEinstAllgFTP
 
         'Prüfen das hier keine Adresse mit ftp:// oder so davor steht:
 
-        If Strings.Left(txtFTPHostname.Text, 3).ToLower = "ftp" Or Strings.Left(txtFTPHostname.Text, 4).ToLower = "http" Then
-            ' Any host that starts with "ftp" or "http" is rejected, whatever follows. This
-            ' includes a plain name beginning with "ftp.".
+        If txtFTPHostname.Text.Contains("://") Then
+            ' A host that carries a protocol prefix such as "ftp://" or "http://" is rejected.
             Meldung = "Der FTP Hostname ist NUR die reine Adresse ohne ftp:// oder http:// - Anstelle des Namens können Sie auch die entsprechende IP Adresse eingeben."
             Protokoll.WriteEntry(Meldung, 999)
             MessageBox.Show(Meldung)
@@ -66,6 +65,7 @@ Public Class FrmEinstAllgFTP
             Else
                 If txtFTPRootfolder.Text.EndsWith("/") Or txtFTPRootfolder.Text.EndsWith("\") Then
                     MessageBox.Show("Der Rootfolder darf nicht mit \ oder / enden", "FEHLER", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                    Exit Sub
                 End If
 
             End If
@@ -302,6 +302,7 @@ Public Class FrmEinstAllgFTP
                 ChilkatFTP.Disconnect()
             Catch ex As Exception
             End Try
+            ErrorExists = True
             GoTo Ende
         End If
 
@@ -310,6 +311,7 @@ Public Class FrmEinstAllgFTP
             Meldung = "Fehler beim erstellen der FTP QUEUE Tabelle --> Protokoll!"
             lblFTPVerbindungMeldung.Text = Meldung
             lblFTPVerbindungMeldung.Style.BackColor = Color.LightPink
+            ErrorExists = True
             GoTo Ende
         End If
 
@@ -352,6 +354,7 @@ Public Class FrmEinstAllgFTP
                     Meldung = Meldung & "Der Vorgang wird abgebrochen."
                     Protokoll.WriteErrorEntry(Meldung)
                     MessageBox.Show(Meldung)
+                    ErrorExists = True
                     GoTo Ende
                 End If
             End If
@@ -412,6 +415,7 @@ Public Class FrmEinstAllgFTP
 
                 Else
                     Meldung = "Fehler Script: " & ResourceFileName & " konnte nicht hochgeladen werden!"
+                    ErrorExists = True
                 End If
 
                 lblFTPVerbindungMeldung.Text = Meldung
@@ -423,6 +427,7 @@ Public Class FrmEinstAllgFTP
                 Meldung = Meldung & vbNewLine & FTPRootfolder & "/engine/connectors/scswflex/" & txtFTPCryptoFolder.Text & "/" & ResourceFileName
                 Meldung = Meldung & vbNewLine & "Es wird nicht weiter versucht Scriptdateien hochzuladen."
                 Protokoll.WriteErrorEntry("PHPScriptUpload:" & Meldung)
+                ErrorExists = True
             End Try
 
         Next
@@ -510,12 +515,12 @@ Public Class FrmEinstAllgFTP
         End If
 Ende:
         ' Ende is also reached after a failed connection, a failed queue check or a folder that
-        ' could not be created. In those cases ErrorExists is still False.
+        ' could not be created. In those cases ErrorExists is True.
         cmdPHPScriptUpload.Text = "hochladen"
         Cursor.Current = Cursors.Default
 
         ' The test then runs again, which shows the shop version once the uploads are done.
-        ' Because of the jumps to Ende, this also happens after those early failures.
+        ' It does not run after those early failures.
         If Not ErrorExists Then cmdFTPTest.PerformClick()
 
     End Sub
