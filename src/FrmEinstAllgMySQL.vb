@@ -311,6 +311,12 @@ Public Class FrmEinstAllgMySQL
         Exit Sub
 
 Raussprung1:
+        If chkMYSQLAutoConnectOnOpenSettings.Checked Then
+            ' Unchecking fires ChkMYSQLAutoConnectOnOpenSettings_CheckedChanged. It re-enables all
+            ' sections, runs Grundinitialisierung, which resets status labels and protocol texts,
+            ' and disables the checkbox. Every failure path below does the same.
+            chkMYSQLAutoConnectOnOpenSettings.Checked = False
+        End If
         Cursor.Current = System.Windows.Forms.Cursors.Default
         LblSSHTunnelzustand.Text = "SSH Tunnel ist nicht aufgebaut"
         LblSSHTunnelzustand.BackColor = Color.LightPink
@@ -320,12 +326,6 @@ Raussprung1:
         Cmd2_MySQLTest.Enabled = False
         Cmd2_MySQLTest.BackColor = Color.PeachPuff
         FrmEinstAllgemein.CmdExit.Enabled = True
-        If chkMYSQLAutoConnectOnOpenSettings.Checked Then
-            ' Unchecking fires ChkMYSQLAutoConnectOnOpenSettings_CheckedChanged. It re-enables all
-            ' sections, runs Grundinitialisierung, which resets status labels and protocol texts,
-            ' and disables the checkbox. Every failure path below does the same.
-            chkMYSQLAutoConnectOnOpenSettings.Checked = False
-        End If
         Cmd3_MySQLDatenbanktest.Enabled = False
         Cmd4_SCSWDBTabelleTest.Enabled = False
         Cmd5_APIPrüfen.Enabled = False
@@ -370,8 +370,12 @@ Raussprung1:
         If Not chkSSHUse.Checked Then
             ChilkatSSHTunnel_Verbindung_Trennen()
         Else
-            If Cmd1_SSHTunnelConnectiontest.BackColor <> Color.Green Then
+            If Cmd1_SSHTunnelConnectiontest.BackColor <> Color.LightGreen Then
                 Cmd1_SSHTunnelConnectiontest.PerformClick()
+                If Cmd1_SSHTunnelConnectiontest.BackColor <> Color.LightGreen Then
+                    WertString = "Der SSH Tunnel konnte nicht aufgebaut werden."
+                    GoTo Raussprung2
+                End If
             End If
         End If
 
@@ -481,15 +485,15 @@ Raussprung1:
         Exit Sub
 
 Raussprung2:
+        If chkMYSQLAutoConnectOnOpenSettings.Checked Then
+            chkMYSQLAutoConnectOnOpenSettings.Checked = False
+        End If
         LblMySQLzustand.Text = "MySQL Verbindung ist nicht aufgebaut"
         LblMySQLzustand.BackColor = Color.LightPink
         TxtProtokollMySQL.BackColor = Color.LightPink
         Cmd2_MySQLTest.BackColor = Color.LightPink
         TxtProtokollMySQL.Text = WertString & vbNewLine & "---------------" & vbNewLine & TxtProtokollMySQL.Text
         FrmEinstAllgemein.CmdExit.Enabled = True
-        If chkMYSQLAutoConnectOnOpenSettings.Checked Then
-            chkMYSQLAutoConnectOnOpenSettings.Checked = False
-        End If
         Cursor.Current = System.Windows.Forms.Cursors.Default
     End Sub
 
@@ -568,6 +572,9 @@ Raussprung2:
         End If
 
 Raussprung3:
+        If chkMYSQLAutoConnectOnOpenSettings.Checked Then
+            chkMYSQLAutoConnectOnOpenSettings.Checked = False
+        End If
         Cursor.Current = System.Windows.Forms.Cursors.Default
         LblMySQLzustand.Text = "MySQL Datenbankverbindungsfehler"
         LblMySQLzustand.BackColor = Color.LightPink
@@ -577,9 +584,6 @@ Raussprung3:
         TxtProtokollMySQL.Text = sMeldung & vbNewLine & "---------------" & vbNewLine & TxtProtokollMySQL.Text
         TxtProtokollMySQL.BackColor = Color.LightPink
         FrmEinstAllgemein.CmdExit.Enabled = True
-        If chkMYSQLAutoConnectOnOpenSettings.Checked Then
-            chkMYSQLAutoConnectOnOpenSettings.Checked = False
-        End If
     End Sub
 
     Private Sub SetPassWordChar()
@@ -702,12 +706,12 @@ Raussprung3:
 
         Else ' es gibt die Tabelle nicht
 
-            Cmd4_SCSWDBTabelleTest.BackColor = Color.LightPink
-            TxtSCSWDBTabelleTest.Text = "SCSWFlex Tabelle nicht vorhanden"
-            TxtSCSWDBTabelleTest.BackColor = Color.LightPink
             If chkMYSQLAutoConnectOnOpenSettings.Checked Then
                 chkMYSQLAutoConnectOnOpenSettings.Checked = False
             End If
+            Cmd4_SCSWDBTabelleTest.BackColor = Color.LightPink
+            TxtSCSWDBTabelleTest.Text = "SCSWFlex Tabelle nicht vorhanden"
+            TxtSCSWDBTabelleTest.BackColor = Color.LightPink
             Cmd5_APIPrüfen.Enabled = False
 
         End If
@@ -839,6 +843,7 @@ Raussprung3:
             ChkUseAPI.BackColor = Color.LightPink
             ' Medien immer per Ftp übertragen
             ChkUseAPIMedienViaFTP.Checked = True
+            GoTo Raussprung5
         Else
             meldungszeile = "API Zugriff funktioniert: Gefundene Shopware Version: " & SWversionString &
                             vbNewLine &
@@ -899,14 +904,14 @@ weiter:
 
 Raussprung5:
 
+        If chkMYSQLAutoConnectOnOpenSettings.Checked Then
+            chkMYSQLAutoConnectOnOpenSettings.Checked = False
+        End If
         TxtProtokollAPI.BackColor = Color.LightPink
         Cmd5_APIPrüfen.BackColor = Color.LightPink
         TxtProtokollAPI.Text = meldungszeile & vbNewLine & TxtProtokollAPI.Text
         LblAPIZustand.Text = "Zugangsdaten nicht korrekt"
         LblAPIZustand.BackColor = Color.LightPink
-        If chkMYSQLAutoConnectOnOpenSettings.Checked Then
-            chkMYSQLAutoConnectOnOpenSettings.Checked = False
-        End If
         Cursor.Current = Me.DefaultCursor
         FrmEinstAllgemein.CmdExit.Enabled = True
     End Sub
