@@ -427,12 +427,18 @@ Public Class FrmEinstAllgemein
                 ' Relies on Open_MDIForm_by_Name leaving the MySQL page in Einstform. The colour
                 ' is set on every click, even when the page was already open and not recreated, so
                 ' it always shows the current unlock state.
-                If Me.SQLFreischaltung Then DirectCast(Einstform, FrmEinstReorgMySql).PanelSQLFreischaltung.BackColor = Color.LightGreen Else DirectCast(Einstform, FrmEinstReorgMySql).PanelSQLFreischaltung.BackColor = Color.LightPink
+                Dim frmReorgMySql As FrmEinstReorgMySql = TryCast(Einstform, FrmEinstReorgMySql)
+                If Not IsNothing(frmReorgMySql) Then
+                    If Me.SQLFreischaltung Then frmReorgMySql.PanelSQLFreischaltung.BackColor = Color.LightGreen Else frmReorgMySql.PanelSQLFreischaltung.BackColor = Color.LightPink
+                End If
             Case "REORG_FBSQL"
                 Call Open_MDIForm_by_Name("FrmEinstReorgFBSql")
                 ' Same rule as the MySQL page: the colour follows SQLFreischaltung at the moment
                 ' of the click.
-                If Me.SQLFreischaltung Then DirectCast(Einstform, FrmEinstReorgFBSql).PanelSQLFreischaltung.BackColor = Color.LightGreen Else DirectCast(Einstform, FrmEinstReorgFBSql).PanelSQLFreischaltung.BackColor = Color.LightPink
+                Dim frmReorgFBSql As FrmEinstReorgFBSql = TryCast(Einstform, FrmEinstReorgFBSql)
+                If Not IsNothing(frmReorgFBSql) Then
+                    If Me.SQLFreischaltung Then frmReorgFBSql.PanelSQLFreischaltung.BackColor = Color.LightGreen Else frmReorgFBSql.PanelSQLFreischaltung.BackColor = Color.LightPink
+                End If
             Case "REORG_FTPQUEUE"
                 Call Open_MDIForm_by_Name("FrmEinstReorgFTPBPQueue")
             Case "REORG_POSKORREKTUR"
