@@ -65,6 +65,7 @@ Public Class FrmEinstReorgArtikel
                     BGW_Thumbnail.WorkerReportsProgress = True
                     BGW_Thumbnail.WorkerSupportsCancellation = True
                 End If
+                Abbruch_Angefordert_Counter = 0
             Else
                 Abbruch_Angefordert_Counter = 0
                 Protokoll.WriteEntryProcedure("BGWUP_Thumbnail_Status = LAEUFT", 999)
@@ -471,6 +472,8 @@ Schritt_Zwei: ' das ist bei Standardvarianten
                         End Try
                     End While
                 Catch exx As Exception
+                    Protokoll.WriteErrorEntry("Fehler beim Prüfen der Ausprägungen (Artikel: " & ArtNr & "): " & exx.Message)
+                    MessageBox.Show("Die Prüfung wurde beim Artikel " & ArtNr & " mit einem Fehler beendet: " & exx.Message, "FEHLER", MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1)
                 End Try
 
                 pBarFortschritt.Visible = False
@@ -856,6 +859,7 @@ Schritt_ZweiX:
                     BGW_MediaFolder.WorkerReportsProgress = True
                     BGW_MediaFolder.WorkerSupportsCancellation = True
                 End If
+                Abbruch_Angefordert_Counter = 0
             Else
                 ' Same start-and-wait pattern as CmdResizeImage_Click, using
                 ' BGWUP_Mediafolder_Status.
@@ -968,16 +972,10 @@ Schritt_ZweiX:
                     DateiListe.Add(d.Filename)
                 End If
                 ' These entries are compared with s_media.path in the second phase, so they must
-                ' match that column's format. Example: ftpfolder "/shop/media/image" and file
-                ' "a.jpg" give "shop/media/image/a.jpg".
-                If ftpfolder.StartsWith("/") Then
-                    If Not PfadListe.Contains(Mid(ftpfolder, 2) & "/" & d.Filename) Then
-                        PfadListe.Add(Mid(ftpfolder, 2) & "/" & d.Filename)
-                    End If
-                Else
-                    If Not PfadListe.Contains(ftpfolder & d.Filename) Then
-                        PfadListe.Add(ftpfolder & d.Filename)
-                    End If
+                ' match that column's format, which leaves out the FTP root folder. Example:
+                ' ftpfolder "/shop/media/image" and file "a.jpg" give "media/image/a.jpg".
+                If Not PfadListe.Contains("media/image/" & d.Filename) Then
+                    PfadListe.Add("media/image/" & d.Filename)
                 End If
             Next
         Catch ex As Exception
@@ -997,7 +995,7 @@ Schritt_ZweiX:
         WorkBW.ReportProgress(100 * z / zmax, Progr)
         For Each dateiname In DateiListe
             ' gibt es die Bilddatei überhaupt noch ?
-            sqlstring = "Select id from s_media where s_media.path like  '%" & MySql.Data.MySqlClient.MySqlHelper.EscapeString(dateiname) & "';"
+            sqlstring = "Select id from s_media where s_media.path like  '%/" & MySql.Data.MySqlClient.MySqlHelper.EscapeString(dateiname).Replace("_", "\_").Replace("%", "\%") & "' or s_media.path like '" & MySql.Data.MySqlClient.MySqlHelper.EscapeString(dateiname).Replace("_", "\_").Replace("%", "\%") & "';"
             ' A result of 0 is treated as no matching s_media row. The file is then deleted
             ' without the album and article checks.
             MediaId = MySQLGetIDVALUE(sqlstring)
@@ -1286,9 +1284,9 @@ Schritt_Zwei:
 
         Next
 
-        ' Sends the numbers collected after the last full batch. This runs only when the final
-        ' rowcount is not a multiple of 250 and not zero.
-        If rowcount Mod 250 <> 0 And rowcount > 0 Then
+        ' Sends the numbers collected after the last full batch. This runs only when numbers
+        ' are left over.
+        If Artikelliste.Count > 0 Then
             Me.lblFortschritt.Text = "Daten werden weggeschrieben..."
             Me.Refresh()
             Shipping_Instock_setzen(Artikelliste)
