@@ -65,7 +65,7 @@ Public Class FrmEinstReorgBestellstatus
     End Sub
 
     ''' <summary>
-    ''' The grid and cmdKorrektur are disabled first. An early exit therefore leaves no button
+    ''' The grid, cmdKorrektur and cmdAllekorrigieren are disabled first. An early exit therefore leaves no button
     ''' acting on a stale list.
     ''' </summary>
     Sub Dgvaufbauen()
@@ -73,6 +73,7 @@ Public Class FrmEinstReorgBestellstatus
         With DGVKorrekturen
             .Enabled = False
             cmdKorrektur.Enabled = False
+            cmdAllekorrigieren.Enabled = False
             txtBestellung.Text = ""
         End With
         strsqlstatement = "Select * from Ablaufbestellstatus order by Ablaufbestellstatus.pos;"
@@ -180,6 +181,7 @@ Public Class FrmEinstReorgBestellstatus
             .StatusRowText = "Anzahl: " & MySQLDataset.Tables("KORREKTUR").Rows.Count.ToString
         End With
         cmdKorrektur.Enabled = True
+        cmdAllekorrigieren.Enabled = True
     End Sub
     Private Sub DGVKorrekturen_CellClick(source As Object, e As LightGrid.CellClickEventArgs) Handles DGVKorrekturen.CellClick
         DGVTabellenfelderClick(e)
