@@ -1,4 +1,6 @@
 Public Class FrmEinstReorgDiag
+    Private frmFortschrittsanzeige As FrmFortschrittsanzeige
+
     Private Sub CmdFeldzuweisungen_Click(sender As Object, e As EventArgs) Handles cmdFeldzuweisungen.Click
         Cursor.Current = Cursors.WaitCursor
 
@@ -92,7 +94,9 @@ Public Class FrmEinstReorgDiag
 
     Private Sub CmdBPFelder_Click(sender As Object, e As EventArgs) Handles cmdBPFelder.Click
         Dim p As Point
-        Dim frmFortschrittsanzeige As New FrmFortschrittsanzeige
+        If frmFortschrittsanzeige Is Nothing Then frmFortschrittsanzeige = New FrmFortschrittsanzeige
+        Dim bFehler As Boolean = False
+        Dim Fehlertext As String = ""
         p.X = MousePosition.X
         ' Within 100 px of the primary screen's working-area edge, the window is moved back by 100
         ' px. For example, mouse X 1850 on a 1920-wide area gives Left 1750.
@@ -135,12 +139,22 @@ Public Class FrmEinstReorgDiag
             BPFelder2Protokoll(BPTabellenname_Auswahl.VORGANGPOSITION)
             frmFortschrittsanzeige.PBarFortschritt.Value += 1
         Catch ex As Exception
-
+            bFehler = True
+            Fehlertext = ex.Message
+            Protokoll.WriteEntry("Fehler beim Schreiben der büro+ Daten ins Protokoll: " & ex.ToString, 999)
         End Try
         Cursor.Current = Cursors.Default
         frmFortschrittsanzeige.Visible = False
         cmdBPFelder.Enabled = True
-        MessageBox.Show("Routine abgearbeitet - alle Daten ins Protokoll geschrieben.")
+        If bFehler Then
+            MessageBox.Show("Routine abgebrochen - nicht alle Daten wurden ins Protokoll geschrieben." & vbCrLf & Fehlertext)
+        Else
+            MessageBox.Show("Routine abgearbeitet - alle Daten ins Protokoll geschrieben.")
+        End If
+    End Sub
+
+    Private Sub FrmEinstReorgDiag_FormClosed(sender As Object, e As FormClosedEventArgs) Handles Me.FormClosed
+        If frmFortschrittsanzeige IsNot Nothing Then frmFortschrittsanzeige.Dispose()
     End Sub
 
     Private Sub RadZuweisungenunterschiedliche_Click(sender As Object, e As EventArgs) Handles radZuweisungenunterschiedliche.Click
