@@ -271,7 +271,7 @@ Public Class FrmEinstReorgFTPBPQueue
     End Sub
 
     Private Sub CmdCSVExport_Click(sender As System.Object, e As System.EventArgs) Handles CmdCSVExport.Click
-        ExportDataset2CSV_Dialog(FBDataset, FBTabellenname)
+        ExportDataset2CSV_Dialog(FBDataset, "MediaQueue")
     End Sub
 
     Private Sub CmdShopIDZuweisung_Click(sender As Object, e As EventArgs) Handles CmdShopIDZuweisung.Click
