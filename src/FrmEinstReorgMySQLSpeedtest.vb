@@ -5,9 +5,14 @@ Public Class FrmEinstReorgMySQLSpeedtest
 
     ''' <summary>
     ''' Every cancel path leaves DoWork before the final drop, so the test table can remain. Errors
-    ''' are swallowed so closing is never blocked.
+    ''' are swallowed so closing is never blocked. While the test runs, the worker is only asked to
+    ''' stop; its completion then drops the table.
     ''' </summary>
     Private Sub FrmEinstReorgMySQLSpeedtest_FormClosing(sender As Object, e As FormClosingEventArgs) Handles MyBase.FormClosing
+        If BGWSpeedtest.IsBusy Then
+            BGWSpeedtest.CancelAsync()
+            Exit Sub
+        End If
         Try
             If MySQLExistsTable("CSSPEEDTEST") Then
                 MySQLExecuteSQLNonQuery("Drop table CSSPEEDTEST;", False)
@@ -238,6 +243,7 @@ TEST_FEHLER:
 
     Private Sub BGWSpeedtest_ProgressChanged(sender As Object, e As System.ComponentModel.ProgressChangedEventArgs) Handles BGWSpeedtest.ProgressChanged
         Dim BGWProgress As BGWProgress = CType(e.UserState, mdlAllgemein.BGWProgress)
+        If IsDisposed Then Exit Sub
 
         If BGWProgress.Art = BGWProgressArt.FEHLER Then
             txtAblauf.Text += vbNewLine & BGWProgress.Meldung
@@ -257,6 +263,16 @@ TEST_FEHLER:
     End Sub
 
     Private Sub BGWSpeedtest_RunWorkerCompleted(sender As Object, e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles BGWSpeedtest.RunWorkerCompleted
+        If IsDisposed Then
+            ' The form was closed while the test ran.
+            Try
+                If MySQLExistsTable("CSSPEEDTEST") Then
+                    MySQLExecuteSQLNonQuery("Drop table CSSPEEDTEST;", False)
+                End If
+            Catch ex As Exception
+            End Try
+            Exit Sub
+        End If
         If e.Error IsNot Nothing Then
             ' Fehler beim starten
             Meldung = "Ein Fehler ist beim Speedtest aufgetreten." & vbNewLine
