@@ -112,9 +112,16 @@ Public Class FrmEinstReorgPosKorrektur
             zaehler = 0
             BestellPositionenIDs.Clear()
             For Each s As String In BestellPositionen
-                ' Each comma-separated entry must be an integer. An empty or non-numeric entry
-                ' makes CType throw.
-                i = CType(s, Integer)
+                ' Each comma-separated entry must be an integer. Empty entries are skipped, and a
+                ' non-numeric entry cancels the run with a message.
+                If s.Trim() = "" Then Continue For
+                Try
+                    i = CType(s, Integer)
+                Catch ex As Exception
+                    pbarFortschritt.Visible = False
+                    MessageBox.Show("Ungültige Bestellposition: " & s)
+                    Exit Sub
+                End Try
                 ' Repeated IDs are passed on only once.
                 If Not (BestellPositionenIDs.Contains(i)) Then BestellPositionenIDs.Add(i)
                 '#### Fortschrittsanzeige aktualisieren
