@@ -81,11 +81,14 @@ Partial Public Class FrmEinstReorgWartung
         SqlString += " LEFT OUTER JOIN `s_articles_details` ON (`s_articles_attributes`.`articledetailsID` = `s_articles_details`.`id`)"
         SqlString += " where s_articles_details.id is null;"
 
-        MySQLFillDataset("s_articles_attributes", 461, "", SqlString, "")
+        If Not MySQLFillDataset("s_articles_attributes", 461, "", SqlString, "") Then
+            grpBoxArt.Style.BackColor = Color.Pink
+            lblArtProbleme.Text = "Die Prüfung der Artikelattribute ist fehlgeschlagen (Protokoll ansehen)."
+        End If
         Protokoll.WriteEntryProcedure(SqlString, 10)
 
-        ' If reading the result table throws, the count falls back to 0, so the failure shows as
-        ' no problem and is only visible in the log.
+        ' A failed query marks the group pink, so the unknown state is not shown as in order.
+        ' Details are in the log.
         Try
             iCount = MySQLDataset.Tables("s_articles_attributes").Rows.Count
         Catch ex As Exception
@@ -111,7 +114,10 @@ Partial Public Class FrmEinstReorgWartung
         SqlString += " `s_articles_attributes`.`id` IS NULL"
 
         Protokoll.WriteEntryProcedure(SqlString, 10)
-        MySQLFillDataset("s_articles_attributes", 461, "", SqlString, "")
+        If Not MySQLFillDataset("s_articles_attributes", 461, "", SqlString, "") Then
+            grpBoxArt.Style.BackColor = Color.Pink
+            lblArtProbleme.Text = "Die Prüfung der Artikelattribute ist fehlgeschlagen (Protokoll ansehen)."
+        End If
 
         Try
             iCount = MySQLDataset.Tables("s_articles_attributes").Rows.Count
@@ -395,7 +401,10 @@ Partial Public Class FrmEinstReorgWartung
         SqlString += " LEFT OUTER JOIN `s_categories` ON (`s_categories_attributes`.`categoryID` = `s_categories`.`id`)"
         SqlString += " where s_categories.id is null;"
 
-        MySQLFillDataset("s_categories", 370, "", SqlString, "")
+        If Not MySQLFillDataset("s_categories", 370, "", SqlString, "") Then
+            grpBoxArtKat.Style.BackColor = Color.Pink
+            lblArtKatProbleme.Text = "Die Prüfung der Artikelkategorieattribute ist fehlgeschlagen (Protokoll ansehen)."
+        End If
         Protokoll.WriteEntryProcedure(SqlString, 10)
 
         Try
@@ -420,7 +429,10 @@ Partial Public Class FrmEinstReorgWartung
         SqlString += " `s_categories_attributes`.`id` IS NULL and s_categories.id<>1"
 
         Protokoll.WriteEntryProcedure(SqlString, 10)
-        MySQLFillDataset("s_categories", 370, "", SqlString, "")
+        If Not MySQLFillDataset("s_categories", 370, "", SqlString, "") Then
+            grpBoxArtKat.Style.BackColor = Color.Pink
+            lblArtKatProbleme.Text = "Die Prüfung der Artikelkategorieattribute ist fehlgeschlagen (Protokoll ansehen)."
+        End If
         Protokoll.WriteEntryProcedure(SqlString, 10)
 
         Try
