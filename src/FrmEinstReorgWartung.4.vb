@@ -353,6 +353,7 @@ Partial Public Class FrmEinstReorgWartung
             lblDoppelteKategorien.Text = "Fehler: " & ex.Message
             Exit Sub
         End Try
+        If IsNothing(tab) Then Exit Sub
 
         ' Each duplicated office category number is mapped to the shop id stored on the office
         ' category. Number 0, categories not found by GotoKey, and categories without a shop id
@@ -390,12 +391,16 @@ Partial Public Class FrmEinstReorgWartung
         ' Kategorien
         For Each SwId In SwIDListe
             ' All rows that reference a surplus shop category are removed from these shop tables:
-            ' article assignments, attributes and banners.
+            ' article assignments, attributes and banners. The surplus category row itself is
+            ' removed as well, unless categories still hang below it.
             MySQLExecuteSQLNonQuery("Delete from s_articles_categories where categoryID=" & SwId.ToString, False)
             MySQLExecuteSQLNonQuery("Delete from s_articles_categories_ro where categoryID=" & SwId.ToString, False)
             MySQLExecuteSQLNonQuery("Delete from s_articles_categories_seo where category_id=" & SwId.ToString, False)
             MySQLExecuteSQLNonQuery("Delete from s_categories_attributes where categoryID=" & SwId.ToString, False)
             MySQLExecuteSQLNonQuery("Delete from s_emarketing_banners where categoryID=" & SwId.ToString, False)
+            If MySQLGetRecordcount("s_categories", "where parent=" & SwId.ToString) = 0 Then
+                MySQLExecuteSQLNonQuery("Delete from s_categories where id=" & SwId.ToString, False)
+            End If
         Next
 
         ' If anything was removed, all sync mappings are cleared, not only those of the
