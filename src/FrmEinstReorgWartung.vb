@@ -70,9 +70,9 @@ Partial Public Class FrmEinstReorgWartung
             ' difference, even in spelling only, shows as a mismatch.
             collationorderordernumber = MySQLGetCollationField("s_order", "ordernumber")
             collationpaypalordernumber = MySQLGetCollationField("s_plugin_paypal_installments_financing", "orderNumber")
-            ' The flag set here is the instruction table's flag, not the financing table's.
+            ' The flag set here is the financing table's flag.
             If collationorderordernumber = collationpaypalordernumber Then
-                s_payment_paypal_plus_payment_instruction_exists = True
+                s_plugin_paypal_installments_financing_exists = True
                 Meldung = "Das Tabellefeld 'orderNumber' der Paypaltabellefinancial hat die richtige Collation - alles in Ordnung."
                 Protokoll.WriteEntryProcedure(Meldung, 999)
                 lbls_plugin_paypal_installments_financingFieldCollation.Text = Meldung
