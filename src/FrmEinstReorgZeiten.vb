@@ -84,14 +84,15 @@ Public Class FrmEinstReorgZeiten
             ' Set before the worker starts; RunWorkerCompleted replaces it with FERTIG or ABBRUCH.
             BGWReorg_Status = BGW_Status.LAEUFT
 
-            ' Because the field is WithEvents, assigning a new worker re-attaches the DoWork,
-            ' ProgressChanged and RunWorkerCompleted handlers. The new worker must get the same
-            ' two flags as in the designer.
+            ' A worker still running from an earlier, abandoned run is kept; no second run is
+            ' started until it has ended.
             If BGW_ReorgSCSWFlex.IsBusy Then
-                BGW_ReorgSCSWFlex.Dispose()
-                BGW_ReorgSCSWFlex = New ComponentModel.BackgroundWorker
-                BGW_ReorgSCSWFlex.WorkerReportsProgress = True
-                BGW_ReorgSCSWFlex.WorkerSupportsCancellation = True
+                lblMeldung.Text = "Vorheriger Lauf ist noch aktiv - bitte später erneut starten."
+                lblMeldung.Style.BackColor = Color.Pink
+                lblMeldung.Visible = True
+                cmdAbbruch.Visible = False
+                pBarFortschritt.Visible = False
+                Exit Sub
             End If
 
 
@@ -514,8 +515,8 @@ LABHauptartikel_Ende:
     End Sub
 
     ''' <summary>
-    ''' Each click raises the counter. From the fourth click on, a busy worker is discarded and
-    ''' replaced, and the wait loop stops waiting.
+    ''' Each click raises the counter. From the fourth click on, the wait loop stops waiting; a
+    ''' busy worker keeps running until it ends.
     ''' </summary>
     Private Sub CmdAbbruch_Click(sender As System.Object, e As System.EventArgs) Handles cmdAbbruch.Click
 
@@ -523,15 +524,6 @@ LABHauptartikel_Ende:
 
         If BGW_ReorgSCSWFlex.IsBusy Then
             BGW_ReorgSCSWFlex.CancelAsync()
-        End If
-
-        If Abbruch_Angefordert_Counter > 3 Then
-            If BGW_ReorgSCSWFlex.IsBusy Then
-                BGW_ReorgSCSWFlex.Dispose()
-                BGW_ReorgSCSWFlex = New ComponentModel.BackgroundWorker
-                BGW_ReorgSCSWFlex.WorkerReportsProgress = True
-                BGW_ReorgSCSWFlex.WorkerSupportsCancellation = True
-            End If
         End If
 
         lblMeldung.Text = "Abbruch angefordert..."
@@ -687,8 +679,8 @@ LABHauptartikel_Ende:
 
         ' Walks every ERP article until Eof, reading the current shop id from the parameter-named
         ' field, where null counts as 0.
-        BPArtikel.First
         BPArtikel.Indices("nr").Select()
+        BPArtikel.First
 
         ArtikelRekordanzahl = BPArtikel.RecordCount
 
@@ -1134,9 +1126,16 @@ MI_End:
                     scswwShopID_in_BP = IntegerNotDBNull(BPArtikelkategorien.Fields(FB_SCSWWSHOPID).Value, 0)
 
                     If scswwShopID_in_BP = 0 Then
-                        BPArtikelkategorien_Edit()
-                        BPArtikelkategorien.Fields(FB_SCSWWSHOPID).Value = IntegerNotDBNull(re1("id"), 0)
-                        BPArtikelkategorien.Post()
+                        Try
+                            BPArtikelkategorien_Edit()
+                            BPArtikelkategorien.Fields(FB_SCSWWSHOPID).Value = IntegerNotDBNull(re1("id"), 0)
+                            BPArtikelkategorien.Post()
+                        Catch ex As Exception
+                            Meldung = "Die Kategorie mit der ShopConnectNr: " & hshopconnect_nr & " konnte nicht bearbeitet werden: " & ex.Message
+                            Protokoll.WriteErrorEntry(Meldung)
+                            BPArtikelkategorien.Cancel()
+                            Fehler = True
+                        End Try
                     Else
                         If Not scswwShopID_in_BP = IntegerNotDBNull(re1("id"), 0) Then
                             Meldung = "Bei der Kategorie: '" & StringNOTDBNull(BPArtikelkategorien.Fields("Bez").Text, "") & "' (Nr: " & BPArtikelkategorien.Fields("Nr").Value.ToString & ") ist die Shop-ID: " & scswwShopID_in_BP.ToString & " hinterlegt. Es müsste aber die " & IntegerNotDBNull(re1("id"), 0).ToString & " sein!"
