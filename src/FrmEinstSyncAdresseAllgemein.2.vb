@@ -49,8 +49,8 @@ Partial Public Class FrmEinstSyncAdresseAllgemein
               & "Feldzuweisung='" & Adresse_Upload_Bedingung & "' " _
               & "where Feldzuweisungen.feldname='adresse_upload_bedingung';"
             End If
-            ' This UPDATE only changes an existing row. The Load handler makes sure the contact
-            ' person row exists, but not this address row.
+            ' This UPDATE only changes an existing row. The Load handler makes sure both the
+            ' address row and the contact person row exist.
             FBExecuteSQLNonQuery(Query, Nothing, "")
 
         Catch ex As Exception
@@ -145,6 +145,22 @@ Partial Public Class FrmEinstSyncAdresseAllgemein
         Query = "Select Feldzuweisung from Feldzuweisungen where Feldname='adresse_upload_bedingung';"
         ' The sentinel is returned when the query finds no row.
         AdresseUploadBedingungText = FBGetOneStringValue(Query, "FEHLERFEHLERFEHLER", Nothing)
+        If AdresseUploadBedingungText = "FEHLERFEHLERFEHLER" Then
+            Query = "Insert into Feldzuweisungen (Feldname,Feldtyp,Feldbeschreibung,"
+            Query += " Zieltabelle,Feldzuweisung,VORGABE,"
+            Query += " Vorgabebez,Feldnoupdate,HTML,"
+            Query += " HTML_SCHRIFTART, Pflicht,UpOrDown,"
+            Query += "  inaktiv,Feldlaenge,Gesperrt, "
+            Query += " Protokollstufe,History,Invisible) values "
+            Query += "('adresse_upload_bedingung','BOOLEAN','Adresse in den Shop synchronisieren?',"
+            Query += " 'allgemein','True','True',"
+            Query += " 'True bedeutet alle übertragen','FALSE','FALSE',"
+            Query += " 'FALSE','FALSE','UP',"
+            Query += " 'FALSE',1,'FALSE',"
+            Query += " 0,'FALSE',0);"
+            FBExecuteSQLNonQuery(Query, Nothing, "")
+            AdresseUploadBedingungText = "True"
+        End If
         txtAdresse_Upload_Bedingung.Text = AdresseUploadBedingungText
 
 
