@@ -318,6 +318,10 @@ Public Class FrmEinstSyncAdresseDownload
             Cmd.Parameters.AddWithValue("@ID", CInt(lblID.Text))
             If Not FBExecuteQueryWithParameter(Cmd).Result Then
                 Cmd.Dispose()
+                Meldung = "Die Feldzuweisung " & lblFeldname.Text & " konnte nicht gespeichert werden."
+                Protokoll.WriteErrorEntry(Meldung)
+                MessageBox.Show(Meldung)
+                Exit Sub
             End If
             Try
                 Cmd.Dispose()
@@ -766,6 +770,9 @@ Public Class FrmEinstSyncAdresseDownload
         End If
 
         Cursor.Current = Cursors.WaitCursor
+        If lblID.Text <> "" And lblID.Text <> "ID" Then
+            FeldzuweisungSpeichern()
+        End If
         ' Suppresses saving and per-row side effects while rows are clicked programmatically. It
         ' must be reset below even when a row fails.
         LupenFeldercheck = True
