@@ -20,7 +20,7 @@ Public Class FrmEinstSyncArtikDokumente
             Try
                 ' The used-identifier list is built from the unescaped text.
                 IDF = LL_Get_UsedIdentifierslist(txtArtikDokumentUebernehmen.Text)
-                Dim SQL As String = "Update Feldzuweisungen set Feldzuweisung='" & Uebersetzung & "', UsedIdentifiers='" & IDF & "' where Feldzuweisungen.feldname='artikdokumentuebernehmen';"
+                Dim SQL As String = "Update Feldzuweisungen set Feldzuweisung='" & Uebersetzung & "', UsedIdentifiers='" & IDF & "' where Feldzuweisungen.feldname='artikdokumentuebernehmen' and subshop=-1;"
                 Dim ERRORSTRING As String = ""
                 FBExecuteSQLNonQuery(SQL, Nothing, ERRORSTRING)
             Catch ex As Exception
@@ -152,7 +152,7 @@ Public Class FrmEinstSyncArtikDokumente
             ' The saved value may be the full item text "Nr - Suchbeg". It is cut back to the
             ' number so it can be matched against the item prefix "Nr -".
             If InStr(BPVorschauDemoArtikNr, " -") > 0 Then
-                BPVorschauDemoArtikNr = Strings.Left(BPVorschauDemoArtikNr, InStr(BPVorschauDemoArtikNr, "-") - 1)
+                BPVorschauDemoArtikNr = Strings.Left(BPVorschauDemoArtikNr, InStr(BPVorschauDemoArtikNr, " -") - 1)
                 BPVorschauDemoArtikNr = Trim(BPVorschauDemoArtikNr)
             End If
             For i = 0 To ComboBPVorschauDemoArtikNr.Items.Count - 1
