@@ -105,7 +105,8 @@ Public Class FrmEinstSyncArtikEigenschaften
         If BPVorschauDemoArtikNr <> "" Then ComboBPVorschauDemoArtikNr.Text = BPVorschauDemoArtikNr
 
         ' On first show the combo is not yet green, so these calls only mark the property preview
-        ' pink. The real preview follows once the timer has looked up the restored article number.
+        ' pink and write the set expression back unchanged. The real preview follows once the
+        ' timer has looked up the restored article number.
         SetVorschauEigenschaft()
         SetVorschauEigenschaftSet()
     End Sub
@@ -202,7 +203,7 @@ Public Class FrmEinstSyncArtikEigenschaften
             ' Evaluation uses the variables loaded by the last article lookup. A ¶ in the result
             ' is shown as a line break.
             sMeldung = Replacestr(CType(LL.EvaluateExpression(value, False), String), "¶", vbNewLine)
-            sMeldung = Replacestr(sMeldung, vbCr, vbCrLf)
+            sMeldung = Replacestr(Replacestr(sMeldung, vbCrLf, vbCr), vbCr, vbCrLf)
             txtVorschauEigenschaft.Text = sMeldung
             txtVorschauEigenschaft.Style.BackColor = Color.LightGreen
         Catch ex As Exception
@@ -216,10 +217,6 @@ Public Class FrmEinstSyncArtikEigenschaften
     Sub SetVorschauEigenschaftSet()
 
         Dim value As String = txtSCSW_EIGENSCHAFTENSET.Text
-        ' Same colour gate as the property preview, but without painting the preview pink.
-        If ComboBPVorschauDemoArtikNr.BackColor <> Color.LightGreen Then
-            Exit Sub
-        End If
 
         Dim sMeldung As String
         Try
@@ -235,10 +232,16 @@ Public Class FrmEinstSyncArtikEigenschaften
 
         End Try
 
+        ' Only the evaluation waits for the demo article (green combo); the expression is saved
+        ' above. The preview is not painted pink.
+        If ComboBPVorschauDemoArtikNr.BackColor <> Color.LightGreen Then
+            Exit Sub
+        End If
+
 
         Try
             sMeldung = Replacestr(CType(LL.EvaluateExpression(value, False), String), "¶", vbNewLine)
-            sMeldung = Replacestr(sMeldung, vbCr, vbCrLf)
+            sMeldung = Replacestr(Replacestr(sMeldung, vbCrLf, vbCr), vbCr, vbCrLf)
             lblSCSW_EIGENSCHAFTENSET_vorschau.Text = sMeldung
             lblSCSW_EIGENSCHAFTENSET_vorschau.Style.BackColor = Color.LightGreen
         Catch ex As Exception
