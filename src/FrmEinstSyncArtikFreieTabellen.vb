@@ -121,6 +121,7 @@ Public Class FrmEinstSyncArtikFreieTabellen
                 Catch ex As Exception
 
                 End Try
+                oDataSet = Nothing
                 Try
                     oDataSet = BPapp.DataSetInfos.Item("FreieTabelle" & strFreieTabellenIndex)
                 Catch
@@ -192,9 +193,9 @@ Public Class FrmEinstSyncArtikFreieTabellen
             Me.chkFT001Use.Enabled = True
             Me.cmdFT001prüfen.Enabled = False
         Else
-            Me.ComboFT001RefField.Enabled = True
-            Me.ComboFT001RefIndex.Enabled = True
-            Me.cmdFT001prüfen.Enabled = True
+            Me.ComboFT001RefField.Enabled = (Me.ComboFT001RefField.Items.Count > 0)
+            Me.ComboFT001RefIndex.Enabled = (Me.ComboFT001RefIndex.Items.Count > 0)
+            Me.cmdFT001prüfen.Enabled = Me.ComboFT001RefField.Enabled And Me.ComboFT001RefIndex.Enabled
             Me.chkFT001Use.Enabled = False
         End If
         'FT002
@@ -204,9 +205,9 @@ Public Class FrmEinstSyncArtikFreieTabellen
             Me.chkFT002Use.Enabled = True
             Me.cmdFT002prüfen.Enabled = False
         Else
-            Me.ComboFT002RefField.Enabled = True
-            Me.ComboFT002RefIndex.Enabled = True
-            Me.cmdFT002prüfen.Enabled = True
+            Me.ComboFT002RefField.Enabled = (Me.ComboFT002RefField.Items.Count > 0)
+            Me.ComboFT002RefIndex.Enabled = (Me.ComboFT002RefIndex.Items.Count > 0)
+            Me.cmdFT002prüfen.Enabled = Me.ComboFT002RefField.Enabled And Me.ComboFT002RefIndex.Enabled
             Me.chkFT002Use.Enabled = False
         End If
         'FT003
@@ -216,9 +217,9 @@ Public Class FrmEinstSyncArtikFreieTabellen
             Me.chkFT003Use.Enabled = True
             Me.cmdFT003prüfen.Enabled = False
         Else
-            Me.ComboFT003RefField.Enabled = True
-            Me.ComboFT003RefIndex.Enabled = True
-            Me.cmdFT003prüfen.Enabled = True
+            Me.ComboFT003RefField.Enabled = (Me.ComboFT003RefField.Items.Count > 0)
+            Me.ComboFT003RefIndex.Enabled = (Me.ComboFT003RefIndex.Items.Count > 0)
+            Me.cmdFT003prüfen.Enabled = Me.ComboFT003RefField.Enabled And Me.ComboFT003RefIndex.Enabled
             Me.chkFT003Use.Enabled = False
         End If
     End Sub
