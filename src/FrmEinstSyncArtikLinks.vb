@@ -165,8 +165,8 @@ Public Class FrmEinstSyncArtikLinks
         Try
             ' Line marks (¶) and carriage returns from the evaluated formula become line breaks,
             ' so each link appears on its own preview line.
-            VorschauInhalt = Replacestr(CStr(LL19.LL.EvaluateExpression(Formel, False)), "¶", vbCrLf)
-            VorschauInhalt = Replacestr(VorschauInhalt, Chr(13), vbCrLf)
+            VorschauInhalt = Replacestr(CStr(LL19.LL.EvaluateExpression(Formel, False)), "¶", Chr(13))
+            VorschauInhalt = Replacestr(Replacestr(VorschauInhalt, vbCrLf, Chr(13)), Chr(13), vbCrLf)
             lblVorschauLinks.Text = VorschauInhalt
             lblVorschauLinks.Style.BackColor = Color.LightGreen
         Catch ex As Exception
