@@ -155,7 +155,7 @@ Partial Public Class FrmEinstSyncArtikPreise
                 AddHandler ctl.KeyDown, AddressOf PreisKeyDown
                 AddHandler ctl.TextChanged, AddressOf PreisTextChanged
             End If
-            If ctl.Name.ToUpper = "SWPRICE" Then AktuellesControl = ctl
+            If ctl.Name.ToUpper = "TXTSWPRICE" Then AktuellesControl = ctl
         Next
 
         'Die Preisgruppen aufzählen
