@@ -676,7 +676,7 @@ Public Class FrmEinstSyncArtikUploadTranslate
             MySQLFillDataset("s_attribute_configuration", 543, "", Sql, "")
             For Each reader As DataRow In MySQLDataset.Tables("s_attribute_configuration").Rows
                 Feld.Feldname = "__attribute_" & reader("column_name").ToString
-                Feld.Feldbeschreibung = "Attributfeld " & StringNOTDBNull(reader("help_text"), "")
+                Feld.Feldbeschreibung = "Attributfeld " & Replacestr(StringNOTDBNull(reader("help_text"), ""), "'", "''")
                 Feld.Vorgabe = ""
                 Feld.Vorgabebez = "Attributfeld - Werte, die nicht benötigt werden auf ''inaktiv'' und ''nicht aktualisieren'' setzen"
                 Felddaten.Add(Feld)
@@ -1072,7 +1072,7 @@ Public Class FrmEinstSyncArtikUploadTranslate
     ''' Copies assignment, UsedIdentifiers and flags from the selected subshop to the target,
     ''' matched by field name. Rows missing in the target are not created, so the field list must
     ''' already exist there. Every Feldzuweisungen row of the source subshop is read, not only the
-    ''' translation rows.
+    ''' translation rows, and each updates the target row with the same target and source table.
     ''' </summary>
     Private Sub CmdKopieren_Click(sender As Object, e As EventArgs) Handles cmdKopieren.Click
         Dim SubShop_Ori As Integer
@@ -1106,7 +1106,7 @@ Public Class FrmEinstSyncArtikUploadTranslate
             Sql = Sql & " FELDNOUPDATE=@FELDNOUPDATE,"
             Sql = Sql & " HTML=@HTML,"
             Sql = Sql & " HTML_SCHRIFTART=@HTML_SCHRIFTART"
-            Sql = Sql & " where Feldzuweisungen.Feldname=@Feldname and subshop=" & SubShop_Ziel.ToString & ";"
+            Sql = Sql & " where Feldzuweisungen.Feldname=@Feldname and subshop=" & SubShop_Ziel.ToString & " and coalesce(Feldzuweisungen.Zieltabelle,'')=@Zieltabelle and coalesce(Feldzuweisungen.Quelltabelle,'')=@Quelltabelle;"
             Fb = New FirebirdSql.Data.FirebirdClient.FbCommand(Sql)
             Fb.Parameters.AddWithValue("@Feldzuweisung", Datensatz("Feldzuweisung").ToString)
             Fb.Parameters.AddWithValue("@USEDIDENTIFIERS", Datensatz("USEDIDENTIFIERS").ToString)
@@ -1115,6 +1115,8 @@ Public Class FrmEinstSyncArtikUploadTranslate
             Fb.Parameters.AddWithValue("@HTML", Datensatz("HTML").ToString)
             Fb.Parameters.AddWithValue("@HTML_SCHRIFTART", Datensatz("HTML_SCHRIFTART").ToString)
             Fb.Parameters.AddWithValue("@Feldname", Datensatz("Feldname").ToString)
+            Fb.Parameters.AddWithValue("@Zieltabelle", Datensatz("Zieltabelle").ToString)
+            Fb.Parameters.AddWithValue("@Quelltabelle", Datensatz("Quelltabelle").ToString)
             If FBExecuteQueryWithParameter(Fb).Result = False Then Fb.Dispose()
             Fb.Dispose()
         Next
