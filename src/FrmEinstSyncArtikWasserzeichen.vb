@@ -454,6 +454,8 @@ Public Class FrmEinstSyncArtikWasserzeichen
         If ISBildLoeschbar = False And I = 150 Then
             Meldung = "Das Bild " & Dateiname & " kann nicht gelöscht werden."
             Protokoll.WriteErrorEntry("Wasserzeichen: cmdBildLaden_Click: " & Meldung)
+            Bildherkunft = "RES"
+            Me.PBOriginal.Image = My.Resources.Resources.Wasserzeichen
             Exit Sub
         End If
         BPBildstruktur = New BPBildstruktur
@@ -541,7 +543,11 @@ Public Class FrmEinstSyncArtikWasserzeichen
                 Wasserzeichen.USE_TEXT = False
             End If
 
+            Dim AltesBild As Image = Me.PBBild.Image
             Me.PBBild.Image = WasserzeichenEinbinden()
+            If (AltesBild Is Nothing) = False AndAlso (AltesBild Is Me.PBBild.Image) = False Then
+                AltesBild.Dispose()
+            End If
 
             ' After the watermark is built, the edit box font is restored from the stored font
             ' string.
@@ -580,7 +586,7 @@ Public Class FrmEinstSyncArtikWasserzeichen
         If chkWatermark_use_Graphic.Checked = True Then
             BPMandant.First()
             Dateiname = TempOrdner_Artikel & "\LOGO.*"
-            If (IO.File.Exists(Dateiname) = True) Then
+            If (IO.Directory.Exists(TempOrdner_Artikel) AndAlso IO.Directory.GetFiles(TempOrdner_Artikel, "LOGO.*").Length > 0) Then
                 Try
                     Kill(Dateiname)
                 Catch ex As Exception
@@ -628,7 +634,7 @@ Public Class FrmEinstSyncArtikWasserzeichen
                 Dim fs As FileStream
                 fs = File.Open(BPBildstruktur.GET_Bildname_mit_Endung, FileMode.Open)
                 Dim Bild As Image
-                Bild = Image.FromStream(fs)
+                Bild = Image.FromStream(New MemoryStream(New BinaryReader(fs).ReadBytes(CInt(fs.Length))))
                 fs.Close()
                 Me.PBoxWZB.Image = Bild
 
