@@ -110,7 +110,7 @@ Public Class FrmEinstSyncArtikZubehoer
         BPArtikelZusaetze.Fields("ARTNR").AsString = comboBPVorschauDemoZubArtikNr.Text
         If Not BPArtikelZusaetze.GotoKey Then
             lblVorschauZubehör.Text = "<DER ZUBEHÖRARTIKEL KANN NICHT GEFUNDEN WERDEN>"
-            ComboBPVorschauDemoArtikNr.BackColor = Color.LightGreen
+            comboBPVorschauDemoZubArtikNr.BackColor = Color.LightPink
             lblVorschauZubehör.Style.BackColor = Color.LightPink
             cmdLL_FX_Zubehoer.Enabled = False
             Exit Sub
