@@ -401,6 +401,7 @@ Public Class FrmEinstSyncHerstellerUpload
         ' database, and an empty assignment clears them. A failed update is ignored.
         If experession = "" Then
             lblVorschau.Text = ""
+            lblPlausibilitätsprüfung.Visible = False
             Try
                 cmdUsedIdentifiers = New FbCommand("Update Feldzuweisungen set UsedIdentifiers='' where ID=@ID;")
                 cmdUsedIdentifiers.Parameters.AddWithValue("@ID", CInt(lblID.Text))
@@ -578,6 +579,7 @@ Public Class FrmEinstSyncHerstellerUpload
         ' While this flag is True, selecting a row neither saves the previous row nor runs
         ' Formular_CheckGesperrt, and the grid is not recoloured per row. It must be reset after
         ' the loop.
+        FeldzuweisungSpeichern()
         LupenFeldercheck = True
 
 
