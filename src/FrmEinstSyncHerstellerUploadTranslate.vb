@@ -281,9 +281,13 @@ Public Class FrmEinstSyncHerstellerUploadTranslate
         txtVorgabe.Text = StringNOTDBNull(DGVFelder.Rows(Zelle.Cell.Row.Index).Cells(HashSpaltenindex("VORGABE")).Text, "")
         chkGesperrt.Checked = BooleanNotDBnull(DGVFelder.Rows(Zelle.Cell.Row.Index).Cells(HashSpaltenindex("GESPERRT")).Text, False)
         ' Kept last: its TextChanged runs the preview, which reads the labels and checkboxes set
-        ' above. If the text equals the previous row's, no TextChanged fires and no preview is
-        ' computed.
-        txtFeldzuweisung.Text = StringNOTDBNull(DGVFelder.Rows(Zelle.Cell.Row.Index).Cells(HashSpaltenindex("FELDZUWEISUNG")).Text, "")
+        ' above. If the text equals the previous row's, no TextChanged fires, so the preview is
+        ' computed directly.
+        If txtFeldzuweisung.Text = StringNOTDBNull(DGVFelder.Rows(Zelle.Cell.Row.Index).Cells(HashSpaltenindex("FELDZUWEISUNG")).Text, "") Then
+            Feldzuweisung_Textchange()
+        Else
+            txtFeldzuweisung.Text = StringNOTDBNull(DGVFelder.Rows(Zelle.Cell.Row.Index).Cells(HashSpaltenindex("FELDZUWEISUNG")).Text, "")
+        End If
 
         ' Shown after the type when above 0, e.g. "metaTitle - STRING(255) : Meta Titel".
         intZeichenzahl = CInt(IntegerNotDBNull(DGVFelder.Rows(Zelle.Cell.Row.Index).Cells(HashSpaltenindex("FELDLAENGE")).Text, 0))
@@ -718,6 +722,7 @@ Public Class FrmEinstSyncHerstellerUploadTranslate
         End If
 
         System.Windows.Forms.Cursor.Current = Cursors.WaitCursor
+        FeldzuweisungSpeichern()
         ' Prevents every simulated click from saving the previous row and recolouring the grid.
         LupenFeldercheck = True
         For idx = 0 To DGVFelder.Rows.Count - 1
