@@ -8,18 +8,21 @@ Public Class FrmEinstSyncKategorieAllgemein
             " where Feldzuweisungen.Quelltabelle='ARTIKELKATEGORIEN' and zieltabelle='s_categories' and Feldname='ID';"
         Dim Fehler As String = ""
         FBExecuteSQLNonQuery(SQL, Nothing, Fehler)
+        If Fehler <> "" Then MessageBox.Show("Fehler beim Speichern der Feldzuweisung: " & Fehler)
 
         SQL = "Update Feldzuweisungen set " &
             " Vorgabe='ARTIKELKATEGORIEN." & txtBPARTKATSelFeld_SCSWWSHOPID.Text.ToUpper.Replace("'", "''") & "'" &
             " where Feldzuweisungen.Quelltabelle='ARTIKELKATEGORIEN' and zieltabelle='s_categories' and Feldname='ID';"
         Fehler = ""
         FBExecuteSQLNonQuery(SQL, Nothing, Fehler)
+        If Fehler <> "" Then MessageBox.Show("Fehler beim Speichern der Feldzuweisung: " & Fehler)
 
         SQL = "Update Feldzuweisungen set " &
             " UsedIdentifiers='ARTIKELKATEGORIEN." & txtBPARTKATSelFeld_SCSWWSHOPID.Text.ToUpper.Replace("'", "''") & "'" &
             " where Feldzuweisungen.Quelltabelle='ARTIKELKATEGORIEN' and zieltabelle='s_categories' and Feldname='ID';"
         Fehler = ""
         FBExecuteSQLNonQuery(SQL, Nothing, Fehler)
+        If Fehler <> "" Then MessageBox.Show("Fehler beim Speichern der Feldzuweisung: " & Fehler)
 
         Pure_Formularfelder_Schreiben(Me, "APPPARAMETER", Nothing, Nothing)
     End Sub
