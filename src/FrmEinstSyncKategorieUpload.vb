@@ -182,6 +182,7 @@ Public Class FrmEinstSyncKategorieUpload
         chkGesperrt.Checked = BooleanNotDBnull(DGVFelder.Rows(Zelle.Cell.Row.Index).Cells(CInt(HashSpaltenindex.Item("GESPERRT"))).Text, False)
         ' Setting this text fires TextChanged, which builds the preview, so the labels, check
         ' boxes and Feldzuweisung_Ist_Pflichtfeld above must already hold the new row's values.
+        If txtFeldzuweisung.Text = StringNOTDBNull(DGVFelder.Rows(Zelle.Cell.Row.Index).Cells(CInt(HashSpaltenindex.Item("FELDZUWEISUNG"))).Text, "") Then Call Feldzuweisung_Textchange()
         txtFeldzuweisung.Text = StringNOTDBNull(DGVFelder.Rows(Zelle.Cell.Row.Index).Cells(CInt(HashSpaltenindex.Item("FELDZUWEISUNG"))).Text, "")
         Feldlaenge = IntegerNotDBNull(DGVFelder.Rows(Zelle.Cell.Row.Index).Cells(CInt(HashSpaltenindex.Item("FELDLAENGE"))).Text, 0)
 
@@ -527,6 +528,7 @@ Public Class FrmEinstSyncKategorieUpload
         Cursor.Current = Cursors.WaitCursor
         ' While True, switching rows neither saves the previous field nor runs the lock check or
         ' the difference colouring.
+        Call FeldzuweisungSpeichern()
         LupenFeldercheck = True
 
         ' Each row is clicked in turn through cell 1; afterwards the last row stays shown.
