@@ -66,14 +66,17 @@ Public Class FrmEinstSyncKategorieUploadTranslate
         ' The default shop is left out, and only the other shops are offered as languages. Entries
         ' read "id - name".
         Dim SQL As String = "Select id,active,name from s_core_shops where s_core_shops.DEFAULT <>1;"
-        MySQLFillDataset("scoreshops", 330, "", SQL, "")
+        Dim ShopLeseFehler As String = Nothing
+        If Not MySQLFillDataset("scoreshops", 330, "", SQL, "") Then ShopLeseFehler = "die Abfrage ist fehlgeschlagen (siehe Protokoll)"
         Try
             For Each DRow As DataRow In MySQLDataset.Tables("scoreshops").Rows
                 ComboSubShop.Items.Add(IntegerNotDBNull(DRow("ID"), 0).ToString & " - " & StringNOTDBNull(DRow("name"), "").ToString)
             Next
         Catch ex As Exception
+            ShopLeseFehler = ex.Message
         End Try
-        ' Without subshops every input is disabled, and the field list version is still recorded.
+        ' Without subshops every input is disabled. If the shop query succeeded, the field list
+        ' version is still recorded.
         If ComboSubShop.Items.Count = 0 Then
             Meldung = "Die verwendeten Sprachen müssen im Backend unter Grundeinstellungen --> Shopeinstellungen --> Shops erst hinterlegt werden!"
             cmdFeldListeAktualisieren.Enabled = False
@@ -89,8 +92,12 @@ Public Class FrmEinstSyncKategorieUploadTranslate
             cmdVorgabe.Enabled = False
             ComboSubShop.Enabled = False
             ComboBPVorschauDemoKatNr.Enabled = False
-            FBSetProgrammParameter("FELDLISTEVERSION_KAT_UPTRANS", FBProgramParameterType.INTEGER, SWVersionInteger, "APPPARAMETER", Nothing)
-            FBSetProgrammParameter("LUPENCHECK_KAT_UPTRANS", FBProgramParameterType.INTEGER, 5027, "APPPARAMETER", Nothing)
+            If IsNothing(ShopLeseFehler) Then
+                FBSetProgrammParameter("FELDLISTEVERSION_KAT_UPTRANS", FBProgramParameterType.INTEGER, SWVersionInteger, "APPPARAMETER", Nothing)
+                FBSetProgrammParameter("LUPENCHECK_KAT_UPTRANS", FBProgramParameterType.INTEGER, 5027, "APPPARAMETER", Nothing)
+            Else
+                Meldung = "Die Shops konnten nicht gelesen werden: " & ShopLeseFehler
+            End If
             MessageBox.Show(Meldung)
             Exit Sub
         Else
@@ -251,7 +258,12 @@ Public Class FrmEinstSyncKategorieUploadTranslate
         ' The assignment text is set after ID, field name, type, mandatory flag, possible values
         ' and HTML flags. Its TextChanged then runs the preview with the new row's values. Moving
         ' this line up would check the new expression against the old row.
-        txtFeldzuweisung.Text = StringNOTDBNull(DGVFelder.Rows(Zelle.Cell.Row.Index).Cells(HashSpaltenindex("FELDZUWEISUNG")).Text, "")
+        Dim NeueFeldzuweisung As String = StringNOTDBNull(DGVFelder.Rows(Zelle.Cell.Row.Index).Cells(HashSpaltenindex("FELDZUWEISUNG")).Text, "")
+        If txtFeldzuweisung.Text = NeueFeldzuweisung Then
+            Feldzuweisung_Textchange()
+        Else
+            txtFeldzuweisung.Text = NeueFeldzuweisung
+        End If
         LFeldLaenge = IntegerNotDBNull(DGVFelder.Rows(Zelle.Cell.Row.Index).Cells(HashSpaltenindex("FELDLAENGE")).Text, 0)
 
         FeldBeschreibung = lblFeldname.Text & " - " & lblFeldTyp.Text
@@ -294,6 +306,7 @@ Public Class FrmEinstSyncKategorieUploadTranslate
 
 #Region "Steuerung Feldzuweisung"
     Public Sub FeldzuweisungSpeichern()
+        If lblID.Text = "" Or lblID.Text = "ID" Then Exit Sub
         Dim QueryStr As String = "Update Feldzuweisungen set "
         QueryStr &= " Feldzuweisung=@Feldzuweisung,FeldNoUpdate=@FeldNoUpdate,HTML=@HTML,HTML_SCHRIFTART=@HTML_SCHRIFTART,INAKTIV=@INAKTIV "
         QueryStr &= " where id=@id;"
@@ -306,7 +319,7 @@ Public Class FrmEinstSyncKategorieUploadTranslate
         myFirebirdCommand.Parameters.AddWithValue("@HTML", chkHTML.Checked.ToString)
         myFirebirdCommand.Parameters.AddWithValue("@HTML_SCHRIFTART", chkHTML_Schriftart.Checked.ToString)
         myFirebirdCommand.Parameters.AddWithValue("@INAKTIV", chkinaktiv.Checked.ToString)
-        ' This needs lblID to hold a number. Callers check it for "" and "ID" first.
+        ' This needs lblID to hold a number. "" and "ID" are skipped at the start of this sub.
         myFirebirdCommand.Parameters.AddWithValue("@ID", CInt(lblID.Text))
         If Not FBExecuteQueryWithParameter(myFirebirdCommand).Result Then
             myFirebirdCommand.Dispose()
@@ -694,7 +707,7 @@ Public Class FrmEinstSyncKategorieUploadTranslate
         Dim Zeilencount As Integer
         Dim Zeilenindex As Integer
         LMyfields.Clear()
-        If lblVorschau.Text = "<DIE DEMOKATEGORIE KANN NICHT GEFUNDEN WERDEN>" Then
+        If ComboBPVorschauDemoKatNr.BackColor = Color.LightPink Then
             MessageBox.Show("Keine gültige Artikelkategorie ausgewählt - die Prüfung kann nicht erfolgen.")
             Exit Sub
         End If
