@@ -354,7 +354,8 @@ Public Class FrmEinstSyncVorgang
 
     ''' <summary>
     ''' Writes the formula and the four flags for the row whose ID is in lblID, then mirrors them
-    ''' into the cached grid table. lblID must hold a numeric ID, or CInt throws. The flags are
+    ''' into the cached grid table. Nothing is written while lblID is empty or shows "ID";
+    ''' otherwise lblID must hold a numeric ID, or CInt throws. The flags are
     ''' stored as the strings "True" and "False".
     ''' </summary>
     Public Sub FeldzuweisungSpeichern()
@@ -362,6 +363,8 @@ Public Class FrmEinstSyncVorgang
         Dim sqlquery As String
         Dim myCommand As FirebirdSql.Data.FirebirdClient.FbCommand
         Dim mydatarow As DataRow
+
+        If lblID.Text = "" Or lblID.Text = "ID" Then Exit Sub
 
         sqlquery = "Update Feldzuweisungen set "
         sqlquery = sqlquery & " Feldzuweisung=@Feldzuweisung,FeldNoUpdate=@FeldNoUpdate,HTML=@HTML,HTML_SCHRIFTART=@HTML_SCHRIFTART,INAKTIV=@INAKTIV "
@@ -805,6 +808,7 @@ Public Class FrmEinstSyncVorgang
         End If
 
         Cursor.Current = Cursors.WaitCursor
+        FeldzuweisungSpeichern()
         ' Must be reset at 1418. While it is true, row changes neither save nor recolour.
         LupenFeldercheck = True
 
