@@ -189,8 +189,10 @@ Public Class FrmEinstSyncVorgangSonderArtNr
                     'Vorschau
                     If Muster_Eingelesen Then
                         lblVorschau.Text = ReplaceStr(LL.EvaluateExpression(CType(sender, EditBox).Text, False), "¶", vbCrLf)
+                        lblVorschau.Style.BackColor = Color.LightGreen
                     End If
                 Catch ex As Exception
+                    lblVorschau.Style.BackColor = Color.Pink
                 End Try
             Else
                 lblVorschau.Text = ""
@@ -418,6 +420,7 @@ Public Class FrmEinstSyncVorgangSonderArtNr
             End Try
 
             ComboSWVorschauDemoOrderNr.BackColor = Color.LightGreen
+            cmdLL_FX.Enabled = True
 
             'Die LL Variablen werden mit der SQL Abfrage bestückt
 
