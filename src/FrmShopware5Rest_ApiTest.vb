@@ -131,7 +131,9 @@ Public Class FrmShopware5Rest_ApiTest
             Me.TxtBildNeuanlage.Text = openFileDialog1.FileName
             Try
                 ' Image.FromFile keeps the file locked while the image is in use by the preview.
-                Me.PBoxBildNeuanlage.Image = System.Drawing.Image.FromFile(Me.TxtBildNeuanlage.Text.Trim)
+                Dim LokBild As System.Drawing.Image = System.Drawing.Image.FromFile(Me.TxtBildNeuanlage.Text.Trim)
+                If Me.PBoxBildNeuanlage.Image IsNot Nothing Then Me.PBoxBildNeuanlage.Image.Dispose()
+                Me.PBoxBildNeuanlage.Image = LokBild
             Catch errspec As System.Exception
                 ' The path stays in the text box even when the preview fails, so the upload check
                 ' only tests that the file exists.
@@ -243,8 +245,10 @@ Public Class FrmShopware5Rest_ApiTest
                 BodyStatusanzeige = BodyStatusanzeige & "userID: 55  (fiktiv)" & vbNewLine
                 BodyStatusanzeige = BodyStatusanzeige & "name: 111ALLEREXAPITESTDATEI" & vbNewLine
                 BodyStatusanzeige = BodyStatusanzeige & "albumID: -1 (Artikel)" & vbNewLine
-                BodyStatusanzeige = BodyStatusanzeige & "Responseheader: " & LOK_SingleOrderResponse.Header & vbNewLine
-                BodyStatusanzeige = BodyStatusanzeige & "Response: " & LOK_SingleOrderResponse.BodyStr & vbNewLine
+                If LOK_SingleOrderResponse IsNot Nothing Then
+                    BodyStatusanzeige = BodyStatusanzeige & "Responseheader: " & LOK_SingleOrderResponse.Header & vbNewLine
+                    BodyStatusanzeige = BodyStatusanzeige & "Response: " & LOK_SingleOrderResponse.BodyStr & vbNewLine
+                End If
                 BodyStatusanzeige = BodyStatusanzeige & "PostHTTP Fehler: " & vbNewLine
                 BodyStatusanzeige = BodyStatusanzeige & objHttp.LastErrorText
             Else
@@ -340,10 +344,10 @@ Public Class FrmShopware5Rest_ApiTest
                             jsonMediaResponse.Clear()
                             StringBuilder.Clear()
                             jsonMediaResponse.UpdateString("file", "data:image/jpeg;base64," & ConvertFileToBase64(Me.TxtBildErsetzen.Text))
-                            ' The login for the replace request is fixed here and does not read
-                            ' TxtAPIUsername, unlike the create request. Only the password and the
-                            ' auth choice are taken from the form.
-                            objHttp.Login = "AllerexAPI"
+                            ' The login for the replace request is read from TxtAPIUsername, like
+                            ' the create request. The password and the auth choice are also taken
+                            ' from the form.
+                            objHttp.Login = Me.TxtAPIUsername.Text.Trim
                             objHttp.Password = LP_MagentoAPIPasword
                             If Me.RadAuthBasic.Checked = True Then
                                 objHttp.DigestAuth = False
@@ -372,8 +376,10 @@ Public Class FrmShopware5Rest_ApiTest
                                 BodyStatusanzeige = BodyStatusanzeige & "Ein Fehler ist aufgetreten beim Versuch ein Bild zu ersetzen: " & vbNewLine
                                 BodyStatusanzeige = BodyStatusanzeige & "Shopaufrufadresse: " & Shopadresse & "api/media/" & LOK_Media_ID.ToString & vbNewLine
                                 BodyStatusanzeige = BodyStatusanzeige & "Datei: " & Me.TxtBildErsetzen.Text & vbNewLine
-                                BodyStatusanzeige = BodyStatusanzeige & "Responseheader: " & LOK_SingleOrderResponse.Header & vbNewLine
-                                BodyStatusanzeige = BodyStatusanzeige & "Response: " & LOK_SingleOrderResponse.BodyStr & vbNewLine
+                                If LOK_SingleOrderResponse IsNot Nothing Then
+                                    BodyStatusanzeige = BodyStatusanzeige & "Responseheader: " & LOK_SingleOrderResponse.Header & vbNewLine
+                                    BodyStatusanzeige = BodyStatusanzeige & "Response: " & LOK_SingleOrderResponse.BodyStr & vbNewLine
+                                End If
                                 BodyStatusanzeige = BodyStatusanzeige & "PostHTTP Fehler: " & vbNewLine
                                 BodyStatusanzeige = BodyStatusanzeige & objHttp.LastErrorText & vbNewLine
                             Else
@@ -616,7 +622,9 @@ Schluss:
             Me.TxtBildErsetzen.Text = openFileDialog1.FileName
             Try
                 ' Image.FromFile keeps the file locked while the image is in use by the preview.
-                Me.PBoxBildErsetzen.Image = System.Drawing.Image.FromFile(Me.TxtBildErsetzen.Text.Trim)
+                Dim LokBild As System.Drawing.Image = System.Drawing.Image.FromFile(Me.TxtBildErsetzen.Text.Trim)
+                If Me.PBoxBildErsetzen.Image IsNot Nothing Then Me.PBoxBildErsetzen.Image.Dispose()
+                Me.PBoxBildErsetzen.Image = LokBild
             Catch errspec As System.Exception
                 Me.TxtAusgabeprotokoll.Text = "Bild kann nicht geladen werden: " & errspec.Message
             End Try
