@@ -73,7 +73,7 @@ Partial Public Class FrmVoraussetzungenPrüfen
         PBarFortschritt.Visible = False
         Cursor.Current = Cursors.Default
 
-        If BGWPrecheck_Status = BGW_Status.ABBRUCH Then
+        If BGWPrecheck_Status = BGW_Status.ABBRUCH OrElse BGWPrecheck_Status = BGW_Status.LAEUFT Then
             lblPrecheck.Text = "ABBRUCH"
             lblFreischaltung.Text = "ABBRUCH"
             PBAmpel.Image = ILAmpel.Images(2)
@@ -85,7 +85,7 @@ Partial Public Class FrmVoraussetzungenPrüfen
             lblPrecheck.Text = "Prüfung beendet..."
             ' The outcome comes from label text set in ProgressChanged, so these strings must
             ' match exactly.
-            If lblFreischaltung.Text = "KEINE FREISCHALTUNG" Then
+            If lblFreischaltung.Text = "KEINE FREISCHALTUNG" OrElse lblFreischaltung.Text = "" Then
                 FBSetProgrammParameter("PrecheckOK", FBProgramParameterType.BOOLEAN, False, "APPPARAMETER", Nothing)
                 FBSetProgrammParameter("DBSYNCDATUM", FBProgramParameterType.DATE, CDate("01.01.1900"), "APPPARAMETER", Nothing)
                 cmdSetPrecheckOK.Visible = True
