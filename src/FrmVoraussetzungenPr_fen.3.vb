@@ -206,6 +206,7 @@ Partial Public Class FrmVoraussetzungenPrüfen
                 BGWProgressPrecheck.Ampel = Ampel.gruen
                 BGWProgressPrecheck.Grad = 0
                 BGWProgressPrecheck.FehlerFelder = False
+                BGWProgressPrecheck.KeineFreischaltung = False
                 Protokoll.WriteEntry("Precheck: " & strTemp & ": " & Meldung, 999)
             End If
             BGWProgressPrecheck.Art = BGWProgressArt.DGVSTATUSMELDUNG
@@ -2127,7 +2128,7 @@ Partial Public Class FrmVoraussetzungenPrüfen
                 BGWProgressPrecheck.Counter = intCounter
                 PrecheckWorker.ReportProgress((BGWProgressPrecheck.Counter * 100 / intTempZähler), BGWProgressPrecheck)
                 Protokoll.WriteEntry("Precheck: FTP Zugriff: " & Meldung, 999)
-                If PrecheckWorker.CancellationPending = True Then e.Cancel = True : Exit Sub
+                If PrecheckWorker.CancellationPending = True Then e.Cancel = True : PrecheckFtpTrennen() : Exit Sub
 
                 FBConnectToDatabase(FBcsb.ToString)
 
@@ -2186,7 +2187,7 @@ Partial Public Class FrmVoraussetzungenPrüfen
                     BGWProgressPrecheck.Tabelle = "PHPSkripte"
                     BGWProgressPrecheck.Counter = intCounter
                     PrecheckWorker.ReportProgress((BGWProgressPrecheck.Counter * 100 / intTempZähler), BGWProgressPrecheck)
-                    If PrecheckWorker.CancellationPending = True Then e.Cancel = True : Exit Sub
+                    If PrecheckWorker.CancellationPending = True Then e.Cancel = True : PrecheckFtpTrennen() : Exit Sub
                 Next
 
                 FBConnectToDatabase(FBcsb.ToString)
@@ -2231,7 +2232,7 @@ Partial Public Class FrmVoraussetzungenPrüfen
                     BGWProgressPrecheck.Tabelle = "PHPSkripte"
                     BGWProgressPrecheck.Counter = intCounter
                     PrecheckWorker.ReportProgress((BGWProgressPrecheck.Counter * 100 / intTempZähler), BGWProgressPrecheck)
-                    If PrecheckWorker.CancellationPending = True Then e.Cancel = True : Exit Sub
+                    If PrecheckWorker.CancellationPending = True Then e.Cancel = True : PrecheckFtpTrennen() : Exit Sub
                 Next
                 Try
                     ' Errors while disconnecting are ignored. The script results already reported
@@ -2975,6 +2976,13 @@ NächsterPrüfauftrag:
         ' true.
         e.Result = 100
 
+    End Sub
+
+    Private Sub PrecheckFtpTrennen()
+        Try
+            ChilkatFTP.Disconnect()
+        Catch ex As Exception
+        End Try
     End Sub
 
 
