@@ -7,6 +7,8 @@ Imports ObveZo.mdlChilkat
 ''' </summary>
 Module MdlShopware5Rest_order
 
+    Private ReadOnly OrderRequestLock As New Object()
+
 
     ''' <summary>
     ''' Aktualisiert den Bezahlstatus einer Bestellung über API-Befehle
@@ -35,6 +37,7 @@ Module MdlShopware5Rest_order
             ShopAdresse = ShopAdresse + "/"
         End If
 
+        SyncLock OrderRequestLock
         ' Clears what the shared JSON object held from an earlier call, so the body carries only
         ' paymentStatusId.
         ChilkatJSON.Clear()
@@ -209,6 +212,7 @@ Fehlerausgabe:
         Else
             Return "!"
         End If
+        End SyncLock
 
     End Function
 
@@ -236,6 +240,7 @@ Fehlerausgabe:
             ShopAdresse = ShopAdresse + "/"
         End If
 
+        SyncLock OrderRequestLock
         ' Clears data from an earlier call on the shared JSON object, so the body carries only
         ' orderStatusId.
         ChilkatJSON.Clear()
@@ -393,6 +398,7 @@ Fehlerausgabe:
         Else
             Return "!"
         End If
+        End SyncLock
 
     End Function
 
@@ -421,6 +427,7 @@ Fehlerausgabe:
         End If
 
 
+        SyncLock OrderRequestLock
         ChilkatJSON.Clear()
 
         RESTRequest.Clear()
@@ -569,6 +576,7 @@ Fehlerausgabe:
         Else
             Return "!"
         End If
+        End SyncLock
 
     End Function
 
