@@ -97,8 +97,9 @@ TryAnotherTime:
             ResultString &= "Post: " & REST_DOMAIN & "/api/articles" & vbNewLine
             ResultString &= ChilkatRest.LastErrorText
         Else
-            ' On this path a call counts as successful only when the response body is empty. Any
-            ' text in it is logged as an error.
+            ' On this path a call counts as successful when the status code is 2xx or the response
+            ' body is empty. Any other text in it is logged as an error.
+            If ChilkatRest.ResponseStatusCode >= 200 And ChilkatRest.ResponseStatusCode < 300 Then Return ""
             If REST_Response.ToString.Trim <> "" Then
                 ' eine Response sollte nicht kommen.
                 ResultString = "Fehler beim Anlegen eines Artikels (RESPONSE erhalten): " & vbNewLine
@@ -128,7 +129,7 @@ FinalLevelError:
 
 
     ''' <summary>
-    ''' Returns "" when the response body is empty. Returns "!" after logging an error. One of
+    ''' Returns the response body on a 2xx status, or "" when the response body is empty. Returns "!" after logging an error. One of
     ''' articleID or Artikelnummer must be given.
     ''' </summary>
     Public Function Shopware5_articles_GET(Optional articleID As Integer = 0, Optional Artikelnummer As String = "") As String
@@ -173,7 +174,7 @@ TryAnotherTime:
         Dim URLApart As String
         ' A nonzero articleID wins over Artikelnummer. useNumberAsId=true makes Shopware read the
         ' path segment as the product number, not the internal ID.
-        If articleID <> 0 Then URLApart = REST_DOMAIN & "/api/articles/" & articleID.ToString Else URLApart = REST_DOMAIN & "/api/articles/" & Artikelnummer.ToString & "?useNumberAsId=true"
+        If articleID <> 0 Then URLApart = REST_DOMAIN & "/api/articles/" & articleID.ToString Else URLApart = REST_DOMAIN & "/api/articles/" & System.Uri.EscapeDataString(Artikelnummer.ToString) & "?useNumberAsId=true"
         rv = ChilkatRest.FullRequestSb("GET", URLApart, REST_Request_Body, REST_Response)
         REST_EXECUTE = False
         If (REST_Response.ToString.ToLower.Contains("access token is invalid")) Then
@@ -193,7 +194,8 @@ TryAnotherTime:
             ResultString &= "Post: " & URLApart & vbNewLine
             ResultString &= ChilkatRest.LastErrorText
         Else
-            ' Same rule as the insert: only an empty response body counts as success.
+            ' Same rule as the insert; on a 2xx status the response body is returned.
+            If ChilkatRest.ResponseStatusCode >= 200 And ChilkatRest.ResponseStatusCode < 300 Then Return REST_Response.ToString
             If REST_Response.ToString.Trim <> "" Then
 
                 ResultString = "Fehler beim Laden von Artikeldaten (RESPONSE erhalten): " & vbNewLine
