@@ -169,6 +169,7 @@ Partial Public Class FrmAbgleich
 
 				ChunkStart = 0
 				ChunkCounter = 0
+				Dim LagerZeilen As Integer = 0
 
 				Do
 					' ChunkStart is zero before the call and comes back as the number of rows in
@@ -194,12 +195,14 @@ Partial Public Class FrmAbgleich
 							BW.ReportProgress(0, D)
 						End If
 					Next
+					LagerZeilen += ChunkStart
 					ChunkCounter += 1
 					If BW.CancellationPending Then
 						e.Cancel = True
 						Exit Sub
 					End If
 				Loop
+				I = LagerZeilen
 			End If
 
 			Meldung = I.ToString & " Lagerveränderungen gefunden."
