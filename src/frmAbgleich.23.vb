@@ -564,6 +564,8 @@ Partial Public Class FrmAbgleich
                             Case "s_user"
                                 If LL_FXWert.Feldname.ToUpper = "PASSWORD" Then
                                     LL_FXWert.FXWert = MD5Encrypt(CStr(LL_FXWert.FXWert))
+                                    If hashsu.ContainsKey("encoder") Then hashsu.Remove("encoder")
+                                    hashsu.Add("encoder", "md5")
                                 End If
                                 Try
                                     If Not hashsu.ContainsKey(LL_FXWert.Feldname) Then hashsu.Add(LL_FXWert.Feldname, LL_FXWert.FXWert)
@@ -846,6 +848,7 @@ NextUserAdressZuweisung:
                                 BPAnschriften.Fields(AnsAnschriftInfoField).Text = SQLBefehl
                             End If
                             BPAnschriften.Post()
+                            anschriftUserAddressesID_string = SQLBefehl
 
                         End If
 
