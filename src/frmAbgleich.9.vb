@@ -158,7 +158,7 @@ Partial Public Class FrmAbgleich
                 FrmMessageboxTimer.Btn = FrmMessageboxTimer.ButtonEnum.CancelButton
                 FrmMessageboxTimer.Bild = FrmMessageboxTimer.BildEnum.Abbruch
 
-                Protokoll.WriteErrorEntry(Meldung & " - automatische Bestätigung: Abbruch")
+                Protokoll.WriteErrorEntry(Progress.Meldung & " - automatische Bestätigung: Abbruch")
                 FrmMessageboxTimer.ShowDialog()
                 BGWMessagebox_Is_Visible = False
 
