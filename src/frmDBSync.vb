@@ -221,7 +221,7 @@ Public Class FrmDBSync
         DBSyncDatum = Now
 
         For i = 0 To checkLBTabellen.Items.Count - 1
-            checkLBTabellen.SelectedItem = i
+            checkLBTabellen.SelectedIndex = i
             If UCase(Strings.Left(checkLBTabellen.Items(i), 4)) = "SHOPWARE" Then
                 'v3.0.3.6 deaktiviert - da ohnehin am Anfang aufgerufen und somit nicht nötig.
                 lblAbarbeitung.Text = "Verbindung zur Shopware Datenbank wird hergestellt..."
