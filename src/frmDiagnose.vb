@@ -346,8 +346,8 @@ Public Class FrmDiagnose
         MySQLExecuteSQLNonQuery("Delete from s_user_shippingaddress where s_user_shippingaddress.userID>5;", False)
         MySQLExecuteSQLNonQuery("Delete from s_user_shippingaddress_attributes where s_user_shippingaddress_attributes.id>6;", False)
 
-        BPAnschriften.First()
         BPAnschriften.Indices("ID").Select()
+        BPAnschriften.First()
         While BPAnschriften.Eof = False
             ' Val turns an empty or null AdrNr into 0, so such rows are included. Val("10500A")
             ' gives 10500, which is also inside the 0 to 10999 range.
@@ -360,8 +360,8 @@ Public Class FrmDiagnose
             BPAnschriften.Next()
         End While
 
-        BPAnsprechpartner.First()
         BPAnsprechpartner.Indices("id").Select()
+        BPAnsprechpartner.First()
         While BPAnsprechpartner.Eof = False
             If Val(StringNOTDBNull(BPAnsprechpartner_AdrNr.Text, "")) >= 0 And Val(StringNOTDBNull(BPAnsprechpartner_AdrNr.Text, "")) < 11000 Then
                 BPAnsprechpartner_Edit()
@@ -374,8 +374,8 @@ Public Class FrmDiagnose
             BPAnsprechpartner.Next()
         End While
 
-        BPAdressen.First()
         BPAdressen.Indices("id").Select()
+        BPAdressen.First()
         While BPAdressen.Eof = False
             If Val(StringNOTDBNull(BPAdressen_AdrNr.Text, "")) >= 0 And Val(StringNOTDBNull(BPAdressen_AdrNr.Text, "")) < 11000 Then
                 BPAdressen_Edit()
