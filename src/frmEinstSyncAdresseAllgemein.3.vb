@@ -239,7 +239,7 @@ Partial Public Class FrmEinstSyncAdresseAllgemein
                 Me.lblAdresse_Upload_Bedingung_Vorschau.Style.BackColor = Color.LightPink
                 ComboBPVorschauDemoAdrNr.BackColor = Color.LightPink
                 ComboBPVorschauDemoAnsNr.Text = ""
-                ComboBPVorschauDemoAspNr.Enabled = False
+                ComboBPVorschauDemoAspNr.Items.Clear()
                 ComboBPVorschauDemoAspNr.Enabled = False
                 Me.cmdLL_FX_Adresse.Enabled = False
                 Me.lblAnsprechpartner_Upload_Bedingung.Enabled = False
@@ -262,6 +262,7 @@ Partial Public Class FrmEinstSyncAdresseAllgemein
                 If ComboBPVorschauDemoAnsNr.Items.Count = 0 Then
                     Me.ComboBPVorschauDemoAnsNr.Enabled = False
                     Me.ComboBPVorschauDemoAnsNr.Text = "<KEINE ANSCHRIFT>"
+                    ComboBPVorschauDemoAspNr.Items.Clear()
                     ComboBPVorschauDemoAspNr.Enabled = False
                     Me.cmdLL_FX_Adresse.Enabled = False
                     Me.lblAnsprechpartner_Upload_Bedingung.Enabled = False
