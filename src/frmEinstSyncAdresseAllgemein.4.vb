@@ -33,9 +33,9 @@ Partial Public Class FrmEinstSyncAdresseAllgemein
         End If
         DemoAnsprechpartnerNr = Trim(DemoAnsprechpartnerNr)
 
-        ' An empty delivery address number is looked up as 0. Any other text must be numeric,
-        ' because CInt below is not inside a Try.
-        If DemoAnsprechpartnerNr = "" Then DemoAnsprechpartnerNr = "0"
+        ' An empty or non-numeric delivery address number (such as "<KEINE ANSCHRIFT>") is looked
+        ' up as 0, because CInt below is not inside a Try.
+        If DemoAnsprechpartnerNr = "" Or Not IsNumeric(DemoAnsprechpartnerNr) Then DemoAnsprechpartnerNr = "0"
 
         ' A range left on the table would limit what GotoKey can reach, so it is cancelled first.
         If BPAnschriften.IsRanged Then BPAnschriften.CancelRange()
@@ -50,6 +50,7 @@ Partial Public Class FrmEinstSyncAdresseAllgemein
             lblAdresse_Upload_Bedingung_Vorschau.Text = "<DIE DEMO ANSCHRIFT KANN NICHT GEFUNDEN WERDEN - BITTE GÜLTIGE ANSCHRIFT EINTRAGEN>"
             lblAdresse_Upload_Bedingung_Vorschau.Style.BackColor = System.Drawing.Color.LightPink
 
+            ComboBPVorschauDemoAspNr.Items.Clear()
             ComboBPVorschauDemoAspNr.Text = "KEINER GEFUNDEN"
             ComboBPVorschauDemoAspNr.Enabled = False
             ComboBPVorschauDemoAspNr.BackColor = Color.LightPink
@@ -170,6 +171,7 @@ Partial Public Class FrmEinstSyncAdresseAllgemein
                 End Try
             End If
             DemoAnsprechpartnerNr = Trim(DemoAnsprechpartnerNr)
+            If DemoAnsprechpartnerNr = "" Or Not IsNumeric(DemoAnsprechpartnerNr) Then DemoAnsprechpartnerNr = "0"
 
             DemoAspNr = ComboBPVorschauDemoAspNr.Text
             If InStr(DemoAspNr, " - ") > 0 Then
@@ -182,8 +184,8 @@ Partial Public Class FrmEinstSyncAdresseAllgemein
 
 
             If BPAnsprechpartner.IsRanged Then BPAnsprechpartner.CancelRange()
-            ' An empty entry or the placeholder is skipped, because CInt on either would throw.
-            If DemoAspNr = "" Or DemoAspNr = "KEINER GEFUNDEN" Then
+            ' An empty entry, the placeholder or other non-numeric text is skipped, because CInt on any of them would throw.
+            If DemoAspNr = "" Or DemoAspNr = "KEINER GEFUNDEN" Or Not IsNumeric(DemoAspNr) Then
             Else
                 BPAnsprechpartner.First()
                 BPAnsprechpartner.Indices("AdrNrAnsNrAspNr").Select()
