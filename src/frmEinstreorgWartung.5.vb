@@ -42,6 +42,9 @@ Partial Public Class FrmEinstReorgWartung
                     If lngDetailID <> 0 Then
                         mySQL = "Update s_articles_details set kind=1 where id=" & lngDetailID.ToString & ";"
                         MySQLExecuteSQLNonQuery(mySQL, False)
+
+                        mySQL = "update s_articles set main_detail_id=" & lngDetailID.ToString & " where s_articles.id=" & rowADetails("articleID").ToString & ";"
+                        MySQLExecuteSQLNonQuery(mySQL, False)
                     End If
                 Next
             End If
