@@ -81,7 +81,7 @@ Public Class FrmHauptForm
 
         Hintergrundbild_laden()
         Statusbar_Eintragen()
-        Me.WindowState = FormWindowState.Normal
+        If Me.WindowState <> FormWindowState.Maximized Then Me.WindowState = FormWindowState.Normal
         Me.BringToFront()
         ' The dbsync start parameter and both auto-start flags all open the sync view. Each exits
         ' early, so the update check, the AutoLogon item and the version label below are skipped
@@ -189,8 +189,12 @@ Public Class FrmHauptForm
                 If File.Exists(strHintergrundbildPfad) Then
                     Dim ImagesStream As FileStream
                     ImagesStream = File.Open(strHintergrundbildPfad, FileMode.Open)
-                    Dim backImage As Image = Image.FromStream(ImagesStream)
-                    ImagesStream.Close()
+                    Dim backImage As Image
+                    Try
+                        backImage = Image.FromStream(New MemoryStream(New BinaryReader(ImagesStream).ReadBytes(CInt(ImagesStream.Length))))
+                    Finally
+                        ImagesStream.Close()
+                    End Try
                     Me.BackgroundImage = backImage
                     Me.BackgroundImageLayout = ImageLayout.Zoom
                     Me.Refresh()
@@ -214,8 +218,8 @@ Public Class FrmHauptForm
             Try
                 AnzeigeFormular.Left = 0
                 AnzeigeFormular.Top = Menueleiste.Height
-                AnzeigeFormular.Height = Me.Height + Menueleiste.Height
-                AnzeigeFormular.Width = Me.Width
+                AnzeigeFormular.Height = Me.ClientSize.Height - Menueleiste.Height - StatusStrip.Height
+                AnzeigeFormular.Width = Me.ClientSize.Width
 
                 AnzeigeFormular.Refresh()
             Catch ex As Exception
