@@ -68,9 +68,9 @@ Public NotInheritable Class frmSplashScreen
 
         BPVersionTxt = BPVersion_Registry()
         Protokoll.WriteEntry("büro+ Version Registry: *" & BPVersionTxt & "*", ProtokollTraceLevels.Error)
-        ' The registry text needs at least one "|". The text before the first "|" is the name, and
-        ' the part after the last "|" is the number, e.g. "Name|7120" gives "Name" and "7120".
-        Programmversion = Microsoft.VisualBasic.Left(BPVersionTxt, InStr(BPVersionTxt, "|") - 1)
+        ' The text before the first "|" is the name, and the part after the last "|" is the
+        ' number, e.g. "Name|7120" gives "Name" and "7120". Without a "|" the name stays empty.
+        Programmversion = Microsoft.VisualBasic.Left(BPVersionTxt, Math.Max(0, InStr(BPVersionTxt, "|") - 1))
         Protokoll.WriteEntry("büro+ Version Text: *" & Programmversion & "*", ProtokollTraceLevels.Error)
         BPVersionNr = Mid(BPVersionTxt, InStrRev(BPVersionTxt, "|") + 1)
         Protokoll.WriteEntry("büro+ Wert: *" & BPVersionNr & "*", ProtokollTraceLevels.Error)
@@ -164,12 +164,13 @@ Public NotInheritable Class frmSplashScreen
             Programm_beenden()
         End If
 
-        ' One log file per start. ":" from the time is replaced by "-" because Windows file names
-        ' cannot contain ":".
+        ' One log file per start. ":" and "/" from the date and time are replaced by "-" because
+        ' Windows file names cannot contain ":" or "/".
         Dateiname = "\Protokoll"
         Dateiname = Dateiname & " " & Now.ToString
         Dateiname = Dateiname & ".txt"
         Dateiname = Replacestr(Dateiname, ":", "-")
+        Dateiname = Replacestr(Dateiname, "/", "-")
 
         If Not Directory.Exists(CommonAppDataFolder & "\Protokoll") Then
             Directory.CreateDirectory(CommonAppDataFolder & "\Protokoll")
