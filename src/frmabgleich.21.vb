@@ -284,7 +284,7 @@ Partial Public Class FrmAbgleich
 
                 ' The mail decision is made for each matching record, and the value from the last
                 ' record evaluated is kept.
-                If UseAPI Then
+                If Not UseAPI Then
                     ' Blank or FALSE means no mail and TRUE means mail, ignoring case. Any other
                     ' text is evaluated below as a List & Label expression.
                     If LL_Funktion_veraenderter_Bezahlstatus = "" Or LL_Funktion_veraenderter_Bezahlstatus.ToUpper = "FALSE" Then
