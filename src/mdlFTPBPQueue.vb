@@ -428,6 +428,7 @@ Module mdlFTPBPQueue
         Dim FTPQueueFB_Befehl As FbCommand
         Dim fb_FTPQueueZeilenReader As FbDataReader = Nothing
         Dim SWMedia As New ShopwareMediumStruct
+        Dim FTPEintragUebersprungen As Boolean = False
 
         '2023-01-26 Die Verbindung wird aufrecht erhalten. Im Fehlerfall wird natürlich neu verbunden
 
@@ -550,6 +551,8 @@ Module mdlFTPBPQueue
             End If
 
 
+            FTPDateiOrderpfad = FTPBildDestPath
+            FTPEintragUebersprungen = False
             SW5BildnameImShopOhneEndung = FTPDateiname
 
             Select Case BPTabelle
@@ -596,11 +599,13 @@ Module mdlFTPBPQueue
                         ' The file is read into memory first, so the image does not keep the file
                         ' open and the watermarked result can be saved over the same path.
                         pbx_original.Image = Image.FromStream(New IO.MemoryStream(My.Computer.FileSystem.ReadAllBytes(BPStruktur.GET_Bildname_mit_Endung)))
+                        Dim FTPOriginalbild As Image = pbx_original.Image
                         Wasserzeichen.Originalbild = pbx_original.Image
                         Protokoll.WriteEntryProcedure("Wasserzeichen wurde eingelesen.", 999)
                         ' pbx_TN refers to the same PictureBox as pbx_original, not a copy.
                         pbx_TN = pbx_original
                         pbx_original.Image = WasserzeichenEinbinden()
+                        Dim FTPWasserzeichenbild As Image = pbx_original.Image
 
                         Dim FTPWasserzeichenEndung As String
 
@@ -648,6 +653,10 @@ Module mdlFTPBPQueue
 
                             End Try
                         End If
+                        If Not IsNothing(FTPWasserzeichenbild) Then
+                            FTPWasserzeichenbild.Dispose()
+                        End If
+                        FTPOriginalbild.Dispose()
                     End If
 
                 Case "ARTIKELKATEGORIEN"
@@ -1065,6 +1074,7 @@ Module mdlFTPBPQueue
             GoTo FTPTempDateiLoeschen
 
 FTP_Queue_Next_Entry:
+            FTPEintragUebersprungen = True
             'Sind wir gerade abgewürgt worden?
             If FTPWorker.CancellationPending Then
                 e.Cancel = True
@@ -1090,7 +1100,7 @@ FTP_Queue_Next_Entry:
 
                 Case "DOKUMENTE"
                     MySQL &= "delete from s_media where id= '" & MySQLText(FTPMediaID) & "';"
-                    MySQL &= "delete from s_articles_download where filename='" & MySQLText(FTPDateiOrderpfad) & "';"
+                    MySQL &= "delete from s_articles_downloads where filename='" & MySQLText(FTPDateiOrderpfad) & "';"
 
             End Select
             If MySQL <> "" Then
@@ -1149,7 +1159,7 @@ FTPLoeschNochnichtAufgehoben:
             End If
             'Thumbnails erstellen.
             MySQL = ""
-            If Not BPTabelle = "DOKUMENTE" Then
+            If Not BPTabelle = "DOKUMENTE" And Not FTPEintragUebersprungen Then
                 '2023-02-02
                 If CBool(FBHashGetProgrammParameter("ImageThumbnailAlwaysCreate", FBProgramParameterType.BOOLEAN)) Or FTPUploadErgebnis <> Chilkat_Upload_Result.existing Then
                     If mdlShopwareRest.SWVersionInteger < 5000 Then
