@@ -398,6 +398,7 @@ Partial Module mdlSCSWFlex
                 ' Discards the half-created position so that the open document keeps no incomplete
                 ' row.
                 BPSpecialObjectVorgangAnlegen.Positionen.DataSet.Cancel()
+                BPSpecialObjectVorgangAnlegen.Cancel()
 
                 Meldung = "Fehler beim Anlegen einer Vorgangposition. " & ex.Message
                 Protokoll.WriteErrorEntry("BPVorgangPos_Anlegen:" & Meldung)
@@ -410,6 +411,7 @@ Partial Module mdlSCSWFlex
                 BPSpecialObjectVorgangAnlegen.Positionen.DataSet.Edit()
             Catch ex As Exception
                 BPSpecialObjectVorgangAnlegen.Positionen.DataSet.Cancel()
+                BPSpecialObjectVorgangAnlegen.Cancel()
 
                 Meldung = "Die gerade angelegte Position kann nicht editiert werden. " & ex.Message
                 Protokoll.WriteErrorEntry("BPVorgangPos_Anlegen:" & Meldung)
@@ -473,6 +475,7 @@ Partial Module mdlSCSWFlex
                 BPSpecialObjectVorgangAnlegen.Positionen.DataSet.Post()
             Catch ex As Exception
                 BPSpecialObjectVorgangAnlegen.Positionen.DataSet.Cancel()
+                BPSpecialObjectVorgangAnlegen.Cancel()
                 Protokoll.WriteErrorEntry("BPVorgangAnlegen: Abbruch wegen (Post Vorgangposition): " & ex.Message)
                 Return "-1"
 
