@@ -186,6 +186,7 @@ Partial Module mdlSCSWFlex
             BPSpecialObjectVorgangAnlegen.Positionen.DataSet.Edit()
         Catch e As Exception
             BPSpecialObjectVorgangAnlegen.Positionen.DataSet.Cancel()
+            BPSpecialObjectVorgangAnlegen.Cancel()
             Meldung = "Die gerade angelegte Position kann nicht editiert werden. (Preis setzen) " & e.Message
             Protokoll.WriteErrorEntry("BPSonderArtNr_Anlegen:" & Meldung)
             Return "-1"
@@ -210,6 +211,9 @@ Partial Module mdlSCSWFlex
             Catch e1 As Exception
                 Protokoll.WriteErrorEntry("Es gab einen Fehler beim Versuch den Preis bei der Sonderartikelnummer hinzuzubuchen: " & e.Message & vbCrLf & e1.Message)
             End Try
+            BPSpecialObjectVorgangAnlegen.Positionen.DataSet.Cancel()
+            BPSpecialObjectVorgangAnlegen.Cancel()
+            Return "-1"
         End Try
         Meldung &= " hinzugefügt."
         Protokoll.WriteEntryProcedure(Meldung, 999)
@@ -219,6 +223,7 @@ Partial Module mdlSCSWFlex
             BPSpecialObjectVorgangAnlegen.Positionen.DataSet.Post()
         Catch e As Exception
             BPSpecialObjectVorgangAnlegen.Positionen.DataSet.Cancel()
+            BPSpecialObjectVorgangAnlegen.Cancel()
             Protokoll.WriteErrorEntry("BPSonderArtNr_Anlegen - Post Preisposition: Abbruch wegen: " & e.Message)
             Return "-1"
         End Try
@@ -289,8 +294,8 @@ Partial Module mdlSCSWFlex
             BuildID = Replace(System.Guid.NewGuid().ToString(), "-", "")
             BPArtikel.Fields(WSHopIdfeld).Text = BuildID
             BPArtikel.Post()
-            BPArtikel.Next()
             Protokoll.WriteEntryProcedure("Artikel: " & StringNOTDBNull(BPARTIKEL_ARTNR.Text, "") & " - " & BuildID, 999)
+            BPArtikel.Next()
         Loop
         ' The filter is removed so later code using BPArtikel sees all articles again.
         BPArtikel.Filter = ""
