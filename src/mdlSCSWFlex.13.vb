@@ -184,11 +184,12 @@ Partial Module mdlSCSWFlex
         End Try
         ' Zero means no Root row was found, so one is inserted and forced to id 1.
         If s_categories_root_id = 0 Then
-            SQLQuery = "Insert ignore into s_categories (parent,description,position,added,changed,active) values (NULL,'Root',0,'" & Now.ToString & "','" & Now.ToString & "',1);"
+            SQLQuery = "Insert ignore into s_categories (parent,description,position,added,changed,active) values (NULL,'Root',0,'" & Now.ToString("yyyy-MM-dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "','" & Now.ToString("yyyy-MM-dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "',1);"
             Call MySQLExecuteSQLNonQuery(SQLQuery, False)
             SQLQuery = "Update s_categories set id=1 where s_categories.description='Root';"
             Call MySQLExecuteSQLNonQuery(SQLQuery, False)
-            s_categories_root_id = 1
+            SQLQuery = "Select id from s_categories where s_categories.parent is null and s_categories.description='Root';"
+            s_categories_root_id = MySQLGetIDVALUE(SQLQuery)
         End If
         If s_categories_root_id <> 1 Then
             SQLQuery = "Select id from s_categories where s_categories.id=1;"
@@ -202,6 +203,8 @@ Partial Module mdlSCSWFlex
                 SQLQuery = "SET foreign_key_checks = 0;"
                 Call MySQLExecuteSQLNonQuery(SQLQuery, False)
                 SQLQuery = "Update s_categories set ID=1 where ID=" & s_categories_root_id & ";"
+                Call MySQLExecuteSQLNonQuery(SQLQuery, False)
+                SQLQuery = "Update s_categories set parent=1 where parent=" & s_categories_root_id & ";"
                 Call MySQLExecuteSQLNonQuery(SQLQuery, False)
                 SQLQuery = "SET foreign_key_checks = 1;"
                 Call MySQLExecuteSQLNonQuery(SQLQuery, False)
