@@ -595,6 +595,7 @@ ARTIKELIMAGEUPLOAD_JPG_FORCEN:
             If Errormessage <> "" Then
                 Meldung = "FEHLER BEIM FTP VERBINDUNGSAUFBAU! " & Errormessage
                 Protokoll.WriteErrorEntry("MedienUploadImage: " & Meldung)
+                Fehler_beim_Bildupload = True
                 GoTo ARTIKELIMAGEUPLOAD_JPG_UploadBildüberspringen
             End If
         End If
