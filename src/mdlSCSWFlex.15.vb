@@ -271,10 +271,14 @@ Partial Module mdlSCSWFlex
                 If DokumentenGroesseBP <> DokumentenGroesseSW Then
                     Fehler = False
                     Try
-                        ' Only an exception counts as a failure on this first attempt. The
-                        ' returned ChilkatResult is not checked until the retry.
+                        ' An exception or an error result counts as a failure on this first
+                        ' attempt, the same as on the retry.
                         ChilkatResult = ChilkatFTP_Uploadfile(BPFilename, SWShopURL & "/" & FTPBPath.ToString, False, True)
-                        Protokoll.WriteEntry("Dokument wurde korrekt hochgeladen.", 999)
+                        If ChilkatResult = Chilkat_Upload_Result.[error] Or ChilkatResult = Chilkat_Upload_Result.sourcenotfound Then
+                            Fehler = True
+                        Else
+                            Protokoll.WriteEntry("Dokument wurde korrekt hochgeladen.", 999)
+                        End If
                     Catch ex As Exception
                         Fehler = True
                     End Try
