@@ -444,7 +444,7 @@ Partial Module mdlSCSWFlex
         sqlbefehl = "Update Ablaufbestellstatus set pos=ablaufbestellstatus.shopstatusid where ablaufbestellstatus.pos is null;"
         sErrorpara = ""
         FBExecuteSQLNonQuery(sqlbefehl, Nothing, sErrorpara)
-        Return False
+        Return True
     End Function
 
 End Module
