@@ -43,7 +43,7 @@ Partial Module mdlSCSWFlex
         End If
 
         If MySQLFieldExists("scswflex", "swrefid") = False Then
-            MySQLCreateTableField("scswflex", "swrefid", MySQLFeldtypen.VARCHAR, False, True, 50, False, True)
+            MySQLCreateTableField("scswflex", "swrefid", MySQLFeldtypen.BIGINT, False, True, 50, False, True)
         End If
 
         If MySQLFieldExists("scswflex", "screference") = False Then
@@ -296,6 +296,20 @@ Partial Module mdlSCSWFlex
                     ' The article row is removed because no detail exists that could become its
                     ' main detail.
                     MySQLExecuteSQLNonQuery(SQLbefehl, False)
+
+                    SQLbefehl = "Delete from s_articles_attributes where s_articles_attributes.articleID=" & needed_articleID.ToString
+                    MySQLExecuteSQLNonQuery(SQLbefehl, False)
+
+                    SQLbefehl = "Delete from s_articles_categories where s_articles_categories.articleID=" & needed_articleID.ToString
+                    MySQLExecuteSQLNonQuery(SQLbefehl, False)
+
+                    SQLbefehl = "Delete from s_articles_categories_ro where s_articles_categories_ro.articleID=" & needed_articleID.ToString
+                    MySQLExecuteSQLNonQuery(SQLbefehl, False)
+
+                    If exists_s_articles_categories_seo = True Then
+                        SQLbefehl = "Delete from s_articles_categories_seo where s_articles_categories_seo.article_id=" & needed_articleID.ToString
+                        MySQLExecuteSQLNonQuery(SQLbefehl, False)
+                    End If
 
                     'Artikel gelöscht - Daten in scswflex löschen
                     SQLbefehl = "Delete from scswflex where scswflex.swaid=" & needed_articleID.ToString
@@ -563,11 +577,12 @@ Partial Module mdlSCSWFlex
             SQLbefehl = SQLbefehl & " WHERE" & vbCrLf
             SQLbefehl = SQLbefehl & " `s_articles_img`.`articleID` = " & Datensatz.Item("articleID").ToString & vbCrLf
             SQLbefehl = SQLbefehl & " ORDER BY" & vbCrLf
+            SQLbefehl = SQLbefehl & " (`s_articles_img`.`main` = 1) DESC," & vbCrLf
             SQLbefehl = SQLbefehl & " `s_articles_img`.`article_detail_id`," & vbCrLf
             SQLbefehl = SQLbefehl & " `s_articles_img`.`position`" & vbCrLf
             ' Offset 1 keeps the first image in this order and returns up to 1,000,000 others.
-            ' MySQL sorts NULL first in ascending order, so a row with article_detail_id NULL is
-            ' kept ahead of rows bound to a variant.
+            ' Images marked main=1 sort first. Among them MySQL sorts NULL first in ascending
+            ' order, so a row with article_detail_id NULL is kept ahead of rows bound to a variant.
             SQLbefehl = SQLbefehl & " limit 1, 1000000" & vbCrLf
 
             MySQLFillDataset("Artikelbilder", 660, "", SQLbefehl, "")
