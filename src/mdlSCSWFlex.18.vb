@@ -81,8 +81,10 @@ Partial Module mdlSCSWFlex
                 SQLString = "Update s_articles set main_detail_id = " & detailID.ToString & " where s_articles.id = " & DRow("id").ToString
                 MySQLExecuteSQLNonQuery(SQLString, False)
                 ' After the new main detail is set, every other detail of the article is set to
-                ' kind=2, so only one remains kind=1.
+                ' kind=2 and the main detail to kind=1, so only one remains kind=1.
                 SQLString = "Update s_articles_details set kind=2 where s_articles_details.articleID=" & DRow("id").ToString & " and s_articles_details.id <>" & detailID & ";"
+                MySQLExecuteSQLNonQuery(SQLString, False)
+                SQLString = "Update s_articles_details set kind=1 where s_articles_details.id=" & detailID.ToString & ";"
                 MySQLExecuteSQLNonQuery(SQLString, False)
             End If
         Next
