@@ -961,7 +961,7 @@ ASP_Pruefung:
                 sqlMySQL &= " FROM" & vbCrLf
                 sqlMySQL &= " `s_user`" & vbCrLf
                 sqlMySQL &= " LEFT OUTER JOIN `s_user_attributes` ON (`s_user`.`id` = `s_user_attributes`.`userID`)" & vbCrLf
-                sqlMySQL &= " LEFT OUTER JOIN `s_core_payment_data` ON (`s_user`.`id` = `s_core_payment_data`.`user_id` and `s_user`.`paymentID` = `s_core_payment_data`.`id`)" & vbCrLf
+                sqlMySQL &= " LEFT OUTER JOIN `s_core_payment_data` ON (`s_user`.`id` = `s_core_payment_data`.`user_id` and `s_user`.`paymentID` = `s_core_payment_data`.`payment_mean_id`)" & vbCrLf
                 ' Every address of the user is joined here, one row each; the billing address is
                 ' excluded below.
                 sqlMySQL &= " LEFT OUTER JOIN `s_user_addresses` ON (`s_user`.`id` = `s_user_addresses`.`user_id`)" & vbCrLf
@@ -993,6 +993,7 @@ ASP_Pruefung:
                             LL19.LL.Variables.AddFromDataRow(userRow)
                             LL_Define_Fields("ALLEFELDER", True)
                             weitereAdrID = CLng(userRow("suseraddresses_id"))
+                            landWeitere = 0
                             weitereAnschriftGefunden = False
                             mdlBPKonstAnschriften.BPAnschriften.First()
                             mdlBPKonstAnschriften.BPAnschriften.Indices("AdrNrAnsNr").Select()
