@@ -19,7 +19,7 @@ Partial Module mdlSCSWFlex
             .Minimum = 0
             ' The steps below call PBarPlus 45 times. Adding or removing a table step changes that
             ' count.
-            .Maximum = 77
+            .Maximum = 45
             .Value = 0
             .Visible = True
 
