@@ -212,11 +212,16 @@ Partial Module mdlSCSWFlex
                         SQLAnweisung2 = einzeltabelle
                         Dim Fehlertext As String = ""
                         FBExecuteSQLNonQuery(SQLAnweisung2, Nothing, Fehlertext)
-                        ' An automatic repair is only logged at level 999 and does not set the
-                        ' return value to True, so a row that was only repaired counts as
-                        ' consistent.
-                        Meldung = "Eine Feldzuweisung im Feld: " & zeile.Item("Feldname").ToString & " wurde automatisch korrigiert."
-                        Protokoll.WriteEntryProcedure("UsedIdentifiers:" & Meldung, 999)
+                        If Not String.IsNullOrEmpty(Fehlertext) Then
+                            Protokoll.WriteErrorEntry(Meldung & vbNewLine & Fehlertext)
+                            UsedIdentifiersSpalte_Prüfen = True
+                        Else
+                            ' An automatic repair is only logged at level 999 and does not set the
+                            ' return value to True, so a row that was only repaired counts as
+                            ' consistent.
+                            Meldung = "Eine Feldzuweisung im Feld: " & zeile.Item("Feldname").ToString & " wurde automatisch korrigiert."
+                            Protokoll.WriteEntryProcedure("UsedIdentifiers:" & Meldung, 999)
+                        End If
                     Else 'normale Fehlermeldung
                         Protokoll.WriteErrorEntry(Meldung)
                         UsedIdentifiersSpalte_Prüfen = True
