@@ -227,6 +227,7 @@ Weiter:
                     End If
                 Next
                 progressBar.Visible = False
+                progressBar.Dispose()
             Next
         Else
             ' In this branch every variant folds into one base target name, for example
@@ -374,6 +375,7 @@ Weiter:
                     End If
                 Next
                 progressBar.Visible = False
+                progressBar.Dispose()
             Next
         End If
 
@@ -389,9 +391,9 @@ Weiter:
             strTmp = strTmp & " where Feldname='" & SqlQuoteFeldliste(Sworte(1)) & "' AND ZielTabelle='" & SqlQuoteFeldliste(Sworte(0)) & "';"
             FBExecuteSQLNonQuery(strTmp, Nothing, "")
         Next
-        ' Hide and show entries are keyed by the requested name exactly as given. They only reach
-        ' rows whose Zieltabelle equals that name, so a variant entry such as ANSCHRIFT_RE has no
-        ' effect on rows stored under the base name ANSCHRIFT.
+        ' Hide and show entries are keyed by the requested name exactly as given. Without
+        ' ModulGeschwindigkeit they only reach rows whose Zieltabelle equals that name; with it the
+        ' hide loop maps a variant entry such as ANSCHRIFT_RE to the base name ANSCHRIFT.
         For Each Tabellenname_fuer_Feldzuweisungsliste In Tabellennamen
             Tabellenname = Tabellenname_fuer_Feldzuweisungsliste
 
@@ -612,6 +614,7 @@ Weiter:
         ' a program parameter acts as a wildcard.
         For Each strTmp In liste_INVISIBLEADDITEMS
             Sworte = strTmp.Split(","c)
+            If SCSWFlexLizenz.ModulGeschwindigkeit Then Sworte(0) = Sworte(0).Replace("_OHNEKK", "").Replace("_RE", "").Replace("_LI", "")
             strTmp = "Update Feldzuweisungen set invisible=1 where Feldzuweisungen.Zieltabelle='" & SqlQuoteFeldliste(Sworte(0).ToString) & "' AND Feldzuweisungen.Feldname like '" & SqlQuoteFeldliste(Sworte(1).ToString) & "' and UpOrDown='DOWN';"
             FBExecuteSQLNonQuery(strTmp, Nothing, "")
         Next
