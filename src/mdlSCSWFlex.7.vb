@@ -878,7 +878,7 @@ UpdateAnschrift:
                         End Try
                         ' The LAND value is kept for the separate write after the post.
                         If adr_RowRE("Feldname").ToString.ToUpper = "LAND" Then
-                            LandSuchBegriff = IntegerNotDBNull(LL19.LL.EvaluateExpression(SqlFormel, True), 0)
+                            LandSuchBegriff = iList
                             Continue For
                         End If
                     Case "DOUBLE"
@@ -1348,7 +1348,7 @@ UpdateAnsprechpartner:
                         Protokoll.WriteErrorEntry(Meldung)
                     End Try
                     If adr_RowRE("Feldname").ToString.ToUpper = "LAND" Then
-                        LandSuchBegriffLI = IntegerNotDBNull(LL19.LL.EvaluateExpression(SqlFormel, True), 0)
+                        LandSuchBegriffLI = iList
                         Continue For
                     End If
                 Case "DOUBLE"
@@ -1533,7 +1533,7 @@ UpdateAnsprechpartnerLI:
                         End If
                     End Try
                     Try
-                        BPAnsprechpartner.Fields.Item(adr_RowRE("Feldname")).Value = IntegerNotDBNull(LL19.LL.EvaluateExpression(SqlFormel, True), 0)
+                        BPAnsprechpartner.Fields.Item(adr_RowRE("Feldname")).Value = iList
                     Catch ex As Exception
                         Meldung = "(" & adr_RowRE("Feldname").ToString & ")(INTEGER): " & vbNewLine & _
                             ex.Message & vbNewLine & _
