@@ -94,7 +94,7 @@ Partial Module mdlSCSWFlex
 
                     Meldung = "Ein Fehler ist aufgetreten bei Shopcache_leeren: " & vbCrLf & ex.Message & vbCrLf & strLogin & vbCrLf & StrFTPLogin
                     Protokoll.WriteEntry("Shopcache_leeren: " & Meldung, 999)
-                    Meldung = strLogin
+                    Meldung = ex.Message
                 End If
                 BGW.Art = mdlAllgemein.BGWProgressArt.DGVSTATUSMELDUNG
                 BGW.DGVStatusmeldung = "Fehler bei Shopcache leeren: " & Meldung
@@ -151,6 +151,9 @@ Partial Module mdlSCSWFlex
             ' becomes "shop/api", and it is kept for later calls.
             If ShopwareAPIUrl = "" Then
                 FTPPfad = FBHashGetProgrammParameter("Shopadresse", FBProgramParameterType.STRING)
+                If Microsoft.VisualBasic.Right(FTPPfad, 1) = "/" Then
+                    FTPPfad = Microsoft.VisualBasic.Left(FTPPfad, Len(FTPPfad) - 1)
+                End If
                 ShopwareAPIUrl = FTPPfad & "/api"
             End If
             Dim Antwort As String = Shopware5_APICacheleeren_HTTP(ShopwareCacheAktionen.LÖSCHEN, ShopwareCacheBereich.HTTP)
