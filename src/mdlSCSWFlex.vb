@@ -17,6 +17,7 @@ Partial Module mdlSCSWFlex
     Public WithEvents BGWShopcache_Leeren As New ComponentModel.BackgroundWorker
     Public LL_Define_Fields_LastField As String
     Public MySQL_CheckTableState_InBearbeitung As Boolean
+    Private ReadOnly MySQL_CheckTableState_Lock As New Object
 
     Public Sub Programm_Abbruch()
     End Sub
@@ -84,13 +85,18 @@ Partial Module mdlSCSWFlex
 
         ' The flag serialises callers: a second call waits in 10 ms steps until the running check
         ' clears it.
-        While MySQL_CheckTableState_InBearbeitung = True
+        Do
+            SyncLock MySQL_CheckTableState_Lock
+                If MySQL_CheckTableState_InBearbeitung = False Then
+                    ' Set before any check so that concurrent callers wait for this check and reconnect.
+                    MySQL_CheckTableState_InBearbeitung = True
+                    Exit Do
+                End If
+            End SyncLock
             Threading.Thread.Sleep(10)
-        End While
+        Loop
 
-        ' Set before any check so that concurrent callers wait for this check and reconnect.
-        MySQL_CheckTableState_InBearbeitung = True
-
+        Try
 LOOPCHECK:
         Dim Ping As Boolean
         Dim Versuche As Integer = 0
@@ -101,12 +107,12 @@ LOOPCHECK:
                 Do
                     Try
                         Ping = MySQLVerbindung.Ping
-                        Versuche += 1
                     Catch ex As Exception
                     End Try
+                    Versuche += 1
 
                     ' Keep pinging until a ping succeeds or five attempts have been counted; a
-                    ' ping that throws is not counted.
+                    ' ping that throws is counted too.
                     If Ping = False And Versuche < 5 Then
                     Else
 
@@ -213,9 +219,11 @@ LOOPCHECK:
         Else
             Mysql_CheckTableState = True
         End If
-        ' Cleared on both the connected and the reconnect path so that waiting callers can
-        ' continue.
-        MySQL_CheckTableState_InBearbeitung = False
+        Finally
+            ' Cleared on every path, including errors, so that waiting callers can
+            ' continue.
+            MySQL_CheckTableState_InBearbeitung = False
+        End Try
     End Function
 
     ''' <summary>
