@@ -91,7 +91,8 @@ Public Class FrmEinstSyncArtikUploadTranslate
         ComboSubShop.Enabled = True
         ' The default shop is excluded, so translations are kept only for the additional shops.
         Sql = "Select id,active,name from s_core_shops where s_core_shops.DEFAULT <>1;"
-        MySQLFillDataset("scoreshops", 330, "", Sql, "")
+        Dim ShopLeseFehler As String = Nothing
+        If Not MySQLFillDataset("scoreshops", 330, "", Sql, "") Then ShopLeseFehler = "die Abfrage ist fehlgeschlagen (siehe Protokoll)"
         ' If the MySQL fill fails, the combo stays empty and the form takes the disabled branch
         ' below.
         Try
@@ -108,8 +109,8 @@ Public Class FrmEinstSyncArtikUploadTranslate
         Else
             cmdKopieren.Visible = False
         End If
-        ' With no subshops every input is disabled. Both parameters are still written with the
-        ' same values a field list refresh and a clean check-all write.
+        ' With no subshops every input is disabled. If the shop query succeeded, both parameters
+        ' are still written with the same values a field list refresh and a clean check-all write.
         If ComboSubShop.Items.Count = 0 Then
             Meldung = "Die verwendeten SubShops müssen im Backend unter Grundeinstellungen --> Shopeinstellungen --> Shops erst hinterlegt werden!"
             cmdFeldListeAktualisieren.Enabled = False
@@ -125,8 +126,12 @@ Public Class FrmEinstSyncArtikUploadTranslate
             cmdVorgabe.Enabled = False
             ComboSubShop.Enabled = False
             ComboBPVorschauDemoArtikNr.Enabled = False
-            FBSetProgrammParameter("FELDLISTEVERSION_ART_UPTRANS", FBProgramParameterType.INTEGER, mdlShopwareRest.SWVersionInteger, "APPPARAMETER", Nothing)
-            FBSetProgrammParameter("LUPENCHECK_ART_UPTRANS", FBProgramParameterType.INTEGER, 5000 + 20 + 7, "APPPARAMETER", Nothing)
+            If IsNothing(ShopLeseFehler) Then
+                FBSetProgrammParameter("FELDLISTEVERSION_ART_UPTRANS", FBProgramParameterType.INTEGER, mdlShopwareRest.SWVersionInteger, "APPPARAMETER", Nothing)
+                FBSetProgrammParameter("LUPENCHECK_ART_UPTRANS", FBProgramParameterType.INTEGER, 5000 + 20 + 7, "APPPARAMETER", Nothing)
+            Else
+                Meldung = "Die Shops konnten nicht gelesen werden: " & ShopLeseFehler
+            End If
             MessageBox.Show(Meldung)
         Else
             cmdFeldListeAktualisieren.Enabled = True

@@ -82,7 +82,8 @@ Public Class FrmEinstSyncHerstellerUploadTranslate
 
         ' Any error while reading the shop list is swallowed and leaves the combo empty, which
         ' takes the disabled path below.
-        MySQLFillDataset("scoreshops", 330, "", sSQLCommand, "")
+        Dim ShopLeseFehler As String = Nothing
+        If Not MySQLFillDataset("scoreshops", 330, "", sSQLCommand, "") Then ShopLeseFehler = "die Abfrage ist fehlgeschlagen (siehe Protokoll)"
         Try
             For Each row As DataRow In MySQLDataset.Tables("scoreshops").Rows
                 ' Items read "ID - name". Val on the item later yields the leading ID, so "3 -
@@ -110,8 +111,12 @@ Public Class FrmEinstSyncHerstellerUploadTranslate
             cmdVorgabe.Enabled = False
             ComboSubShop.Enabled = False
             ComboBPVorschauDemoAdrNr.Enabled = False
-            FBSetProgrammParameter("FELDLISTEVERSION_HST_UPTRANS", FBProgramParameterType.INTEGER, SWVersionInteger, "APPPARAMETER", Nothing)
-            FBSetProgrammParameter("LUPENCHECK_HST_UPTRANS", FBProgramParameterType.INTEGER, 5027, "APPPARAMETER", Nothing)
+            If IsNothing(ShopLeseFehler) Then
+                FBSetProgrammParameter("FELDLISTEVERSION_HST_UPTRANS", FBProgramParameterType.INTEGER, SWVersionInteger, "APPPARAMETER", Nothing)
+                FBSetProgrammParameter("LUPENCHECK_HST_UPTRANS", FBProgramParameterType.INTEGER, 5027, "APPPARAMETER", Nothing)
+            Else
+                Meldung = "Die Shops konnten nicht gelesen werden: " & ShopLeseFehler
+            End If
             MessageBox.Show(Meldung)
 
             Exit Sub
