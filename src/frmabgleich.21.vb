@@ -132,9 +132,9 @@ Partial Public Class FrmAbgleich
         Protokoll.WriteEntryProcedure(Meldung, 999)
 
         ' Both hours are inclusive, so a window from 8 to 18 runs from 8:00 through 18:59. A
-        ' window crossing midnight, such as 22 to 6, never matches. An empty setting makes CInt
-        ' throw, which ends the worker with an error.
-        If Hour(Now) < CInt(Zeitbereich_von) Or Hour(Now) > CInt(Zeitbereich_bis) Then
+        ' window crossing midnight, such as 22 to 6, never matches. An empty setting leaves that
+        ' side of the window open.
+        If (Zeitbereich_von <> "" AndAlso Hour(Now) < CInt(Zeitbereich_von)) OrElse (Zeitbereich_bis <> "" AndAlso Hour(Now) > CInt(Zeitbereich_bis)) Then
             Meldung = "Die aktuelle Uhrzeit (Stunde) liegt ausserhalb der definierten Zeiten, wann der Bezahlstatus zu prüfen ist."
             Protokoll.WriteEntryProcedure(Meldung, 999)
             statusData.Art = BGWProgressArt.DGVSTATUSMELDUNG
