@@ -2665,7 +2665,7 @@ Module mdlSync
             ' local date format.
             InsertSQL &= "'" & LSP.sDateVon.ToString("yyyy-MM-dd HH:mm:ss") & "',"
             InsertSQL &= "'" & LSP.sdatebis.ToString("yyyy-MM-dd HH:mm:ss") & "',"
-            InsertSQL &= "'" & Now.ToString & "',"
+            InsertSQL &= "'" & Now.ToString("yyyy-MM-dd HH:mm:ss") & "',"
             InsertSQL &= "0)"
 
             Meldung = "Sonderpreis bei Artikel: " & LSP.BPArtNr & " von: " & LSP.sDateVon.ToString & " bis: " & LSP.sdatebis.ToString _
