@@ -160,7 +160,7 @@ Partial Public Class FrmAbgleich
             ' Cleared first so a failed read does not leave the previous password in place.
             ShopwareAPIPassword = ""
             ShopwareAPIPassword = FBHashGetProgrammParameter("APIPassword", FBProgramParameterType.PASSWORD)
-            ShopwareAPIUrl = FBHashGetProgrammParameter("Shopadresse", FBProgramParameterType.STRING) & "/api"
+            ShopwareAPIUrl = CStr(FBHashGetProgrammParameter("Shopadresse", FBProgramParameterType.STRING)).TrimEnd("/"c) & "/api"
 
             If UseAPIMedienViaFTP = True Then
                 Cursor.Current = Cursors.WaitCursor

@@ -2291,9 +2291,7 @@ Partial Public Class FrmVoraussetzungenPrüfen
                     Dim SWVersionStringtemp As String = SWversionString
                     SWversionString = ""
                     SWVersionInteger = 0
-                    ' Built by plain concatenation, so a shop address ending in / gives a double
-                    ' slash before api.
-                    ShopwareAPIUrl = strShopLink & "/api"
+                    ShopwareAPIUrl = strShopLink.TrimEnd("/"c) & "/api"
 
                     SWversionString = Shopware5_APIGetVersion_HTTP()
                     ' Any ! in the reply counts as failure.

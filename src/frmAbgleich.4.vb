@@ -244,8 +244,7 @@ Partial Public Class FrmAbgleich
                 ' Cleared first, so a failing read cannot leave the previous password in place.
                 ShopwareAPIPassword = ""
                 ShopwareAPIPassword = CStr(FBHashGetProgrammParameter("APIPassword", FBProgramParameterType.PASSWORD))
-                ' "/api" is appended as is. A shop address that ends in "/" yields "//api".
-                ShopwareAPIUrl = CStr(FBHashGetProgrammParameter("Shopadresse", FBProgramParameterType.STRING)) & "/api"
+                ShopwareAPIUrl = CStr(FBHashGetProgrammParameter("Shopadresse", FBProgramParameterType.STRING)).TrimEnd("/"c) & "/api"
 
 
                 Meldung = "Bestellungabgleich gestartet" & vbCrLf & "---------------------------------------"
