@@ -874,6 +874,7 @@ Partial Public Class FrmAbgleich
                                                         End If
                                                     End If
                                                 End If
+                                                WertString = mdlAllgemein.Replacestr(WertString, "\", "\\")
 
 
                                                 If NewBillingAddressUser Then
@@ -1504,7 +1505,7 @@ NextDS1:
                                                                     End If
                                                                 End If
 
-                                                                WertString = mdlAllgemein.Replacestr(WertString, "'", "''")
+                                                                WertString = mdlAllgemein.Replacestr(mdlAllgemein.Replacestr(WertString, "\", "\\"), "'", "''")
 
 
                                                                 If NewShippingAddressUser Then
