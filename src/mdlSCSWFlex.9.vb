@@ -446,6 +446,7 @@ Partial Module mdlSCSWFlex
                     BPSpecialObjectVorgangAnlegen.Append(Vorgangart, BPUserAdrNr)
                 Catch ex3 As Exception
                     Meldung = Meldung & vbCrLf & "Auch beim dritten Versuch gab es eine Fehler.--> Abbruch: " & ex3.Message
+                    BPSpecialObjectVorgangAnlegen.Cancel()
                     Protokoll.WriteErrorEntry("BPVorgang_anlegen: " & Meldung)
                     Return "-1"
                 End Try
