@@ -1227,6 +1227,12 @@ ASP_Pruefung:
                                 mdlAllgemein.Meldung = "Bei der Adresse: " & adrNr & " wurde gesetzt, dass die Anschrift: " & ansNr.ToString() & " die Standard-Lieferanschrift ist."
                                 mdlAllgemein.Protokoll.WriteEntry(mdlAllgemein.Meldung, 10)
                             Catch ex As Exception
+                                mdlAllgemein.Protokoll.WriteErrorEntry("Standard-Lieferanschrift bei Adresse " & adrNr & " konnte nicht gesetzt werden: " & ex.Message)
+                                Try
+                                    mdlBPKonstAnschriften.BPAnschriften.Cancel()
+                                    mdlBPKonstAdressen.BPAdressen.Cancel()
+                                Catch
+                                End Try
                             End Try
                         End If
                     End If
@@ -1335,12 +1341,14 @@ ASP_Pruefung:
                             mdlBPKonstAnsprechpartner.BPAnsprechpartner_Edit()
                             ' AnsNr and AspNr are fields of the key in use, so this edit moves the
                             ' contact to the target Anschrift under its new number. A failing Post
-                            ' raises nothing here.
+                            ' is logged and the edit cancelled.
                             mdlBPKonstAnsprechpartner.BPAnsprechpartner_AnsNr.Value = stdReAnsNr
                             mdlBPKonstAnsprechpartner.BPAnsprechpartner_AspNr.Value = neueAspNr
                             Try
                                 mdlBPKonstAnsprechpartner.BPAnsprechpartner.Post()
                             Catch ex As Exception
+                                mdlAllgemein.Protokoll.WriteErrorEntry("Ansprechpartner bei Adresse " & adrNr & " konnte nicht verschoben werden: " & ex.Message)
+                                mdlBPKonstAnsprechpartner.BPAnsprechpartner.Cancel()
                             End Try
                             ' After the move, the cursor is placed on the target Anschrift again.
                             ' StdKz is then set only on neueAspNr, so the moved contact becomes
