@@ -360,6 +360,7 @@ Upload_Artikel:
         ' overwritten with the watermarked version below.
         Picturebox.Image = System.Drawing.Image.FromStream(New System.IO.MemoryStream(My.Computer.FileSystem.ReadAllBytes(Bildstruktur.GET_Bildname_mit_Endung)))
         Wasserzeichen.Originalbild = Picturebox.Image
+        Dim Originalbild As Image = Picturebox.Image
 
         Protokoll.WriteEntry("Bild_Upload_Artikel: Wasserzeichen wurde eingelesen.", 999)
         ' Both variables now refer to the same PictureBox, so the Dispose calls below act on one
@@ -367,6 +368,7 @@ Upload_Artikel:
         Picturebox_Vorlage = Picturebox
 
         Picturebox.Image = WasserzeichenEinbinden()
+        Dim Wasserzeichenbild As Image = Picturebox.Image
 
         Try
             ' Any extension other than png is written as JPEG, whatever its name.
@@ -407,6 +409,10 @@ Upload_Artikel:
             End Try
 
         End If
+        If Not IsNothing(Wasserzeichenbild) Then
+            Wasserzeichenbild.Dispose()
+        End If
+        Originalbild.Dispose()
 
 WasserzeichenÜberspringen:
 
