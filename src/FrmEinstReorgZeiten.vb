@@ -789,7 +789,7 @@ LABHauptartikel_Ende:
                 FrmMessageboxTimer.Btn = FrmMessageboxTimer.ButtonEnum.CancelButton
                 FrmMessageboxTimer.Bild = FrmMessageboxTimer.BildEnum.Abbruch
 
-                Protokoll.WriteErrorEntry(Meldung & " - automatische Bestätigung: Abbruch")
+                Protokoll.WriteErrorEntry(myBGWProgress.Meldung & " - automatische Bestätigung: Abbruch")
 
                 FrmMessageboxTimer.ShowDialog()
 
