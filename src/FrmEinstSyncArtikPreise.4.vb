@@ -179,12 +179,12 @@ Partial Public Class FrmEinstSyncArtikPreise
             FBFillDataset("Feldzuweisungen_sarticlesprices", 92, "", sqlstr, "", Nothing, Nothing)
         End If
 
-        ' Clears every EditBox whose name starts with SWPRICE, in any case. A field with no row
+        ' Clears every EditBox whose name starts with txtSWPRICE, in any case. A field with no row
         ' for this group then shows empty instead of keeping the previous group's value. The type
         ' check compares the exact type name, so subclasses of EditBox are skipped.
         For Each cntrl As Control In AlleControls
             If cntrl.GetType.ToString = "PureComponents.EntrySet.Controls.EditBox" Then
-                If CType(cntrl, EditBox).Name.ToUpper.StartsWith("SWPRICE") Then
+                If CType(cntrl, EditBox).Name.ToUpper.StartsWith("TXTSWPRICE") Then
                     CType(cntrl, EditBox).Text = ""
                 End If
             End If
