@@ -259,6 +259,7 @@ Public Class FrmEinstSyncAdresseDownload
         ' Set after the labels and checkboxes because changing this text fires
         ' Feldzuweisung_Textchange. That preview must see the new row's ID, field name, type and
         ' HTML flags.
+        If txtFeldzuweisung.Text = StringNOTDBNull(DGVFelder.Rows(Zelle.Cell.Row.Index).Cells(HashSpaltenindex("FELDZUWEISUNG")).Text, "") Then Feldzuweisung_Textchange()
         txtFeldzuweisung.Text = StringNOTDBNull(DGVFelder.Rows(Zelle.Cell.Row.Index).Cells(HashSpaltenindex("FELDZUWEISUNG")).Text, "")
         feldlaenge = IntegerNotDBNull(DGVFelder.Rows(Zelle.Cell.Row.Index).Cells(HashSpaltenindex("FELDLAENGE")).Text, 0)
 
@@ -273,8 +274,7 @@ Public Class FrmEinstSyncAdresseDownload
             ErrorTitel = ErrorTitel & " Das Feld ist gesperrt - eine andere Zuweisung zu hinterlegen ist nicht möglich!"
         End If
         Pflichtfeld = Feldzuweisung_Ist_Pflichtfeld
-        ' Handles the empty case here as well. If the text did not change between rows,
-        ' TextChanged does not fire and the preview would keep the previous row's state.
+        ' Handles the empty case here as well.
         Select Case Pflichtfeld
             Case True
                 If txtFeldzuweisung.Text.Trim() = "" Then

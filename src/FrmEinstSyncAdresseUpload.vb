@@ -237,7 +237,8 @@ Public Class FrmEinstSyncAdresseUpload
         chkGesperrt.Checked = BooleanNotDBnull(DGVFelder.Rows(Zelle.Cell.Row.Index).Cells(HashSpaltenindex.Item("GESPERRT")).Text, False)
         ' Setting this text raises TextChanged and recomputes the preview. So ID, name, table,
         ' type, possible values and HTML flags must already be set above. If the text is
-        ' unchanged, no preview is computed here.
+        ' unchanged, the preview is computed by a direct call instead.
+        If txtFeldzuweisung.Text = StringNOTDBNull(DGVFelder.Rows(Zelle.Cell.Row.Index).Cells(HashSpaltenindex.Item("FELDZUWEISUNG")).Text, "") Then Call Feldzuweisung_Textchange()
         txtFeldzuweisung.Text = StringNOTDBNull(DGVFelder.Rows(Zelle.Cell.Row.Index).Cells(HashSpaltenindex.Item("FELDZUWEISUNG")).Text, "")
         intFeldlaenge = IntegerNotDBNull(DGVFelder.Rows(Zelle.Cell.Row.Index).Cells(HashSpaltenindex.Item("FELDLAENGE")).Text, 0)
         ' Example: "zipcode - varchar(50) : Postleitzahl". The length in brackets is added only
@@ -306,6 +307,10 @@ Public Class FrmEinstSyncAdresseUpload
             uc.Parameters.AddWithValue("@ID", CInt(lblID.Text))
             If Not FBExecuteQueryWithParameter(uc).Result Then
                 uc.Dispose()
+                Meldung = "Die Feldzuweisung " & lblFeldname.Text & " konnte nicht gespeichert werden."
+                Protokoll.WriteErrorEntry(Meldung)
+                MessageBox.Show(Meldung)
+                Exit Sub
             End If
             Try
                 uc.Dispose()
@@ -797,6 +802,7 @@ Public Class FrmEinstSyncAdresseUpload
         End If
 
         Cursor.Current = Cursors.WaitCursor
+        If Not lblID.Text = "" And Not lblID.Text = "ID" Then Call FeldzuweisungSpeichern()
         ' While this flag is set, loading each row neither saves the previous row nor runs
         ' Formular_CheckGesperrt or the difference colouring. So the loop only reads the rows.
         LupenFeldercheck = True

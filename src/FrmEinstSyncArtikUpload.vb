@@ -118,7 +118,7 @@ Public Class FrmEinstSyncArtikUpload
         lblFeldTyp.Text = Wert("FELDTYP")
         txtVorgabe.Text = Wert("VORGABE")
         chkGesperrt.Checked = BooleanNotDBnull(Wert("GESPERRT"), False)
-        txtFeldzuweisung.Text = Wert("FELDZUWEISUNG")
+        If txtFeldzuweisung.Text = Wert("FELDZUWEISUNG") Then Feldzuweisung_Textchange() Else txtFeldzuweisung.Text = Wert("FELDZUWEISUNG")
         Dim Feldlaenge As Integer = IntegerNotDBNull(Wert("FELDLAENGE"), 0)
 
         Meldung = lblZielTabelle.Text & "." & lblFeldname.Text & " - " & lblFeldTyp.Text & If(Feldlaenge > 0, "(" & Feldlaenge.ToString & ")", "") & " : " & lblFeldbeschreibung.Text
@@ -282,6 +282,7 @@ Public Class FrmEinstSyncArtikUpload
             Exit Sub
         End If
         Cursor.Current = Cursors.WaitCursor
+        FeldzuweisungSpeichern()
         LupenFeldercheck = True
         For I As Integer = 0 To DGVFelder.Rows.Count - 1
             DGVFelder.ScrollToRow(I)

@@ -309,7 +309,8 @@ Public Class FrmEinstSyncArtikUploadTranslate
         chkGesperrt.Checked = BooleanNotDBnull(DGVFelder.Rows(Zelle.Cell.Row.Index).Cells(HashSpaltenindex.Item("GESPERRT")).Text, False)
         ' Setting the text raises TextChanged and re-evaluates the preview. ID, name, type,
         ' possible values and HTML flags are therefore set first. The event does not fire when the
-        ' new text equals the old one.
+        ' new text equals the old one, so the preview is then re-evaluated by a direct call.
+        If txtFeldzuweisung.Text = StringNOTDBNull(DGVFelder.Rows(Zelle.Cell.Row.Index).Cells(HashSpaltenindex.Item("FELDZUWEISUNG")).Text, "") Then Feldzuweisung_Textchange()
         txtFeldzuweisung.Text = StringNOTDBNull(DGVFelder.Rows(Zelle.Cell.Row.Index).Cells(HashSpaltenindex.Item("FELDZUWEISUNG")).Text, "")
         feldlaenge = IntegerNotDBNull(DGVFelder.Rows(Zelle.Cell.Row.Index).Cells(HashSpaltenindex.Item("FELDLAENGE")).Text, 0)
 
@@ -377,7 +378,13 @@ Public Class FrmEinstSyncArtikUploadTranslate
         Fb.Parameters.AddWithValue("@HTML_SCHRIFTART", chkHTML_Schriftart.Checked.ToString)
         Fb.Parameters.AddWithValue("@INAKTIV", chkinaktiv.Checked.ToString)
         Fb.Parameters.AddWithValue("@ID", CInt(lblID.Text))
-        If FBExecuteQueryWithParameter(Fb).Result = False Then Fb.Dispose()
+        If FBExecuteQueryWithParameter(Fb).Result = False Then
+            Fb.Dispose()
+            Meldung = "Die Feldzuweisung " & lblFeldname.Text & " konnte nicht gespeichert werden."
+            Protokoll.WriteErrorEntry(Meldung)
+            MessageBox.Show(Meldung)
+            Exit Sub
+        End If
         Try
             Fb.Dispose()
         Catch ex As Exception
@@ -787,9 +794,9 @@ Public Class FrmEinstSyncArtikUploadTranslate
 
 
     ''' <summary>
-    ''' Clicks through every row with LupenFeldercheck set, so nothing is saved. A row counts as an
-    ''' error when the resulting preview is LightPink. Each field name is listed once, and the
-    ''' outcome is stored in LUPENCHECK_ART_UPTRANS.
+    ''' Saves the shown row, then clicks through every row with LupenFeldercheck set, so the clicks
+    ''' save nothing. A row counts as an error when the resulting preview is LightPink. Each field
+    ''' name is listed once, and the outcome is stored in LUPENCHECK_ART_UPTRANS.
     ''' </summary>
     Private Sub CmdCheckAllForErrors_Click(sender As Object, e As EventArgs) Handles cmdCheckAllForErrors.Click
         Dim Fehlerlist As New List(Of String)
@@ -802,6 +809,7 @@ Public Class FrmEinstSyncArtikUploadTranslate
             Exit Sub
         End If
         Windows.Forms.Cursor.Current = Cursors.WaitCursor
+        FeldzuweisungSpeichern()
         LupenFeldercheck = True
         For zeile = 0 To DGVFelder.Rows.Count - 1
             DGVFelder.ScrollToRow(zeile)

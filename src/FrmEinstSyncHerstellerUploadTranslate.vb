@@ -365,6 +365,10 @@ Public Class FrmEinstSyncHerstellerUploadTranslate
         sCommand.Parameters.AddWithValue("@ID", CInt(lblID.Text))
         If FBExecuteQueryWithParameter(sCommand).Result = False Then
             sCommand.Dispose()
+            Meldung = "Die Feldzuweisung " & lblFeldname.Text & " konnte nicht gespeichert werden."
+            Protokoll.WriteErrorEntry(Meldung)
+            MessageBox.Show(Meldung)
+            Exit Sub
         End If
         Try
             sCommand.Dispose()

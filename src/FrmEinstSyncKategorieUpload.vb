@@ -245,7 +245,13 @@ Public Class FrmEinstSyncKategorieUpload
         ' CInt throws unless lblID holds a number, which the guard above depends on.
         Befehl.Parameters.AddWithValue("@ID", CInt(lblID.Text))
         insertok = FBExecuteQueryWithParameter(Befehl).Result
-        If (insertok = False) Then Befehl.Dispose()
+        If (insertok = False) Then
+            Befehl.Dispose()
+            Meldung = "Die Feldzuweisung " & lblFeldname.Text & " konnte nicht gespeichert werden."
+            Protokoll.WriteErrorEntry(Meldung)
+            MessageBox.Show(Meldung)
+            Exit Sub
+        End If
         Try
             Befehl.Dispose()
         Catch ex As Exception

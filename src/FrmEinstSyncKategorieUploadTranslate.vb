@@ -323,6 +323,10 @@ Public Class FrmEinstSyncKategorieUploadTranslate
         myFirebirdCommand.Parameters.AddWithValue("@ID", CInt(lblID.Text))
         If Not FBExecuteQueryWithParameter(myFirebirdCommand).Result Then
             myFirebirdCommand.Dispose()
+            Meldung = "Die Feldzuweisung " & lblFeldname.Text & " konnte nicht gespeichert werden."
+            Protokoll.WriteErrorEntry(Meldung)
+            MessageBox.Show(Meldung)
+            Exit Sub
         End If
 
         Try
@@ -712,6 +716,7 @@ Public Class FrmEinstSyncKategorieUploadTranslate
             Exit Sub
         End If
         Cursor.Current = Cursors.WaitCursor
+        FeldzuweisungSpeichern()
         ' While this is True, the click handler neither saves the previous row nor runs
         ' Formular_CheckGesperrt, and no row coloring happens on a field name change.
         LupenFeldercheck = True 'check der Layouts ausschalten

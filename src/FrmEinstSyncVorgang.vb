@@ -303,9 +303,10 @@ Public Class FrmEinstSyncVorgang
         chkGesperrt.Checked = BooleanNotDBnull(DGVFelder.Rows(Zelle.Cell.Row.Index).Cells(HashSpaltenindex("GESPERRT")).Text, False)
 
         ' Assigning the formula raises TextChanged when the text differs, and that runs
-        ' Feldzuweisung_Textchange at once. Every label, checkbox and flag that the preview reads
-        ' must therefore already hold this row's values, which is why this assignment comes after
-        ' them.
+        ' Feldzuweisung_Textchange at once; an unchanged text calls it directly. Every label,
+        ' checkbox and flag that the preview reads must therefore already hold this row's values,
+        ' which is why this assignment comes after them.
+        If txtFeldzuweisung.Text = StringNOTDBNull(DGVFelder.Rows(Zelle.Cell.Row.Index).Cells(HashSpaltenindex("FELDZUWEISUNG")).Text, "") Then Feldzuweisung_Textchange()
         txtFeldzuweisung.Text = StringNOTDBNull(DGVFelder.Rows(Zelle.Cell.Row.Index).Cells(HashSpaltenindex("FELDZUWEISUNG")).Text, "")
 
         Feldlaenge = IntegerNotDBNull(DGVFelder.Rows(Zelle.Cell.Row.Index).Cells(HashSpaltenindex("FELDLAENGE")).Text, 0)
@@ -321,8 +322,7 @@ Public Class FrmEinstSyncVorgang
 
         If chkGesperrt.Checked Then Hinweis = Hinweis & " Das Feld ist gesperrt - eine andere Zuweisung zu hinterlegen ist nicht möglich!"
 
-        ' An empty formula gets its preview state here. Feldzuweisung_Textchange runs only when
-        ' the formula text actually changes.
+        ' An empty formula also gets its preview state here.
         Select Case Feldzuweisung_Ist_Pflichtfeld
             Case True
                 'Pflichtfeld
@@ -379,7 +379,13 @@ Public Class FrmEinstSyncVorgang
         myCommand.Parameters.AddWithValue("@INAKTIV", chkinaktiv.Checked.ToString)
 
         myCommand.Parameters.AddWithValue("@ID", CInt(lblID.Text))
-        If Not FBExecuteQueryWithParameter(myCommand).Result Then myCommand.Dispose()
+        If Not FBExecuteQueryWithParameter(myCommand).Result Then
+            myCommand.Dispose()
+            Meldung = "Die Feldzuweisung " & lblFeldname.Text & " konnte nicht gespeichert werden."
+            Protokoll.WriteErrorEntry(Meldung)
+            MessageBox.Show(Meldung)
+            Exit Sub
+        End If
         Try : myCommand.Dispose() : Catch ex As Exception : End Try
 
         'Zeile aktualisieren
@@ -791,8 +797,9 @@ Public Class FrmEinstSyncVorgang
     End Sub
 
     ''' <summary>
-    ''' Selects every row in turn with LupenFeldercheck set, so nothing is saved and locks are not
-    ''' re-evaluated. A field counts as faulty when its preview ends up pink.
+    ''' Saves the shown row, then selects every row in turn with LupenFeldercheck set, so nothing
+    ''' more is saved and locks are not re-evaluated. A field counts as faulty when its preview
+    ''' ends up pink.
     ''' </summary>
     Private Sub CmdCheckAllForErrors_Click(sender As Object, e As EventArgs) Handles cmdCheckAllForErrors.Click
 

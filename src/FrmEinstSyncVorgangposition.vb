@@ -247,9 +247,10 @@ Public Class FrmEinstSyncVorgangposition
         lblFeldTyp.Text = StringNOTDBNull(DGVFelder.Rows(Zelle.Cell.Row.Index).Cells(Me.HashSpaltenindex("FELDTYP")).Text, "")
         txtVorgabe.Text = StringNOTDBNull(DGVFelder.Rows(Zelle.Cell.Row.Index).Cells(Me.HashSpaltenindex("VORGABE")).Text, "")
         chkGesperrt.Checked = BooleanNotDBnull(DGVFelder.Rows(Zelle.Cell.Row.Index).Cells(Me.HashSpaltenindex("GESPERRT")).Text, False)
-        ' Raises TextChanged and so runs the preview, but only when the text differs from the
-        ' previous row. lblID, lblFeldname, lblFeldTyp and the HTML boxes must already hold this
-        ' row's values at this point.
+        ' Raises TextChanged and so runs the preview when the text differs from the previous row;
+        ' an unchanged text runs it by a direct call. lblID, lblFeldname, lblFeldTyp and the HTML
+        ' boxes must already hold this row's values at this point.
+        If txtFeldzuweisung.Text = StringNOTDBNull(DGVFelder.Rows(Zelle.Cell.Row.Index).Cells(Me.HashSpaltenindex("FELDZUWEISUNG")).Text, "") Then Feldzuweisung_Textchange()
         txtFeldzuweisung.Text = StringNOTDBNull(DGVFelder.Rows(Zelle.Cell.Row.Index).Cells(Me.HashSpaltenindex("FELDZUWEISUNG")).Text, "")
         Laenge = IntegerNotDBNull(DGVFelder.Rows(Zelle.Cell.Row.Index).Cells(Me.HashSpaltenindex("FELDLAENGE")).Text, 0)
 
@@ -295,6 +296,8 @@ Public Class FrmEinstSyncVorgangposition
         Dim cmd As FirebirdSql.Data.FirebirdClient.FbCommand
         Dim r As DataRow
 
+        If lblID.Text = "" Or lblID.Text = "ID" Then Exit Sub
+
         sql = "Update Feldzuweisungen set "
         sql = sql & " Feldzuweisung=@Feldzuweisung,FeldNoUpdate=@FeldNoUpdate,HTML=@HTML,HTML_SCHRIFTART=@HTML_SCHRIFTART,INAKTIV=@INAKTIV "
         sql = sql & " where id=@id;"
@@ -306,7 +309,13 @@ Public Class FrmEinstSyncVorgangposition
         cmd.Parameters.AddWithValue("@INAKTIV", chkinaktiv.Checked.ToString)
         ' CInt throws unless lblID holds a number.
         cmd.Parameters.AddWithValue("@ID", CInt(lblID.Text))
-        If Not FBExecuteQueryWithParameter(cmd).Result Then cmd.Dispose()
+        If Not FBExecuteQueryWithParameter(cmd).Result Then
+            cmd.Dispose()
+            Meldung = "Die Feldzuweisung " & lblFeldname.Text & " konnte nicht gespeichert werden."
+            Protokoll.WriteErrorEntry(Meldung)
+            MessageBox.Show(Meldung)
+            Exit Sub
+        End If
 
         Try
             cmd.Dispose()
@@ -570,11 +579,12 @@ Public Class FrmEinstSyncVorgangposition
         Dim Fehlerhafte_Felder As New List(Of String)
 
         Fehlerhafte_Felder.Clear()
-        If lblVorschau.Text = "<DIE DEMO BESTELLPOSITION KANN NICHT GEFUNDEN WERDEN - BITTE GÜLTIGE ID EINTRAGEN>" Then
+        If ComboSWVorschauDemoOrderArtNr.BackColor = Color.LightPink Then
             MessageBox.Show("Keine gültige Bestellposition-ID ausgewählt - die Prüfung kann nicht erfolgen.")
             Exit Sub
         End If
         Cursor.Current = Cursors.WaitCursor
+        FeldzuweisungSpeichern()
         ' During the loop, visiting a row neither saves the previous one nor changes lock states.
         LupenFeldercheck = True
         ' Every row is selected and loaded in turn. Setting the formula text runs its preview, and
