@@ -195,6 +195,7 @@ Public Class AbgleichTests
         Dim AdrNr = Zufall.Next(80000, 99999).ToString, A = If(Version < 5200, "ADRESSEN_RE_ANSCHRIFT", "ADRESSEN_ANSCHRIFT"), Ziel = If(Version < 5200, "s_user_billingaddress", "s_user_addresses")
         For Each z In {"allgemein|adresse_upload_bedingung|BOOLEAN|ADRESSEN.WShopAdrKz", "allgemein|ansprechpartner_upload_bedingung|BOOLEAN|1=1",
                        "s_user|email|STRING|" & A & "_ASP.EMail1", "s_user|customernumber|STRING|ADRESSEN.AdrNr", "s_user|firstname|STRING|""Max""", "s_user|salutation|STRING|""mr""", "s_user|lastname|STRING|" & A & "_ASP.NNa",
+                       "s_user|password|STRING|""Willkommen1""",
                        Ziel & "|lastname|STRING|" & A & ".Na1", Ziel & "|street|STRING|" & A & ".Str", Ziel & "|zipcode|STRING|" & A & ".PLZ", Ziel & "|city|STRING|" & A & ".Ort",
                        Ziel & If(Version < 5200, "|countryID", "|country_id") & "|INTEGER|2"}
             Dim t = z.Split("|"c)
@@ -225,20 +226,39 @@ Public Class AbgleichTests
         Assert.True(Kunde IsNot Nothing, Status("ARTIKEL"))
         Assert.Equal("Berlin", Shop(If(Version < 5200, "select city from s_user_billingaddress where userID=@p0", "select a.city from s_user u join s_user_addresses a on a.id=u.default_billing_address_id where u.id=@p0"), Kunde))
         Assert.Equal(CDbl(Kunde), CDbl(ErpDatei("Ansprechpartner").Single(Function(r) r("AdrNr").ToString = AdrNr)("SEL11")))
+        If Version < 5200 Then Return
+
+        ' The customer has since set a password in the shop (kept as bcrypt); the next upload of the changed
+        ' address stores the MD5 hash of the assigned password, so the shop must read it as md5.
+        Shop("update s_user set encoder='bcrypt' where id=@p0", Kunde)
+        Ausfuehren(Sub()
+                       Dim ds = BPapp.DataSetInfos.Item("Adressen").CreateDataSet()
+                       ds.Indices("Nr").Select() : ds.SetKey() : ds.Fields("AdrNr").Value = AdrNr
+                       Assert.True(ds.GotoKey())
+                       ds.Edit() : ds.Fields("Tel").Value = "030 " & AdrNr : ds.Post()
+                   End Sub)
+        Ausfuehren(Sub() f.cmdSyncUpload.PerformClick())
+        Assert.Equal("md5", Shop("select encoder from s_user where id=@p0", Kunde))
     End Sub
 
     <Fact>
     Public Sub Versand_Bestell_und_Bezahlstatus_aus_dem_Archiv_in_den_Shop()
         Dim f = Oeffnen()
         ' Order state rule as the settings page leaves it: an archived delivery note means "completely delivered" (7).
+        ' The shop mails each new order and payment status; no check hours are saved, as after a fresh install.
         Ausfuehren(Sub()
                        AblaufBestellStatusCheck()
-                       Using cmd As New FbCommand("update ABLAUFBESTELLSTATUS set VAVART='3', INAKTIV=0 where SHOPSTATUSID=7")
+                       Using cmd As New FbCommand("update ABLAUFBESTELLSTATUS set VAVART='3', INAKTIV=0, TRIGGERSTATUSBEDINGUNG='TRUE' where SHOPSTATUSID=7")
                            Assert.True(FBExecuteQueryWithParameter(cmd).Result)
                        End Using
+                       For Each p In {"TriggerBezahlStatusBedingung=TRUE", "Uhrzeit_Bestellstatus_von=", "Uhrzeit_Bestellstatus_bis=", "Uhrzeit_Versand_von=", "Uhrzeit_Versand_bis=", "Uhrzeit_Bezahlstatus_von=", "Uhrzeit_Bezahlstatus_bis="}
+                           FBSetProgrammParameter(p.Split("="c)(0), FBProgramParameterType.STRING, p.Split("="c)(1))
+                       Next
+                       FBHashProgrammParameter.Clear()
                    End Sub)
         Dim Nr = Zufall.Next(100000, 999999).ToString
-        Dim Bestellung = Shop("insert into s_order (ordernumber, userID, invoice_amount, ordertime, status, cleared) values (@p0, 1, 19.8, now(), 2, 17)", Nr)
+        Dim Kunde = Shop("insert into s_user (email, active, lastlogin, lastname) values (@p0, 1, now(), 'Versand')", "v" & Nr & "@example.com")
+        Dim Bestellung = Shop("insert into s_order (ordernumber, userID, invoice_amount, ordertime, status, cleared) values (@p0, @p1, 19.8, now(), 2, 17)", Nr, Kunde)
         ' The order came into the ERP earlier: delivery note and paid invoice are archived, the parcel is shipped.
         Shop("insert into scswflex (swtable, swid, swreffieldname, swrefid, screference) values ('s_order', @p0, 'orderid', @p0, @p1)", Bestellung, "A" & Nr)
         For Each Art In {3, 70}
@@ -250,6 +270,10 @@ Public Class AbgleichTests
         Assert.True("PKT" & Nr = Shop("select trackingcode from s_order where id=@p0", Bestellung).ToString, Status("BESTELLUNGEN"))
         Assert.Equal(12, CInt(Shop("select cleared from s_order where id=@p0", Bestellung)))
         Assert.Equal(7, CInt(Shop("select status from s_order where id=@p0", Bestellung)))
+        ' The customer gets the shop's mail of each new status ("Der Status Ihrer Bestellung ... ist jetzt: <Status>").
+        Dim Mails = IO.Directory.GetFiles("/tmp/ObveZoMails/new").Select(Function(d) IO.File.ReadAllText(d)).Where(Function(t) t.Contains("To: v" & Nr & "@example.com")) _
+                      .Select(Function(t) System.Text.Encoding.UTF8.GetString(Convert.FromBase64String(t.Split({vbLf & vbLf}, 2, StringSplitOptions.None)(1))).Split(":"c).Last.Trim)
+        Assert.Equal({"Komplett ausgeliefert", "Komplett bezahlt"}, Mails.OrderBy(Function(m) m))
     End Sub
 
     <Fact>

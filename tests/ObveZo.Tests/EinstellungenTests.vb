@@ -218,6 +218,59 @@ Public Class EinstellungenTests
         End Try
     End Sub
 
+    ''' <summary>On the price page the formula button opens the editor for the first price before any price box was clicked.</summary>
+    <Fact>
+    Public Sub Preisseite_oeffnet_den_Formeleditor_ohne_Klick_in_ein_Preisfeld()
+        Dim f = CType(Seite("PREISE_UPLOAD"), ObveZo.FrmEinstSyncArtikPreise)
+        Dim Editor = Function() System.Windows.Forms.Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(d) d.GetType.Name = "FormelDialog")
+        Dim Fehler As Exception = Nothing
+        ' The editor is modal: the click is posted to the message loop, and what it throws is kept.
+        Ausfuehren(Sub() f.BeginInvoke(New Action(Sub()
+                                                      Try
+                                                          f.cmdLL_FX.PerformClick()
+                                                      Catch ex As Exception
+                                                          Fehler = ex
+                                                      End Try
+                                                  End Sub)))
+        Assert.True(Warten(Function() Editor() IsNot Nothing OrElse Fehler IsNot Nothing, 20), "Der Formeleditor erscheint nicht")
+        Assert.Null(Fehler)
+        Ausfuehren(Sub() CType(Editor().CancelButton, Button).PerformClick())
+        Seite("eMail")
+    End Sub
+
+    ''' <summary>On the order page, a formula just typed for a field is saved when the user then checks all fields.</summary>
+    <Fact>
+    Public Sub Alle_Felder_pruefen_speichert_die_eben_getippte_Formel()
+        Const Formel = "sorder.sorder_transactionID"
+        Einstellungen()
+        ' The preview then takes the shop's first order, whichever demo order an earlier run left behind.
+        Ausfuehren(Sub() ObveZo.FBSetProgrammParameter("SWVORSCHAUDEMOORDERNR", ObveZo.FBProgramParameterType.STRING, "", "APPPARAMETER", Nothing))
+        Dim f = CType(Seite("VORGANG_VORGANG"), ObveZo.FrmEinstSyncVorgang)
+        Antwort = DialogResult.Yes
+        Try
+            Ausfuehren(Sub() f.cmdFeldListeAktualisieren.PerformClick())
+        Finally
+            Antwort = DialogResult.OK
+        End Try
+        Dim Waehlen = Sub() f.DGVFelder.Rows.First(Function(r) CStr(CType(r.Value, DataRowView)("FELDNAME")) = "MANDATREF").Cells(1).Selected = True
+        Dim Gespeichert = Function() Ausfuehren(Function() ObveZo.FBGetOneStringValue("select FELDZUWEISUNG from FELDZUWEISUNGEN where ZIELTABELLE='VORGANG' and FELDNAME='MANDATREF'"))
+        Dim Alt = Gespeichert()
+        Try
+            Ausfuehren(Sub()
+                           Waehlen()
+                           f.txtFeldzuweisung.Text = Formel
+                           f.cmdCheckAllForErrors.PerformClick()
+                       End Sub)
+            Assert.Equal(Formel, Gespeichert())
+        Finally
+            Ausfuehren(Sub()
+                           Waehlen()
+                           f.txtFeldzuweisung.Text = Alt
+                       End Sub)
+            Seite("eMail")
+        End Try
+    End Sub
+
     ''' <summary>The connection test of the MySQL page runs its steps against the shop's database and the shop API.</summary>
     <Fact>
     Public Sub MySQL_Verbindungstest_findet_Datenbank_Tabelle_und_API()
@@ -304,6 +357,18 @@ Public Class EinstellungenTests
                    End Sub)
         Assert.Contains("image", Ordner())
         Ausfuehren(Sub() Forms.FrmChilkatFTPBrowser.Close())
+        ' A host name that begins with "ftp" is a plain name, not a protocol prefix: the test tries to connect
+        ' (the name resolves nowhere here) instead of refusing it with a message.
+        Dim Vorher = Meldungen.Count
+        Try
+            Ausfuehren(Sub()
+                           f.txtFTPHostname.Text = "ftp.shop.example"
+                           f.cmdFTPTest.PerformClick()
+                       End Sub)
+            Assert.True(Meldungen.Count = Vorher, "Der Hostname wird mit einer Meldung abgewiesen, statt die Verbindung zu versuchen")
+        Finally
+            FTP_testen()
+        End Try
     End Sub
 
     ''' <summary>The mail page's test mail reaches the SMTP server.</summary>
