@@ -13,6 +13,10 @@ Public Class FrmEinstReorgMySQLSpeedtest
             BGWSpeedtest.CancelAsync()
             Exit Sub
         End If
+        TesttabelleLoeschen()
+    End Sub
+
+    Private Sub TesttabelleLoeschen()
         Try
             If MySQLExistsTable("CSSPEEDTEST") Then
                 MySQLExecuteSQLNonQuery("Drop table CSSPEEDTEST;", False)
@@ -265,12 +269,7 @@ TEST_FEHLER:
     Private Sub BGWSpeedtest_RunWorkerCompleted(sender As Object, e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles BGWSpeedtest.RunWorkerCompleted
         If IsDisposed Then
             ' The form was closed while the test ran.
-            Try
-                If MySQLExistsTable("CSSPEEDTEST") Then
-                    MySQLExecuteSQLNonQuery("Drop table CSSPEEDTEST;", False)
-                End If
-            Catch ex As Exception
-            End Try
+            TesttabelleLoeschen()
             Exit Sub
         End If
         If e.Error IsNot Nothing Then
