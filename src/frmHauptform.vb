@@ -187,14 +187,8 @@ Public Class FrmHauptForm
                 Me.BackgroundImageLayout = ImageLayout.Zoom
             Else
                 If File.Exists(strHintergrundbildPfad) Then
-                    Dim ImagesStream As FileStream
-                    ImagesStream = File.Open(strHintergrundbildPfad, FileMode.Open)
-                    Dim backImage As Image
-                    Try
-                        backImage = Image.FromStream(New MemoryStream(New BinaryReader(ImagesStream).ReadBytes(CInt(ImagesStream.Length))))
-                    Finally
-                        ImagesStream.Close()
-                    End Try
+                    ' Read into memory first, as the image uploads do, so the file is not held open.
+                    Dim backImage As Image = Image.FromStream(New MemoryStream(My.Computer.FileSystem.ReadAllBytes(strHintergrundbildPfad)))
                     Me.BackgroundImage = backImage
                     Me.BackgroundImageLayout = ImageLayout.Zoom
                     Me.Refresh()
