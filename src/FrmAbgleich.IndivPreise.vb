@@ -416,9 +416,6 @@ Partial Public Class FrmAbgleich
                                         MwsSatz = DoubleNOTDBNull(BPMandant_Ust.Fields("SZ").Value, 19.0)
                                         Protokoll.WriteEntry("erkannter Mehrwertsteuersatz beim Artikel: " + ArtNr + ": " + MwsSatz.ToString + " %", 999)
                                     End If
-                                    ' A rate of 0 is treated as 19%. A zero-rated article is
-                                    ' converted with factor 1.19, not left unchanged.
-                                    If MwsSatz = 0 Then MwsSatz = 19.0
                                     ' Turns the percentage into a factor, e.g. 19 becomes (100 +
                                     ' 19) / 100 = 1.19.
                                     MwsSatz = (100 + MwsSatz) / 100
@@ -489,7 +486,9 @@ Partial Public Class FrmAbgleich
                                 End If
 
 
-                                MySQLExecuteSQLNonQuery(SQLStmt, False)
+                                ' A failed shop write leaves the mirror row as it is, so the price is
+                                ' written again on the next run.
+                                If Not MySQLExecuteSQLNonQuery(SQLStmt, False) Then Continue For
                                 Protokoll.WriteEntryProcedure(Meldung + vbCrLf + SQLStmt, 10)
 
                                 'die Lastchange wird aus dem BP-Handel übernommen, weil im Shop der letztchange-Wert
@@ -509,7 +508,6 @@ Partial Public Class FrmAbgleich
                                     SQLStmt = "update sync_s_indivpreise set change='0',ltzaend = '" + BPPreisbezugsdatum.ToString("yyyy.MM.dd HH:mm:ss") + "' where adrnrartnr='" + FBText(AdrNr + "#" + ArtNr) + "';"
                                 End If
 
-                                ' Runs after the shop write whether or not that write succeeded.
                                 FBExecuteSQLNonQuery(SQLStmt, Nothing, "")
 
                             End If

@@ -150,14 +150,6 @@ Public Class FrmEinstSyncArtikCross
         Dim Vorschautext As String
         Vorschautext = txtArtikReferenz.Text
 
-        ' The formula is saved and evaluated only while the sample article lookup has marked the
-        ' combo box light green. Otherwise the preview turns pink, and neither the table nor the
-        ' label is updated.
-        If ComboBPVorschauDemoArtikNr.BackColor <> Color.LightGreen Then
-            lblVorschauReferenz.Style.BackColor = Color.Pink
-            Exit Sub
-        End If
-
         Try
             Dim StrVars As String = LL_Get_UsedIdentifierslist(Vorschautext)
             ' Single quotes are doubled so both values stay inside their SQL string literals, e.g.
@@ -171,6 +163,13 @@ Public Class FrmEinstSyncArtikCross
             Meldung = ex.Message
             Protokoll.WriteErrorEntry("SetVorschauCross:" & Meldung)
         End Try
+
+        ' The formula is evaluated only while the sample article lookup has marked the combo box
+        ' light green. Otherwise the preview turns pink, and the label is not updated.
+        If ComboBPVorschauDemoArtikNr.BackColor <> Color.LightGreen Then
+            lblVorschauReferenz.Style.BackColor = Color.Pink
+            Exit Sub
+        End If
 
         Try
             ' A "¶" in the evaluated result becomes a line break so multi-line results show in the
@@ -233,7 +232,7 @@ Public Class FrmEinstSyncArtikCross
             BPArtikel.SetKey()
             BPARTIKEL_ARTNR.AsString = Artnr
 
-            ' On a miss the combo box turns pink, which blocks saving and previewing in
+            ' On a miss the combo box turns pink, which blocks previewing in
             ' SetVorschauReferenz. The formula editor also stays disabled until a number is found.
             If Not BPArtikel.GotoKey Then
                 lblVorschauReferenz.Text = "<DER DEMO ARTIKEL KANN NICHT GEFUNDEN WERDEN - BITTE GÜLTIGE ARTNR EINTRAGEN>"

@@ -176,18 +176,11 @@ Public Class FrmEinstSyncArtikEigenschaften
     Sub SetVorschauEigenschaft()
 
         Dim value As String = txtArtikEigenschaftUebernehmen.Text
-        ' The combo's back colour is the only "demo article found" flag: it turns LightGreen only
-        ' after a successful lookup. Until then the expression is neither saved nor evaluated, and
-        ' the preview just turns pink.
-        If ComboBPVorschauDemoArtikNr.BackColor <> Color.LightGreen Then
-            Me.txtVorschauEigenschaft.Style.BackColor = Color.Pink
-            Exit Sub
-        End If
 
         Dim sMeldung As String
         Try
             Dim usedIdentifiers As String = LL19.LL_Get_UsedIdentifierslist(value)
-            ' Saving happens here on every preview, so each keystroke writes the expression back.
+            ' Saving happens here on every change, so each keystroke writes the expression back.
             ' Single quotes are doubled to fit the SQL string literal. This is an UPDATE only, so
             ' if no 'artikeigenschaftuebernehmen' row exists, nothing is stored.
             Dim sql As String = "update Feldzuweisungen set Feldzuweisung='" & Replacestr(value, "'", "''") & "', UsedIdentifiers='" & Replacestr(usedIdentifiers, "'", "''") & "' where Feldzuweisungen.feldname='artikeigenschaftuebernehmen';"
@@ -198,6 +191,14 @@ Public Class FrmEinstSyncArtikEigenschaften
             Call Protokoll.WriteErrorEntry("SetVorschauEigenschaft:" & Meldung)
 
         End Try
+
+        ' The combo's back colour is the only "demo article found" flag: it turns LightGreen only
+        ' after a successful lookup. Until then the expression is not evaluated, and the preview
+        ' just turns pink.
+        If ComboBPVorschauDemoArtikNr.BackColor <> Color.LightGreen Then
+            Me.txtVorschauEigenschaft.Style.BackColor = Color.Pink
+            Exit Sub
+        End If
 
         Try
             ' Evaluation uses the variables loaded by the last article lookup. A ¶ in the result
@@ -299,8 +300,8 @@ Public Class FrmEinstSyncArtikEigenschaften
         BPARTIKEL_ARTNR.AsString = BP_ArtikelNr
 
         ' When the article is not found, the method leaves before any variables are loaded. The
-        ' combo turns pink, which blocks later preview evaluation and saving until a valid number
-        ' is entered.
+        ' combo turns pink, which blocks later preview evaluation until a valid number is
+        ' entered.
         If Not BPArtikel.GotoKey() Then
             txtVorschauEigenschaft.Text = "<DER DEMO ARTIKEL KANN NICHT GEFUNDEN WERDEN - BITTE GÜLTIGE ARTNR EINTRAGEN>"
             Call Protokoll.WriteErrorEntry("DemoArtikel: *" & BP_ArtikelNr & "* kann nicht gefunden werden.")

@@ -592,10 +592,10 @@ Public Class FrmEinstSyncArtikFreieTabellen
 
         'ab hier kommt ein Keyverstoss und alle Werte müssen wieder auf den Ausgangsstand sein
         Try
-            ' The same number is appended again. With a unique index on the chosen field, or on
-            ' "Nr", which gets the same value, this Post must be rejected.
+            ' The same number is appended again in the chosen field. "Nr" gets another value, so
+            ' only a unique index on the chosen field can reject this Post.
             BPFreieTabelle(FTNummer).Append()
-            BPFreieTabelle(FTNummer).Fields("Nr").Text = Artikelnummer
+            BPFreieTabelle(FTNummer).Fields("Nr").Text = Artikelnummer & "2"
             BPFreieTabelle(FTNummer).Fields(NrFeld.Text).Text = Artikelnummer
             BPFreieTabelle(FTNummer).Post()
         Catch ex As Exception

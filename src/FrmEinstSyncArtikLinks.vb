@@ -4,7 +4,7 @@ Imports BpNT
 Public Class FrmEinstSyncArtikLinks
     Private Sub FrmEinstSyncArtikLinks_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
         ' The sample article is stored upper-cased, matching the upper-cased lookup key. The
-        ' formula is not saved here, because each successful preview already writes it.
+        ' formula is not saved here, because each change already writes it.
         FBSetProgrammParameter("BPVORSCHAUDEMOARTIKNR",
                                FBProgramParameterType.STRING,
                                 ComboBPVorschauDemoArtikNr.Text.ToUpper, "APPPARAMETER", Nothing)
@@ -140,18 +140,9 @@ Public Class FrmEinstSyncArtikLinks
 
         Formel = txtArtikLinks.Text
 
-        ' The preview runs only while the sample-article box is green, and only a successful
-        ' article lookup turns it green. Calls made while the box is still uncoloured, such as the
-        ' one triggered when Load fills the formula field, mark the preview pink and write
-        ' nothing.
-        If ComboBPVorschauDemoArtikNr.BackColor <> Color.LightGreen Then
-            lblVorschauLinks.Style.BackColor = Color.Pink
-            Exit Sub
-        End If
-
         Try
             SQLUID = LL19.LL_Get_UsedIdentifierslist(Formel)
-            ' Every successful preview stores the formula and its used identifiers straight into
+            ' Every change stores the formula and its used identifiers straight into
             ' Feldzuweisungen, so edits are saved while typing, not on closing. Single quotes are
             ' doubled so they stay inside the SQL string literals.
             Dim SQLCommand = "update Feldzuweisungen set Feldzuweisung='" + Replacestr(Formel, "'", "''") + "', UsedIdentifiers='" + Replacestr(SQLUID, "'", "''") + "' where Feldzuweisungen.feldname='artiklinks';"
@@ -161,6 +152,14 @@ Public Class FrmEinstSyncArtikLinks
             Meldung = ex.Message
             Protokoll.WriteErrorEntry("SetVorschauLinks:" & Meldung)
         End Try
+
+        ' The preview runs only while the sample-article box is green, and only a successful
+        ' article lookup turns it green. Calls made while the box is still uncoloured, such as the
+        ' one triggered when Load fills the formula field, mark the preview pink.
+        If ComboBPVorschauDemoArtikNr.BackColor <> Color.LightGreen Then
+            lblVorschauLinks.Style.BackColor = Color.Pink
+            Exit Sub
+        End If
 
         Try
             ' Line marks (¶) and carriage returns from the evaluated formula become line breaks,

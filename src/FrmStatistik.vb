@@ -46,12 +46,12 @@ Public Class FrmStatistik
             ArtikelText = "Artikel gesamt: " & "FEHLER" & vbNewLine
         End Try
 
-        ' The inner query counts order lines per article number. Only the first returned row is
-        ' shown.
-        mySQL = "SELECT  Max(`Anz`) AS `Verkaufsanzahl`, `articleordernumber` FROM "
+        ' The inner query counts order lines per article number. The outer query takes the row
+        ' with the highest count, so number and count belong together.
+        mySQL = "SELECT  `Anz` AS `Verkaufsanzahl`, `articleordernumber` FROM "
         mySQL = mySQL & " (SELECT count(*) AS `Anz`,`s_order_details`.`articleordernumber` FROM "
         mySQL = mySQL & " `s_order_details` where s_order_details.ordernumber<>'0' GROUP BY `s_order_details`.`articleordernumber` ORDER BY `anz` DESC"
-        mySQL = mySQL & " ) as `a`"
+        mySQL = mySQL & " ) as `a` ORDER BY `Anz` DESC LIMIT 1"
         Try
             MySQLFillDataset("swstatistik", 490, "", mySQL, "")
             If MySQLDataset.Tables("swstatistik").Rows.Count > 0 Then

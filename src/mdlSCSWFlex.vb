@@ -237,6 +237,9 @@ LOOPCHECK:
         Dim Dateipfad As String = CommonAppDataFolder & "\Datenbank\ObveZo.INI"
         Dim FBServerType As String = ""
         Dim FBServerAlias As String = ""
+        ' The SYSDBA password comes from the INI file's FBPassword entry; without one the server's
+        ' standard password is used.
+        Dim FBPassword As String = "masterkey"
 
         ' Without an INI file, or with an empty FBServer entry, the local embedded database is
         ' used.
@@ -250,6 +253,7 @@ LOOPCHECK:
 
         FBserver = inizugriff.INIRead(Dateipfad, "Database", "FBServer", "")
         FBServerAlias = inizugriff.INIRead(Dateipfad, "Database", "DATABASEALIAS", "")
+        FBPassword = inizugriff.INIRead(Dateipfad, "Database", "FBPassword", FBPassword)
 
         If FBserver = "" Then
             FBServerType = "EMBEDDED"
@@ -320,7 +324,7 @@ weiterprüfung:
         End If
 
         FBcsb.UserID = "SYSDBA"
-        FBcsb.Password = "masterkey"
+        FBcsb.Password = FBPassword
         FBcsb.Dialect = 3
 
 

@@ -1074,12 +1074,10 @@ Module mdlSync
                 Do
                     SQLStatement = "SELECT "
                     SQLStatement &= " First " & readstep.ToString
-                    ' This is Firebird paging with FIRST/SKIP; pass 2, for example, reads FIRST
-                    ' 10000 SKIP 20000. Each row found is an article whose number matches in both
-                    ' tables but whose stored shop ID differs. The shop detail ID is written both
-                    ' into the büro+ article field named by BPARTSelFeld_SCSWWSHOPID and into
-                    ' SYNC_N_ARTIKEL.
-                    If schleifendurchlauf > 0 Then SQLStatement &= " SKIP " & (schleifendurchlauf * readstep).ToString
+                    ' Each row found is an article whose number matches in both tables but whose
+                    ' stored shop ID differs. The shop detail ID is written both into the büro+
+                    ' article field named by BPARTSelFeld_SCSWWSHOPID and into SYNC_N_ARTIKEL, so
+                    ' a handled row leaves the result and each pass reads the first rows again.
                     SQLStatement &= vbCrLf
                     SQLStatement &= " SYNC_S_ARTICLES.SWADID," & vbCrLf
                     SQLStatement &= "   SYNC_N_ARTIKEL.ARTNR," & vbCrLf
@@ -1120,7 +1118,6 @@ Module mdlSync
                     Next
 
                     If FBDataset.Tables("SYNC_S_ARTICLES").Rows.Count <> readstep Then Exit Do
-                    schleifendurchlauf += 1
                 Loop
                 ' The bundle table is optional. Without it, the bundle step is skipped.
                 If Not MySQLExistsTable("s_articles_bundles") Then Exit Select

@@ -17,8 +17,8 @@ dotnet build -nologo -v q stubs/BpNT/Setup/BpNTSetup.vbproj
 if [ "${NEU:-0}" = 1 ]; then rm -rf "$BPNT_DATA"; fi
 mono stubs/BpNT/Setup/bin/Debug/net48/BpNTSetup.exe
 
-# Firebird: the program logs in as SYSDBA with the password its code names; the alias ObveZo
-# (ObveZo.INI) points at the database made from src/Datenbank/ObveZo.sql.
+# Firebird: the program logs in as SYSDBA with the password ObveZo.INI names (FBPassword); the
+# alias ObveZo (ObveZo.INI) points at the database made from src/Datenbank/ObveZo.sql.
 pgrep -x firebird >/dev/null || { /usr/sbin/fbguard -daemon -forever; sleep 3; }
 . /etc/firebird/3.0/SYSDBA.password
 printf "create database 'localhost:/tmp/fbinit.fdb';\nalter user SYSDBA password 'masterkey';\ncommit;\ndrop database;\n" | isql-fb -q -user SYSDBA -password "$ISC_PASSWORD" 2>/dev/null || true

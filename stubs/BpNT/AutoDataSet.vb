@@ -212,7 +212,7 @@ Public Class AutoDataSet
         If Modus = 2 AndAlso Tab.Columns.Contains("ErstDat") AndAlso IsDBNull(Puffer("ErstDat")) Then Puffer("ErstDat") = Now
         For Each ix In Def.Indices.Where(Function(x) x.Flags.ixUnique AndAlso x.Name <> "ID")
             If Tab.Rows.Cast(Of DataRow).Any(Function(r) r IsNot Original AndAlso ix.IndexFields.All(Function(f) Vergleich(r(f), Puffer(f)) = 0)) Then
-                Throw New Exception("Schlüsselverletzung in " & Name & ", Index " & ix.Name & ".")
+                Throw New Exception("Key violation in " & Name & ", Index " & ix.Name & ".")
             End If
         Next
         Dim ziel = Original

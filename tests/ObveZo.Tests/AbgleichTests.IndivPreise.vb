@@ -32,6 +32,13 @@ Partial Public Class AbgleichTests
         Erp("Ansprechpartner", New Dictionary(Of String, Object) From {{"AdrNr", Nr}, {"AnsNr", 1}, {"AspNr", 1}, {"NNa", "Kunde"}, {"SEL11", Kunde}})
         Erp("AbwArtikelDaten", New Dictionary(Of String, Object) From {{"AdrNr", Nr}, {"ArtNr", ArtNr}, {"AbwPr", 7.25}})
 
+        ' While the shop's price table cannot be written, the price waits for the next run.
+        Shop("rename table s_plugin_pricegroups_prices to s_plugin_pricegroups_prices_weg")
+        Try
+            IndivPreise_hochladen(f)
+        Finally
+            Shop("rename table s_plugin_pricegroups_prices_weg to s_plugin_pricegroups_prices")
+        End Try
         IndivPreise_hochladen(f)
         Dim Gruppe = Shop("select id from s_plugin_pricegroups where name=@p0", Nr)
         Assert.True(Gruppe IsNot Nothing, Status("ARTIKEL"))
@@ -55,5 +62,23 @@ Partial Public Class AbgleichTests
         ' A blocked price leaves the shop.
         Aendern("GspKz", True)
         Assert.Null(Shop(Preis, Gruppe, Artikel, Detail))
+
+        ' The net customer's gross price of a tax-free article (tax key 3, 0 %) goes to the shop unchanged.
+        Dim FreiNr = ArtNr & "F"
+        Dim FreiArtikel = Shop("insert into s_articles (name, active) values (@p0, 1)", FreiNr)
+        Dim FreiDetail = Shop("insert into s_articles_details (articleID, ordernumber, active) values (@p0, @p1, 1)", FreiArtikel, FreiNr)
+        Ausfuehren(Sub()
+                       Using cmd As New FbCommand("insert into SYNC_N_ARTIKEL (ARTNR, WSHOPKZ) values (@A, 1)")
+                           cmd.Parameters.AddWithValue("@A", FreiNr)
+                           Assert.True(FBExecuteQueryWithParameter(cmd).Result)
+                       End Using
+                       Dim ds = BPapp.DataSetInfos.Item("Mandant_Ust").CreateDataSet()
+                       ds.Indices("Nr").Select() : ds.SetKey() : ds.Fields("StSchl").Value = 3
+                       If Not ds.GotoKey() Then ds.Append() : ds.Fields("StSchl").Value = 3 : ds.Fields("SZ").Value = 0 : ds.Post()
+                   End Sub)
+        Erp("Artikel", New Dictionary(Of String, Object) From {{"ArtNr", FreiNr}, {"StSchl", 3}})
+        Erp("AbwArtikelDaten", New Dictionary(Of String, Object) From {{"AdrNr", Nr}, {"ArtNr", FreiNr}, {"AbwPr", 5.0}, {"IklStKz", True}})
+        IndivPreise_hochladen(f)
+        Assert.Equal(5.0, CDbl(Shop(Preis, Gruppe, FreiArtikel, FreiDetail)))
     End Sub
 End Class

@@ -271,6 +271,58 @@ Public Class EinstellungenTests
         End Try
     End Sub
 
+    ''' <summary>On the property page, an expression typed while the sample article is not found is saved all the same.</summary>
+    <Fact>
+    Public Sub Eigenschaften_werden_ohne_gefundenen_Musterartikel_gespeichert()
+        Const Formel = """Material:""+ARTIKEL.Bez"
+        Einstellungen()
+        Dim Muster = Ausfuehren(Function() CStr(ObveZo.FBGetProgrammParameter("BPVORSCHAUDEMOARTIKNR", ObveZo.FBProgramParameterType.STRING, "APPPARAMETER", Nothing)))
+        Ausfuehren(Sub() ObveZo.FBSetProgrammParameter("BPVORSCHAUDEMOARTIKNR", ObveZo.FBProgramParameterType.STRING, "GIBTESNICHT", "APPPARAMETER", Nothing))
+        Dim f = CType(Seite("EIGENSCHAFTEN_UPLOAD"), ObveZo.FrmEinstSyncArtikEigenschaften)
+        Dim Gespeichert = Function() Ausfuehren(Function() ObveZo.FBGetOneStringValue("select FELDZUWEISUNG from FELDZUWEISUNGEN where FELDNAME='artikeigenschaftuebernehmen'"))
+        Dim Alt = Gespeichert()
+        Try
+            Assert.True(Warten(Function() f.ComboBPVorschauDemoArtikNr.BackColor = Color.LightPink, 10))
+            Ausfuehren(Sub() f.txtArtikEigenschaftUebernehmen.Text = Formel)
+            Assert.Equal(Formel, Gespeichert())
+        Finally
+            ' The page keeps its sample article number when it closes.
+            Ausfuehren(Sub()
+                           f.txtArtikEigenschaftUebernehmen.Text = Alt
+                           f.ComboBPVorschauDemoArtikNr.Text = Muster
+                       End Sub)
+            Seite("eMail")
+        End Try
+    End Sub
+
+    ''' <summary>The free table check does not unlock a table whose chosen field is not unique, though its Nr is.</summary>
+    <Fact>
+    Public Sub Freie_Tabelle_mit_nicht_eindeutigem_Feld_wird_nicht_freigegeben()
+        Dim f = CType(Seite("ARTIKEL_FT"), ObveZo.FrmEinstSyncArtikFreieTabellen)
+        Dim Alt = Ausfuehren(Function() {f.ComboFT001RefField.SelectedIndex, f.ComboFT001RefIndex.SelectedIndex})
+        Try
+            Ausfuehren(Sub()
+                           f.ComboFT001RefField.SelectedItem = "ArtNr"
+                           f.ComboFT001RefIndex.SelectedItem = "Nr"
+                           f.cmdFT001prüfen.PerformClick()
+                       End Sub)
+            Assert.False(Ausfuehren(Function() f.chkFT001Use.Enabled))
+        Finally
+            Ausfuehren(Sub()
+                           f.ComboFT001RefField.SelectedIndex = Alt(0)
+                           f.ComboFT001RefIndex.SelectedIndex = Alt(1)
+                           ' The check's test records, which it cannot find again through an index on another field.
+                           Dim ds = ObveZo.BPapp.DataSetInfos.Item("FreieTabelle001").CreateDataSet()
+                           ds.Indices("Nr").Select()
+                           For Each Nr In {"SCSWFlexTestartikel", "SCSWFlexTestartikel2"}
+                               ds.SetKey() : ds.Fields("Nr").Value = Nr
+                               If ds.GotoKey() Then ds.Delete()
+                           Next
+                       End Sub)
+            Seite("eMail")
+        End Try
+    End Sub
+
     ''' <summary>The connection test of the MySQL page runs its steps against the shop's database and the shop API.</summary>
     <Fact>
     Public Sub MySQL_Verbindungstest_findet_Datenbank_Tabelle_und_API()

@@ -238,13 +238,20 @@ Public Class HauptmenueTests
         Programm.Starten()
         Dim Nr = "T1" & Now.Ticks Mod 100000000
         Shop("insert into s_order (ordernumber, ordertime) values (@0, now())", Nr)
+        ' The best seller has one order line more than any other article; another article sorts before it.
+        Dim Zeilen = CInt(Shop("select coalesce(max(n), 0) + 1 from (select count(*) n from s_order_details where ordernumber<>'0' group by articleordernumber) a"))
+        For i = 0 To Zeilen
+            Shop("insert into s_order_details (ordernumber, articleordernumber) values (@0, @1)", Nr, If(i = 0, "00", "ZZ") & Nr)
+        Next
         Try
             Klicken(Function(h) h.ToolStripMenuItemStatistik)
             Dim Text = Ausfuehren(Function() Forms.FrmStatistik.lblStatistik.Text)
             Ausfuehren(Sub() Forms.FrmStatistik.Close())
             Assert.Contains("Bestellungen gesamt: " & CInt(Shop("select count(*) from s_order where ordernumber<>'0'")), Text)
             Assert.Contains("Bestellungen heute: " & CInt(Shop("select count(*) from s_order where date(ordertime)=current_date")), Text)
+            Assert.Contains("meistverkaufter Artikel: ZZ" & Nr & " (" & Zeilen & ")", Text)
         Finally
+            Shop("delete from s_order_details where ordernumber=@0", Nr)
             Shop("delete from s_order where ordernumber=@0", Nr)
         End Try
     End Sub
