@@ -75,7 +75,8 @@ Public Class FrmEinstSyncArtikCross
 
         chkNoSyncCrossSelling.Checked = FBGetProgrammParameter("NoSyncCrossSelling", FBProgramParameterType.BOOLEAN, "APPPARAMETER", Nothing)
 
-        ' Until the lookup has marked the combo box green, this only turns the preview pink.
+        ' Until the lookup has marked the combo box green, this saves the formula and turns the
+        ' preview pink.
         SetVorschauReferenz()
     End Sub
 

@@ -1069,7 +1069,6 @@ Module mdlSync
                 'Die Daten vom Shop in die FBDatei geschrieben. 
 
                 Protokoll.WriteEntry("Gesamtzeit zum Posten in FB Datenbank von: " & (Counteri + schleifendurchlauf * readstep).ToString & " Shopware Artikeldatensätze: " & myStopWatch.ElapsedMilliseconds.ToString & " ms", 999)
-                schleifendurchlauf = 0
 
                 Do
                     SQLStatement = "SELECT "
